@@ -1,0 +1,24 @@
+Partial Class AnalogInput
+
+      'Required by the Windows Form Designer
+      Private components As System.ComponentModel.IContainer
+
+      'NOTE: The following procedure is required by the Windows Form Designer
+      'It can be modified using the Windows Form Designer.  
+      'Do not modify it using the code editor.
+      Protected Overrides Overloads Sub Dispose(ByVal disposing As Boolean)
+          If disposing Then
+              If Not (components Is Nothing) Then
+                  components.Dispose()
+              End If
+              GC.SuppressFinalize(Me)
+          End If
+          MyBase.Dispose(disposing)
+      End Sub
+
+      <DebuggerStepThrough()> _
+      Private Sub InitializeComponent()
+          Me.components = New System.ComponentModel.Container()
+      End Sub
+
+  End Class
