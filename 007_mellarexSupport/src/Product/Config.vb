@@ -53,7 +53,7 @@ Namespace Product
     Public Shared Function XmlDocument(ByVal configFilePathName As String) As XmlDocument
       ' A missing file, or a null or empty path for which File.Exists returns False, raises
       ' FileNotFoundException carrying the path.
-      If IO.File.Exists(configFilePathName) Then
+      If System.IO.File.Exists(configFilePathName) Then
         Dim document As New XmlDocument
         ' Clearing the resolver stops the load from fetching external DTDs or entities that the
         ' file references.
@@ -61,7 +61,7 @@ Namespace Product
         document.Load(configFilePathName)
         Return document
       Else
-        Throw New IO.FileNotFoundException("Config file not found.", configFilePathName)
+        Throw New System.IO.FileNotFoundException("Config file not found.", configFilePathName)
       End If
     End Function
 

@@ -22,8 +22,8 @@ Namespace Product
     ''' </summary>
     Public Shared Function ExeName(ByVal executablePath As String) As String
       If executablePath Is Nothing Then Throw New ArgumentNullException("executablePath")
-      Dim fileInfo As IO.FileInfo
-      fileInfo = New IO.FileInfo(executablePath)
+      Dim fileInfo As System.IO.FileInfo
+      fileInfo = New System.IO.FileInfo(executablePath)
       ' Keeps the text before the first dot of the file name, so My.Tool.exe returns My and
       ' Tool.exe returns Tool. FileInfo.Name has already dropped the directory part.
       Return fileInfo.Name.Split(New Char() {"."c})(0)
@@ -139,7 +139,7 @@ Namespace Product
     ''' <value>Application folder path</value>
     Public Shared Function FolderPathName() As String
 
-      Dim fileInfo As New IO.FileInfo(Application.ExecutablePath)
+      Dim fileInfo As New System.IO.FileInfo(Application.ExecutablePath)
 
       ' FileInfo.Directory gives the containing folder, and FullName returns it without a trailing
       ' separator.
@@ -154,7 +154,7 @@ Namespace Product
     Public Shared Function FolderPathName(ByVal executionAssembly As System.Reflection.Assembly) As String
       If executionAssembly Is Nothing Then Throw New ArgumentNullException("executionAssembly")
       ' Gets the same kind of folder path from the assembly location by string handling.
-      Return IO.Path.GetDirectoryName(executionAssembly.Location)
+      Return System.IO.Path.GetDirectoryName(executionAssembly.Location)
     End Function
 
     ''' <summary>

@@ -90,7 +90,7 @@ Public Class About
             ' is half of the title label's designer height, taken before that label is resized, so
             ' with its 18 pixel height the gap is 18 \ 2 = 9.
             Dim HalfLineHeight As Integer
-            Dim sb As New Text.StringBuilder("")
+            Dim sb As New System.Text.StringBuilder("")
             Dim StartTopPosition As Integer
             StartTopPosition = 1
             ' An empty caption falls back to a fixed title; the Load handler sets the caption
@@ -165,7 +165,7 @@ Public Class About
                 StartTopPosition = .Top + .Height + HalfLineHeight
             End With
             ' Place the license line in this dialog box.
-            sb = New Text.StringBuilder("")
+            sb = New System.Text.StringBuilder("")
             ' The license text is the header, then the trimmed licensee with one leading space,
             ' then the trimmed code with two, each on its own line: header 'Licensed to', licensee
             ' 'N' and code 'C' give 'Licensed to', ' N', '  C'. When licensee and code are both
