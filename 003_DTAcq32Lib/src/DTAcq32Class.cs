@@ -25,7 +25,7 @@ namespace DTAcq32Lib
   [ClassInterface(ClassInterfaceType.None)]
   [ComSourceInterfaces("DTAcq32Lib._DDTAcq32Events\0\0")]
   [TypeLibType(TypeLibTypeFlags.FCanCreate | TypeLibTypeFlags.FLicensed | TypeLibTypeFlags.FControl)]
-  public class DTAcq32Class : _DDTAcq32, DTAcq32, _DDTAcq32Events_Event
+  public partial class DTAcq32Class : _DDTAcq32, DTAcq32, _DDTAcq32Events_Event
   {
     /// <summary>
     /// Every member is invoked by its DispId, so each number must stay equal to the one in

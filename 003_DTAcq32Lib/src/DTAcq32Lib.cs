@@ -21,42 +21,42 @@ namespace DTAcq32Lib
 	/// Contains Microsoft.NET event handler methods and callback functions that are
 	/// called by DTAcq32.ocx.
 	/// </summary>
-	[ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+	[ComVisible(false)]
 	public delegate void _DDTAcq32Events_BufferDoneEventHandler();
 
 	/// <summary>
 	/// Contains Microsoft.NET event handler methods and callback functions that are
 	/// called by DTAcq32.ocx.
 	/// </summary>
-	[ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+	[ComVisible(false)]
 	public delegate void _DDTAcq32Events_BufferReusedEventHandler();
 
 	/// <summary>
 	/// Contains Microsoft.NET event handler methods and callback functions that are
 	/// called by DTAcq32.ocx.
 	/// </summary>
-	[ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+	[ComVisible(false)]
 	public delegate void _DDTAcq32Events_DTConnectDoneEventHandler();
 
 	/// <summary>
 	/// Contains Microsoft.NET event handler methods and callback functions that are
 	/// called by DTAcq32.ocx.
 	/// </summary>
-	[ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+	[ComVisible(false)]
 	public delegate void _DDTAcq32Events_DTConnectStoppedEventHandler();
 
 	/// <summary>
 	/// Contains Microsoft.NET event handler methods and callback functions that are
 	/// called by DTAcq32.ocx.
 	/// </summary>
-	[ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+	[ComVisible(false)]
 	public delegate void _DDTAcq32Events_DeviceRemovalEventHandler();
 
 	/// <summary>
 	/// Contains Microsoft.NET event handler methods and callback functions that are
 	/// called by DTAcq32.ocx.
 	/// </summary>
-	[ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+	[ComVisible(false)]
 	public delegate void _DDTAcq32Events_EnumBoardsEventHandler(
 		[MarshalAs(UnmanagedType.BStr)] ref string BoardName, 
 		[MarshalAs(UnmanagedType.BStr)] ref string DriverEntry);
@@ -65,7 +65,7 @@ namespace DTAcq32Lib
 	/// Contains Microsoft.NET event handler methods and callback functions that are
 	/// called by DTAcq32.ocx.
 	/// </summary>
-	[ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+	[ComVisible(false)]
 	public delegate void _DDTAcq32Events_EnumSSCapsEventHandler(ref short Capability, 
 		ref float Param1, ref float Param2);
 
@@ -73,7 +73,7 @@ namespace DTAcq32Lib
 	/// Contains Microsoft.NET event handler methods and callback functions that are
 	/// called by DTAcq32.ocx.
 	/// </summary>
-	[ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+	[ComVisible(false)]
 	public delegate void _DDTAcq32Events_EnumSubsystemsEventHandler(
 		[MarshalAs(UnmanagedType.BStr)] ref string Description, 
 		ref short SSType, ref short SSElement);
@@ -82,70 +82,70 @@ namespace DTAcq32Lib
 	/// Contains Microsoft.NET event handler methods and callback functions that are
 	/// called by DTAcq32.ocx.
 	/// </summary>
-	[ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+	[ComVisible(false)]
 	public delegate void _DDTAcq32Events_IoCompleteEventHandler();
 
 	/// <summary>
 	/// Contains Microsoft.NET event handler methods and callback functions that are
 	/// called by DTAcq32.ocx.
 	/// </summary>
-	[ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+	[ComVisible(false)]
 	public delegate void _DDTAcq32Events_MeasureDoneEventHandler(ref float Frequency);
 
 	/// <summary>
 	/// Contains Microsoft.NET event handler methods and callback functions that are
 	/// called by DTAcq32.ocx.
 	/// </summary>
-	[ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+	[ComVisible(false)]
 	public delegate void _DDTAcq32Events_OverrunErrorEventHandler();
 
 	/// <summary>
 	/// Contains Microsoft.NET event handler methods and callback functions that are
 	/// called by DTAcq32.ocx.
 	/// </summary>
-	[ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+	[ComVisible(false)]
 	public delegate void _DDTAcq32Events_PreTrigBufferDoneEventHandler();
 
 	/// <summary>
 	/// Contains Microsoft.NET event handler methods and callback functions that are
 	/// called by DTAcq32.ocx.
 	/// </summary>
-	[ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+	[ComVisible(false)]
 	public delegate void _DDTAcq32Events_QueueDoneEventHandler();
 
 	/// <summary>
 	/// Contains Microsoft.NET event handler methods and callback functions that are
 	/// called by DTAcq32.ocx.
 	/// </summary>
-	[ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+	[ComVisible(false)]
 	public delegate void _DDTAcq32Events_QueueStoppedEventHandler();
 
 	/// <summary>
 	/// Contains Microsoft.NET event handler methods and callback functions that are
 	/// called by DTAcq32.ocx.
 	/// </summary>
-	[ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+	[ComVisible(false)]
 	public delegate void _DDTAcq32Events_SSEventDoneEventHandler(ref int lStatus);
 
 	/// <summary>
 	/// Contains Microsoft.NET event handler methods and callback functions that are
 	/// called by DTAcq32.ocx.
 	/// </summary>
-	[ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+	[ComVisible(false)]
 	public delegate void _DDTAcq32Events_SSEventErrorEventHandler();
 
 	/// <summary>
 	/// Contains Microsoft.NET event handler methods and callback functions that are
 	/// called by DTAcq32.ocx.
 	/// </summary>
-	[ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+	[ComVisible(false)]
 	public delegate void _DDTAcq32Events_TriggerErrorEventHandler();
 
 	/// <summary>
 	/// Contains Microsoft.NET event handler methods and callback functions that are
 	/// called by DTAcq32.ocx.
 	/// </summary>
-	[ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
+	[ComVisible(false)]
 	public delegate void _DDTAcq32Events_UnderrunErrorEventHandler();
 
 	/// <summary>

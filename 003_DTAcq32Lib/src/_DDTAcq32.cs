@@ -17,7 +17,7 @@ namespace DTAcq32Lib
   /// FDispatchable marks it as usable through IDispatch.
   /// </summary>
   [ComImport(), Guid("ECCBA8A6-1F6D-11CF-B697-0020AFEB10A0"), InterfaceType(ComInterfaceType.InterfaceIsIDispatch), TypeLibType(TypeLibTypeFlags.FHidden | TypeLibTypeFlags.FDispatchable)]
-  public interface _DDTAcq32
+  public partial interface _DDTAcq32
   {
     /// <summary>
     /// Arguments are packed into VARIANTs in declaration order and the result is unpacked from one,

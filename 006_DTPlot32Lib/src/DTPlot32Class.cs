@@ -15,7 +15,7 @@ namespace DTPlot32Lib
 	[Guid("81820E40-3A07-11CF-B697-0020AFEB10A0")]
 	[TypeLibType(TypeLibTypeFlags.FCanCreate | TypeLibTypeFlags.FLicensed | TypeLibTypeFlags.FControl)]
 	[ClassInterface(ClassInterfaceType.None)]
-	public class DTPlot32Class : _DDTPlot32, DTPlot32, _DDTPlot32Events_Event
+	public partial class DTPlot32Class : _DDTPlot32, DTPlot32, _DDTPlot32Events_Event
 	{
 		/// <summary>
 		/// The getter and setter share dispatch ID 41 as the get and put sides of one property

@@ -13,7 +13,7 @@ namespace DTPlot32Lib
 	[InterfaceType(ComInterfaceType.InterfaceIsIDispatch)]
 	[TypeLibType(TypeLibTypeFlags.FHidden | TypeLibTypeFlags.FDispatchable)]
 	[Guid("81820E41-3A07-11CF-B697-0020AFEB10A0")]
-	public interface _DDTPlot32
+	public partial interface _DDTPlot32
 	{
 		[MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall)]
 		[SpecialName]

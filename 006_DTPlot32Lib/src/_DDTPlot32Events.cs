@@ -18,44 +18,36 @@ namespace DTPlot32Lib
 	/// _DDTPlot32 Event handler delegates
 	/// </summary>
 	[ComVisible(false)]
-	[TypeLibType(TypeLibTypeFlags.FHidden)]
 	public delegate void _DDTPlot32Events_MouseUpEventHandler(short Button, short Shift, [ComAliasName("stdole.OLE_XPOS_PIXELS")] int X, [ComAliasName("stdole.OLE_YPOS_PIXELS")] int Y);
 	/// <summary>
 	/// X and Y carry the same stdole pixel-position aliases as the event interface, so the mouse
 	/// handlers receive the coordinates exactly as the control sends them.
 	/// </summary>
 	[ComVisible(false)]
-	[TypeLibType(TypeLibTypeFlags.FHidden)]
 	public delegate void _DDTPlot32Events_MouseMoveEventHandler(short Button, short Shift, [ComAliasName("stdole.OLE_XPOS_PIXELS")] int X, [ComAliasName("stdole.OLE_YPOS_PIXELS")] int Y);
 	[ComVisible(false)]
-	[TypeLibType(TypeLibTypeFlags.FHidden)]
 	public delegate void _DDTPlot32Events_MouseDownEventHandler(short Button, short Shift, [ComAliasName("stdole.OLE_XPOS_PIXELS")] int X, [ComAliasName("stdole.OLE_YPOS_PIXELS")] int Y);
 	/// <summary>
 	/// KeyCode is passed by reference, so a value the handler assigns is returned to the control
 	/// through the sink helper.
 	/// </summary>
 	[ComVisible(false)]
-	[TypeLibType(TypeLibTypeFlags.FHidden)]
 	public delegate void _DDTPlot32Events_KeyUpEventHandler(ref short KeyCode, short Shift);
 	/// <summary>
 	/// KeyAscii is passed by reference in the same way as KeyCode, so a handler may replace the
 	/// character before the control uses it.
 	/// </summary>
 	[ComVisible(false)]
-	[TypeLibType(TypeLibTypeFlags.FHidden)]
 	public delegate void _DDTPlot32Events_KeyPressEventHandler(ref short KeyAscii);
 	[ComVisible(false)]
-	[TypeLibType(TypeLibTypeFlags.FHidden)]
 	public delegate void _DDTPlot32Events_KeyDownEventHandler(ref short KeyCode, short Shift);
 	/// <summary>
 	/// Double-click and click carry no arguments, so handlers learn nothing about position or
 	/// buttons from these two events.
 	/// </summary>
 	[ComVisible(false)]
-	[TypeLibType(TypeLibTypeFlags.FHidden)]
 	public delegate void _DDTPlot32Events_DblClickEventHandler();
 	[ComVisible(false)]
-	[TypeLibType(TypeLibTypeFlags.FHidden)]
 	public delegate void _DDTPlot32Events_ClickEventHandler();
 
 	/// <summary>
