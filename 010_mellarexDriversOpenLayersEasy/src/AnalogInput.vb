@@ -44,7 +44,7 @@ Public Class AnalogInput
       ''' GainList(channelIndex).
       ''' </summary>
       Public Sub ApplyMaximumGain(ByVal channelIndex As Int16, ByVal range As Single)
-          With Me._subsystem
+          With Me.AcquisitionControl
 
               ' Apply the gain index
               Dim gainIndex As Int16 = 0
@@ -52,7 +52,7 @@ Public Class AnalogInput
               For i = 0 To .numGains - 1
                   ' The comparison is strict: a range equal to a full scale rejects that gain,
                   ' so range 5 with MaxRange 10 rejects gain 2 and keeps gain 1.
-                  If range < (.MaxRange / .GainValues(i)) Then
+                  If range < (.MaxRange / .get_GainValues(i)) Then
                       ' Save the new gain index
                       gainIndex = i
                   Else
@@ -60,11 +60,11 @@ Public Class AnalogInput
                   End If
               Next i
               ' set the gain
-              Me.Gain = .GainValues(gainIndex)
+              Me.Gain = .get_GainValues(gainIndex)
               '
               ' Put the gain value and index on the list
               '
-              .GainList(channelIndex) = Me.Gain
+              .set_GainList(channelIndex, Me.Gain)
 
           End With
       End Sub
@@ -83,10 +83,10 @@ Public Class AnalogInput
           If MyBase.Open(boardName) Then
 
               ' set the subsystem type
-              Me._subsystem.SubSysType = SubsystemType.AnalogToDigital
+              Me.AcquisitionControl.SubSysType = SubsystemType.AnalogToDigital
 
               ' set default subsystem element
-              Me._subsystem.SubSysElement = 0
+              Me.AcquisitionControl.SubSysElement = 0
 
               ' default to single ended
               If Me.ChannelType = ChannelType.SingleEnded Then
@@ -111,16 +111,16 @@ Public Class AnalogInput
                   ' Reached when differential is reported, so it takes precedence when the board
                   ' supports both. When neither is reported, the subsystem's channel type is
                   ' left as it was.
-                  Me._subsystem.ChannelType = ChannelType.Differential
+                  Me.AcquisitionControl.ChannelType = ChannelType.Differential
               ElseIf Me.Capability(SubsystemCapability.SingleEnded) <> ErrorCode.None Then
-                  Me._subsystem.ChannelType = ChannelType.SingleEnded
+                  Me.AcquisitionControl.ChannelType = ChannelType.SingleEnded
               End If
 
               ' set the frequency to the maximum allowed
-              Me._subsystem.Frequency = Me.MaxThroughput
+              Me.AcquisitionControl.Frequency = Me.MaxThroughput
 
               ' set default clock source
-              Me._subsystem.ClockSource = 0
+              Me.AcquisitionControl.ClockSource = 0
 
               ' set the gain to 1
               Me.Gain = 1.0
@@ -146,10 +146,10 @@ Public Class AnalogInput
           Me.ChannelNumber = channelNumber
 
           ' Configure the Subsystem for single-value data transfer.
-          Me._subsystem.DataFlow = Dataflow.SingleValue
+          Me.AcquisitionControl.DataFlow = Dataflow.SingleValue
 
           ' config the subsystem
-          Me._subsystem.Config()
+          Me.AcquisitionControl.Config()
 
       End Sub
 
@@ -171,7 +171,7 @@ Public Class AnalogInput
           Me._isEqualGains = True
 
           ' clear any errors 
-          Me._subsystem.ClearError()
+          Me.AcquisitionControl.ClearError()
 
           ' default to single ended
           If Me.ChannelType = ChannelType.SingleEnded Then
@@ -202,18 +202,18 @@ Public Class AnalogInput
 
               ' If the range is bipolar get the bipolar index
               ' use the minimum bipolar range
-              Me._subsystem.Range = 0
+              Me.AcquisitionControl.Range = 0
 
-          ElseIf Not Me.IsBipolarRange AndAlso Me._subsystem.numRanges <= 1 Then
+          ElseIf Not Me.IsBipolarRange AndAlso Me.AcquisitionControl.numRanges <= 1 Then
 
               ' if unipolar range and only one range, select first range
-              Me._subsystem.Range = 0
+              Me.AcquisitionControl.Range = 0
 
           Else
 
               ' If the range is unipolar
               ' use the first unipolar range
-              Me._subsystem.Range = 1
+              Me.AcquisitionControl.Range = 1
 
           End If
 
@@ -227,7 +227,7 @@ Public Class AnalogInput
           If Me.Capability(SubsystemCapability.NumberOfDmaChannels) > 0 Then
               ' DMA is turned on whenever the board reports at least one DMA channel. Otherwise
               ' DmaUsage keeps its earlier value.
-              Me._subsystem.DmaUsage = 1
+              Me.AcquisitionControl.DmaUsage = 1
           Else
               ' no DMA required
           End If
@@ -237,16 +237,16 @@ Public Class AnalogInput
           If Me.Capability(SubsystemCapability.TriggeredScan) > 0 Then
 
               ' if triggered scan available
-              Me._subsystem.TriggeredScan = 1
+              Me.AcquisitionControl.TriggeredScan = 1
 
               ' set the multiscan counter
-              Me._subsystem.MultiScanCount = 1
+              Me.AcquisitionControl.MultiScanCount = 1
 
               ' assume internal retrigger
-              Me._subsystem.RetriggerMode = 0
+              Me.AcquisitionControl.RetriggerMode = 0
 
               ' set retrigger frequency
-              Me._subsystem.RetriggerFreq = samplingRate
+              Me.AcquisitionControl.RetriggerFreq = samplingRate
 
               ' set the sampling frequency
               Me.Frequency = 100.0! * samplingRate
@@ -254,7 +254,7 @@ Public Class AnalogInput
           Else
 
               ' no triggered scan available
-              Me._subsystem.TriggeredScan = 0
+              Me.AcquisitionControl.TriggeredScan = 0
 
               ' With triggered scan, the branch above runs the conversion clock at 100 times
               ' samplingRate and retriggers at samplingRate: 1000 Hz gives a 100000 Hz clock.
@@ -284,7 +284,7 @@ Public Class AnalogInput
           For i = 0 To channelCount - 1
 
               ' set the channel list
-              Me._subsystem.ChannelList(i) = firstChannel + i
+              Me.AcquisitionControl.set_ChannelList(i, firstChannel + i)
 
               ' set the gain list
               ' configure gain; assuming that all channels using the same gain
@@ -315,7 +315,7 @@ Public Class AnalogInput
           Manager.AllocatedBuffers(Me, Me.BufferCount, Me.BufferSize)
 
           ' config the subsystem
-          Me._subsystem.Config()
+          Me.AcquisitionControl.Config()
 
       End Sub
 
@@ -395,7 +395,7 @@ Public Class AnalogInput
           Get
               ' Bipolar means the subsystem's minimum is below zero, as in -10 to +10; 0 to +10
               ' is unipolar. Configure uses this to choose range index 0 or 1.
-              Return Me._subsystem.MinRange < 0
+              Return Me.AcquisitionControl.MinRange < 0
           End Get
       End Property
 
@@ -458,7 +458,7 @@ Public Class AnalogInput
       Public ReadOnly Property MaxVoltage() As Double
           Get
               ' Find the Maximum Voltage
-              Return Me._subsystem.MaxRange / Me.Gain
+              Return Me.AcquisitionControl.MaxRange / Me.Gain
           End Get
       End Property
 
@@ -494,7 +494,7 @@ Public Class AnalogInput
           Get
 
               ' Find the Minimum Voltage
-              Return Me._subsystem.MinRange / Me.Gain
+              Return Me.AcquisitionControl.MinRange / Me.Gain
 
           End Get
       End Property
@@ -551,7 +551,7 @@ Public Class AnalogInput
       Public ReadOnly Property SingleReading(ByVal channelNumber As Int16, ByVal gain As Double) As Integer
           Get
               ' start single readings
-              Me._lastSingleReading = Me._subsystem.GetSingleValue(channelNumber, gain)
+              Me._lastSingleReading = Me.AcquisitionControl.GetSingleValue(channelNumber, gain)
               ' The given channel and gain apply to this call only. ChannelNumber and Gain are
               ' left unchanged.
               Return Me._lastSingleReading
@@ -651,7 +651,7 @@ Public Class AnalogInput
               ' Get the current buffer
               ' this call gets the next available buffer handle
               ' and frees the previous buffer
-              Me._bufferHandle = Me._subsystem.Queue
+              Me._bufferHandle = Me.AcquisitionControl.Queue
 
               ' Process the data in the buffer
               If Me._bufferHandle <> 0 Then
@@ -662,7 +662,7 @@ Public Class AnalogInput
                   ' this reinitializes the dataflow property
                   ' when you retrieve ._dataBuffer, Instacal acquires from buffer, 
                   ' sets dataflow = ``starting buffer number``
-                  Me._subsystem.Queue = Me._bufferHandle
+                  Me.AcquisitionControl.Queue = Me._bufferHandle
 
                   ' Increment the buffer number
                   Me._bufferNumber += 1
@@ -713,7 +713,7 @@ Public Class AnalogInput
                               For channelIndex = 0 To Me.ChannelCount - 1
                                   Dim sum As Double = 0
                                   Dim sqrd As Double = 0
-                                  Me.Gain = Convert.ToSingle(Me.Mean(channelIndex))
+                                  Me.Gain = Convert.ToSingle(Me.ChannelGain(channelIndex))
                                   For sampleIndex = 0 To Me._validSampleCount - 1
                                       value = Me._voltages(channelIndex)(sampleIndex)
                                       sum += value
@@ -741,7 +741,7 @@ Public Class AnalogInput
                               For channelIndex = 0 To Me.ChannelCount - 1
                                   Dim sum As Double = 0
                                   Dim sigma As Double = 0
-                                  Dim channelGain As Single = Convert.ToSingle(Me.Mean(channelIndex))
+                                  Dim channelGain As Single = Convert.ToSingle(Me.ChannelGain(channelIndex))
                                   For sampleIndex = 0 To Me._validSampleCount - 1
                                       Me._voltages(channelIndex)(sampleIndex) /= channelGain
                                       value = Me._voltages(channelIndex)(sampleIndex)
@@ -755,7 +755,7 @@ Public Class AnalogInput
                           Else
                               '' convert readings to voltage
                               For channelIndex = 0 To Me.ChannelCount - 1
-                                  Dim channelGain As Single = Convert.ToSingle(Me.Mean(channelIndex))
+                                  Dim channelGain As Single = Convert.ToSingle(Me.ChannelGain(channelIndex))
                                   For sampleIndex = 0 To Me._validSampleCount - 1
                                       Me._voltages(channelIndex)(sampleIndex) /= channelGain
                                   Next

@@ -42,10 +42,10 @@ Public Class AnalogOutput
           If MyBase.Open(boardName) Then
 
               ' set the subsystem type
-              Me._subsystem.SubSysType = SubsystemType.DigitalToAnalog
+              Me.AcquisitionControl.SubSysType = SubsystemType.DigitalToAnalog
 
               ' set default subsystem element
-              Me._subsystem.SubSysElement = 0
+              Me.AcquisitionControl.SubSysElement = 0
 
           End If
 
@@ -73,7 +73,7 @@ Public Class AnalogOutput
               ' The code is cached before output, so the inherited _lastSingleReading shows the
               ' last value sent on the current ChannelNumber and Gain.
               Me._lastSingleReading = Value
-              Me._subsystem.PutSingleValue(Me.ChannelNumber, Me.Gain, Me._lastSingleReading)
+              Me.AcquisitionControl.PutSingleValue(Me.ChannelNumber, Me.Gain, Me._lastSingleReading)
           End Set
       End Property
 

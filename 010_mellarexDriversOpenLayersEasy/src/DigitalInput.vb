@@ -51,10 +51,10 @@ Public Class DigitalInput
               Me.ChannelNumber = 0
 
               ' set the subsystem type
-              Me._subsystem.SubSysType = SubsystemType.DigitalInput
+              Me.AcquisitionControl.SubSysType = SubsystemType.DigitalInput
 
               ' set default subsystem element
-              Me._subsystem.SubSysElement = 0
+              Me.AcquisitionControl.SubSysElement = 0
 
           End If
 
@@ -68,13 +68,13 @@ Public Class DigitalInput
       Public Sub Configure()
 
           ' sets the element
-          Me._subsystem.SubSysElement = 0
+          Me.AcquisitionControl.SubSysElement = 0
 
           ' Set the dataflow
-          Me._subsystem.DataFlow = Dataflow.SingleValue
+          Me.AcquisitionControl.DataFlow = Dataflow.SingleValue
 
           ' config the subsystem
-          Me._subsystem.Config()
+          Me.AcquisitionControl.Config()
 
       End Sub
 
@@ -85,7 +85,7 @@ Public Class DigitalInput
               ' Every get performs a new hardware read on the current ChannelNumber and Gain and
               ' stores it in the inherited _lastSingleReading. Browsable(False) keeps the
               ' property grid from showing it, so the grid never triggers this read.
-              Me._lastSingleReading = Me._subsystem.GetSingleValue(Me.ChannelNumber, Me.Gain)
+              Me._lastSingleReading = Me.AcquisitionControl.GetSingleValue(Me.ChannelNumber, Me.Gain)
               Return Me._lastSingleReading
           End Get
       End Property

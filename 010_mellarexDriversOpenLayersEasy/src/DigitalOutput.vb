@@ -45,9 +45,9 @@ Public Class DigitalOutput
             ' <SingleReading> Sets default channel
             ChannelNumber = 0
             ' Sets this subsystem's type to digital output
-            dataAcquisition.SubSysType = 3
+            AcquisitionControl.SubSysType = 3
             ' Sets the element number to the first element
-            dataAcquisition.SubSysElement = 0
+            AcquisitionControl.SubSysElement = 0
         End If
         ' Reports IsOpen rather than the base result, so the caller sees the state the base class
         ' holds after the attempt; Configure and SingleReading check nothing themselves, so call
@@ -64,13 +64,13 @@ Public Class DigitalOutput
     Public Sub Configure()
 
         ' Sets the element number to the first element
-        dataAcquisition.SubSysElement = 0 ' Fine because only 1 reading
+        AcquisitionControl.SubSysElement = 0 ' Fine because only 1 reading
 
         ' Set the Data Flow property to single value.
-        dataAcquisition.DataFlow = 1
+        AcquisitionControl.DataFlow = 1
 
         ' Updates changes to the board configuration and verifies your selections.
-        dataAcquisition.Config()
+        AcquisitionControl.Config()
 
     End Sub
 
@@ -83,7 +83,7 @@ Public Class DigitalOutput
             _lastSingleReading = Value
 
             ' Converts the counts to volts and outputs the value
-            dataAcquisition.PutSingleValue(ChannelNumber, Gain, _lastSingleReading)
+            AcquisitionControl.PutSingleValue(ChannelNumber, Gain, _lastSingleReading)
         End Set
     End Property
 

@@ -202,6 +202,25 @@ Public Enum SubsystemCapability As Short
     SimultaneousSampleHold = 54
 End Enum
 
+''' <summary>Specifies whether the subsystem transfers data by DMA.</summary>
+Public Enum DmaUsage As Short
+    ''' <summary>Transfer without DMA.</summary>
+    DontUseDma = 0
+    ''' <summary>Use a DMA channel when the subsystem has one.</summary>
+    UseDmaIfAvailable = 1
+End Enum
+
+''' <summary>Holds the range choices of the analog input scale.</summary>
+Public NotInheritable Class AioSingleAOut
+    Private Sub New()
+    End Sub
+    ''' <summary>Range index: the first (full, minimum to maximum) range or the first unipolar range.</summary>
+    Public Enum eGain As Short
+        MinMax = 0
+        OneToOne = 1
+    End Enum
+End Class
+
 #Region " SOFT CAPABILITIES ENUMERATIONS "
 
 ''' <summary>Specifies the filtering window type.  </summary>

@@ -43,11 +43,11 @@ Public Class DataAcquisitionException
     ''' <param name="callingFunction">Holds the function invoking this error code.</param>
     ''' <param name="errorCode">Holds the error code returned from this function.</param>
     Public Sub New(ByVal callingFunction As String, ByVal errorCode As Integer)
-        ' Hands BaseException the template and its three arguments in placeholder order; the text
+        ' Formats the template with its three arguments in placeholder order for BaseException; the text
         ' for {2} comes from Manager.FetchDAErrorMessage, so a call with a function name and code
         ' 5 carries that name, '5' and whatever message the manager returns for 5.
-        MyBase.New(_messageFormat, callingFunction, _
-            errorCode, Manager.FetchDAErrorMessage(errorCode))
+        MyBase.New(String.Format(Gopher.CultureInfo, _messageFormat, callingFunction, _
+            errorCode, Manager.FetchDAErrorMessage(errorCode)))
     End Sub
 
     ''' <summary>Initializes a new instance of the exception from the Serialization Info.</summary>
@@ -154,8 +154,8 @@ Public Class DataProcessingException
     Public Sub New(ByVal callingFunction As String, ByVal errorCode As Integer)
         ' Same argument order as the acquisition variant, but the {2} text comes from
         ' Manager.FetchDspErrorMessage for the given code.
-        MyBase.New(_messageFormat, callingFunction, _
-            errorCode, Manager.FetchDspErrorMessage(errorCode))
+        MyBase.New(String.Format(Gopher.CultureInfo, _messageFormat, callingFunction, _
+            errorCode, Manager.FetchDspErrorMessage(errorCode)))
     End Sub
 
     ''' <summary>Initializes a new instance of the exception from the Serialization Info.</summary>
@@ -205,14 +205,44 @@ Public Class MemoryException
     Public Sub New(ByVal callingFunction As String, ByVal errorCode As Integer)
         ' Only the lookup differs from the processing variant: the {2} text comes from
         ' Manager.FetchMemoryErrorMessage for the given code.
-        MyBase.New(_messageFormat, callingFunction, _
-            errorCode, Manager.FetchMemoryErrorMessage(errorCode))
+        MyBase.New(String.Format(Gopher.CultureInfo, _messageFormat, callingFunction, _
+            errorCode, Manager.FetchMemoryErrorMessage(errorCode)))
     End Sub
 
     ''' <summary>Initializes a new instance of the exception from the Serialization Info.</summary>
     Protected Sub New(ByVal info As Runtime.Serialization.SerializationInfo, _
             ByVal context As Runtime.Serialization.StreamingContext)
         MyBase.New(info, context)
+    End Sub
+
+End Class
+
+''' <summary>
+''' Thrown when a subsystem fails opening its board; Subsystem.Open names the failing step.
+''' </summary>
+<Serializable()> _
+Public Class OperationOpenException
+    Inherits BaseException
+
+    ''' <summary>Initializes a new instance of the exception.</summary>
+    ''' <param name="message">The message describing the exception conditions.</param>
+    Public Sub New(ByVal message As String, ByVal innerException As System.Exception)
+        MyBase.New(message, innerException)
+    End Sub
+
+End Class
+
+''' <summary>
+''' Thrown when a subsystem fails closing its board; Subsystem.Close names the failing step.
+''' </summary>
+<Serializable()> _
+Public Class OperationCloseException
+    Inherits BaseException
+
+    ''' <summary>Initializes a new instance of the exception.</summary>
+    ''' <param name="message">The message describing the exception conditions.</param>
+    Public Sub New(ByVal message As String, ByVal innerException As System.Exception)
+        MyBase.New(message, innerException)
     End Sub
 
 End Class

@@ -52,15 +52,15 @@ Public Class LineChart
         Me._chart.CtlForeColor = System.Drawing.Color.Crimson
         ' Voltage is the starting data type; StartChartContinuousDisplay replaces it when a
         ' non-None encoding is passed.
-        Me._chart.DataType = DTPlot32Lib.enumDataType.DTCAL_DATATYPE_VOLTAGE_VALUE
+        Me._chart.DataType = DTPlot32Lib.enumDataType.Float9
         Me._chart.ForceRepaint = False
         ' Grid autoscaling is off, so the GridX and GridY values computed below are what the
         ' control draws.
         Me._chart.GridAutoScale = False
         Me._chart.GridColor = System.Drawing.Color.DarkBlue
-        Me._chart.GridStyle = DTPlot32Lib.enumLineStyle.DTCAL_LINESTYLE_MINORDOT
+        Me._chart.GridStyle = DTPlot32Lib.enumLineStyle.Dot
 
-        Me._chart.LineStyle = DTPlot32Lib.enumLineStyle.DTCAL_LINESTYLE_SOLID
+        Me._chart.LineStyle = DTPlot32Lib.enumLineStyle.Solid
         Me._chart.LineWidth = 1
         ' One channel until StartChartContinuousDisplay sets the real count.
         Me._chart.NumChannels = 1 ' channel count
@@ -125,7 +125,7 @@ Public Class LineChart
         If dataEncoding = Encoding.None Then
             ' Encoding.None falls back to voltage values, matching what PrepareContinuousDisplay
             ' set.
-            Me._chart.DataType = DTPlot32Lib.enumDataType.DTCAL_DATATYPE_VOLTAGE_VALUE
+            Me._chart.DataType = DTPlot32Lib.enumDataType.Float9
         Else
             ' Any other Encoding member is assigned through its underlying number, so that number
             ' must coincide with the matching DTPlot32 data type.
@@ -156,14 +156,14 @@ Public Class LineChart
 
         ' Strip mode starts in voltage units; StartStripChart may replace this with the caller's
         ' encoding.
-        Me._chart.DataType = DTPlot32Lib.enumDataType.DTCAL_DATATYPE_VOLTAGE_VALUE
+        Me._chart.DataType = DTPlot32Lib.enumDataType.Float9
 
         ' This property prevents the control from repainting itself when 
         ' needed.
         Me._chart.ForceRepaint = False
 
         ' Specifies the style of the lines within the page
-        Me._chart.LineStyle = DTPlot32Lib.enumLineStyle.DTCAL_LINESTYLE_SOLID
+        Me._chart.LineStyle = DTPlot32Lib.enumLineStyle.Solid
 
         ' Specifies the width of the lines within the page
         Me._chart.LineWidth = 1
@@ -223,7 +223,7 @@ Public Class LineChart
         Me._chart.GridColor = System.Drawing.Color.LightGreen
 
         ' Set the grid style to Round Dot
-        Me._chart.GridStyle = DTPlot32Lib.enumLineStyle.DTCAL_LINESTYLE_MINORDOT
+        Me._chart.GridStyle = DTPlot32Lib.enumLineStyle.Dot
 
         ' Derive the horizontal grid from the buffer size
         ' Set the horizontal grid start point to the grid spacing
@@ -282,7 +282,7 @@ Public Class LineChart
         ' The data type is used to determine how to scale the y axis
         If dataEncoding = Encoding.None Then
             ' None falls back to voltage; other members pass through as their underlying number.
-            Me._chart.DataType = DTPlot32Lib.enumDataType.DTCAL_DATATYPE_VOLTAGE_VALUE
+            Me._chart.DataType = DTPlot32Lib.enumDataType.Float9
         Else
             Me._chart.DataType = dataEncoding
         End If
@@ -320,13 +320,13 @@ Public Class LineChart
         Me._chart.CtlForeColor = System.Drawing.Color.Crimson
 
         ' The initial data type is voltage; this method offers no encoding parameter.
-        Me._chart.DataType = DTPlot32Lib.enumDataType.DTCAL_DATATYPE_VOLTAGE_VALUE
+        Me._chart.DataType = DTPlot32Lib.enumDataType.Float9
         Me._chart.ForceRepaint = False
         Me._chart.GridAutoScale = False
         ' Set the grid color to DarkBlue
         Me._chart.GridColor = System.Drawing.Color.DarkBlue
         ' Set the grid style to Round Dot
-        Me._chart.GridStyle = DTPlot32Lib.enumLineStyle.DTCAL_LINESTYLE_MINORDOT
+        Me._chart.GridStyle = DTPlot32Lib.enumLineStyle.Dot
         Me._chart.GridXOn = True
         ' A fixed grid rather than a derived one: lines every 100 across the 1000-wide page give
         ' ten cells, with the first line at 100.
@@ -338,7 +338,7 @@ Public Class LineChart
         Me._chart.GridYSpacing = 10
         Me._chart.GridYStart = Me._chart.GridYSpacing
         ' Specifies the style of the lines within the page
-        Me._chart.LineStyle = DTPlot32Lib.enumLineStyle.DTCAL_LINESTYLE_SOLID
+        Me._chart.LineStyle = DTPlot32Lib.enumLineStyle.Solid
         ' Specifies the width of the lines within the page
         Me._chart.LineWidth = 1
         ' This property specifies the number of channels to be display.

@@ -796,7 +796,7 @@ Public NotInheritable Class Manager
       sampleSize = 4
     End If
 
-    Return Manager.AllocateBuffer(MemoryAllocationOptions.Allocate, sampleCount, sampleSize)
+    Return Manager.AllocateBuffer(MemoryAllocationOptions.Fixed, sampleCount, sampleSize)
 
   End Function
 
@@ -806,7 +806,7 @@ Public NotInheritable Class Manager
   Public Overloads Shared Function AllocateBuffer(ByVal sampleCount As Integer) As Integer
     ' Fixed at two bytes per sample, which fits boards of 16 bits or less; wider boards need the
     ' subsystem overload or an explicit size.
-    Return Manager.AllocateBuffer(MemoryAllocationOptions.Allocate, sampleCount, 2)
+    Return Manager.AllocateBuffer(MemoryAllocationOptions.Fixed, sampleCount, 2)
   End Function
 
   ''' <summary>
@@ -819,7 +819,7 @@ Public NotInheritable Class Manager
   ''' and a sample (vyte) is equivalent to a char.</param>
   Public Overloads Shared Function AllocateBuffer(ByVal sampleCount As Integer, _
                                                   ByVal sampleSize As Short) As Integer
-    Return Manager.AllocateBuffer(MemoryAllocationOptions.Allocate, sampleCount, sampleSize)
+    Return Manager.AllocateBuffer(MemoryAllocationOptions.Fixed, sampleCount, sampleSize)
   End Function
 
   ''' <summary>
@@ -1188,7 +1188,7 @@ Public NotInheritable Class Manager
       ' loop. SelectBoard(subsystem, boardName) checks names against this list with
       ' ArrayList.Contains, which compares strings exactly and case-sensitively.
       For i As Short = 0 To subsystem.AcquisitionControl.NumBoards - 1
-        names.Add(subsystem.AcquisitionControl.BoardList(i))
+        names.Add(subsystem.AcquisitionControl.get_BoardList(i))
       Next i
       ' Disposed once the names are copied, since the returned list holds only the name strings.
       subsystem.Dispose()
@@ -1225,9 +1225,9 @@ Public NotInheritable Class Manager
       ' channel type the single-ended one; Convert.ToInt16 throws OverflowException should a
       ' capability exceed 32767.
       If subsystem.AcquisitionControl.ChannelType = ChannelType.Differential Then
-        Return Convert.ToInt16(subsystem.AcquisitionControl.GetSSCaps(SSCapability.NumberOfDifferentialChannels))
+        Return Convert.ToInt16(subsystem.AcquisitionControl.GetSSCaps(SubsystemCapability.MaxDifferentialChannels))
       Else
-        Return Convert.ToInt16(subsystem.AcquisitionControl.GetSSCaps(SSCapability.NumberOfSingleEndedChannels))
+        Return Convert.ToInt16(subsystem.AcquisitionControl.GetSSCaps(SubsystemCapability.MaxSingleEndedChannels))
       End If
     End Get
   End Property
@@ -1561,7 +1561,7 @@ Public NotInheritable Class Manager
         ' Indices run from 0 to NumGains - 1; a board with gains 1, 2, 4 and 8 yields those four
         ' values in the driver's order.
         For value As Short = 0 To subsystem.AcquisitionControl.NumGains - 1
-          gainValues.Add(subsystem.AcquisitionControl.GainValues(value))
+          gainValues.Add(subsystem.AcquisitionControl.get_GainValues(value))
         Next
       End If
       Return gainValues
@@ -1726,9 +1726,9 @@ Public NotInheritable Class Manager
         ' NumRanges guards the reads of index 0; with no ranges or no programmable gain the list
         ' is empty.
         If subsystem.AcquisitionControl.NumRanges > 0 Then
-          Dim span As Double = subsystem.AcquisitionControl.MaxRangeValues(0) - subsystem.AcquisitionControl.MinRangeValues(0)
+          Dim span As Double = subsystem.AcquisitionControl.get_MaxRangeValues(0) - subsystem.AcquisitionControl.get_MinRangeValues(0)
           For i As Short = 0 To subsystem.AcquisitionControl.NumGains - 1
-            rangeSpans.Add(span / subsystem.AcquisitionControl.GainValues(i))
+            rangeSpans.Add(span / subsystem.AcquisitionControl.get_GainValues(i))
           Next
         End If
       End If
@@ -1756,9 +1756,9 @@ Public NotInheritable Class Manager
           ' Only the maximum of range 0 is scaled: with a 10 V maximum and gains 1, 2, 4, 8 the
           ' list is 10, 5, 2.5 and 1.25 volts, in the same order as Gains and Ranges, so index i
           ' of each list describes the same gain.
-          Dim maxValue As Double = subsystem.AcquisitionControl.MaxRangeValues(0)
+          Dim maxValue As Double = subsystem.AcquisitionControl.get_MaxRangeValues(0)
           For index As Short = 0 To subsystem.AcquisitionControl.NumGains - 1
-            rangeValues.Add(maxValue / subsystem.AcquisitionControl.GainValues(index))
+            rangeValues.Add(maxValue / subsystem.AcquisitionControl.get_GainValues(index))
           Next
         End If
       End If
@@ -1848,7 +1848,7 @@ Public NotInheritable Class Manager
       ' BoardChooser.DefInstance form is shown modally, and any result other than OK yields an
       ' empty string, as does finding no hardware.
       If subsystem.AcquisitionControl.NumBoards = 1 Then
-        Return subsystem.AcquisitionControl.BoardList(0)
+        Return subsystem.AcquisitionControl.get_BoardList(0)
       Else
         If BoardChooser.DefInstance.ShowDialog() = Windows.Forms.DialogResult.OK Then
           Return BoardChooser.DefInstance.BoardName
@@ -1918,7 +1918,7 @@ Public NotInheritable Class Manager
       End If
       ' Any nonzero ProgrammableGain capability counts as support; Gains, Ranges and
       ' MaxRangeValues return empty lists when this is False.
-      Return subsystem.AcquisitionControl.GetSSCaps(SSCapability.ProgrammableGain) <> 0
+      Return subsystem.AcquisitionControl.GetSSCaps(SubsystemCapability.ProgrammableGain) <> 0
     End Get
   End Property
 

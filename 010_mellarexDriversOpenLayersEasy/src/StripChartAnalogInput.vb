@@ -398,6 +398,18 @@ Imports DTAcq32Lib
 
     End Sub
 
+    ''' <summary>Rebuilds the analog input's channel slots from the channel list.</summary>
+    ''' <remarks>Slot order follows list order as in AddChannel; an emptied list keeps one slot,
+    ''' as ClearChannelList does.</remarks>
+    Private Sub RebuildChannelList()
+        _analogInput.ChannelCount = Math.Max(1, channelListView.Items.Count)
+        For i As Integer = 0 To channelListView.Items.Count - 1
+            _analogInput.ChannelNumber(i) = Convert.ToInt16(channelListView.Items(i).Text, Gopher.CultureInfo)
+        Next
+        Me.removeButtonEnabled = True
+        Me.startStopCheckBoxEnabled = channelListView.Items.Count > 0
+    End Sub
+
     ''' <summary>
     ''' Starts charting.
     ''' </summary>
@@ -425,7 +437,7 @@ Imports DTAcq32Lib
         ' the chart keeps. With the defaults of 100 and 10000, the window shows 100 samples and up
         ' to 10000 are kept for scrolling back.
         easyChart.xLength = _stripChartLength
-        easyChart.DataType = DTPlot32Lib.enumDataType.DT_SNGL
+        easyChart.DataType = DTPlot32Lib.enumDataType.Float9
         easyChart.NumChannels = Convert.ToInt16(_analogInput.ChannelCount)
         easyChart.StripChartSize = _stripChartSize
         easyChart.StripChartMode = True
@@ -931,11 +943,11 @@ Imports DTAcq32Lib
         If _analogInput.IsBipolarRange Then
             ' Bipolar boards, and unipolar boards with at most one range, get the MinMax entry;
             ' other unipolar boards get the OneToOne entry.
-            _analogInput.a.Range = CType(AioSingleAOut.eGain.MinMax, Short)
-        ElseIf Not _analogInput.IsBipolarRange AndAlso _analogInput.a.numRanges <= 1 Then
-            _analogInput.a.Range = CType(AioSingleAOut.eGain.MinMax, Short)
+            _analogInput.AcquisitionControl.Range = CType(AioSingleAOut.eGain.MinMax, Short)
+        ElseIf Not _analogInput.IsBipolarRange AndAlso _analogInput.AcquisitionControl.numRanges <= 1 Then
+            _analogInput.AcquisitionControl.Range = CType(AioSingleAOut.eGain.MinMax, Short)
         Else
-            _analogInput.a.Range = CType(AioSingleAOut.eGain.OneToOne, Short)
+            _analogInput.AcquisitionControl.Range = CType(AioSingleAOut.eGain.OneToOne, Short)
         End If
 
         ' now get the minimum and maximum ranges out of status
@@ -1154,7 +1166,7 @@ Imports DTAcq32Lib
         _analogInput.WrapMode = WrapMode.None
 
         ' no trigger
-        _analogInput.a.Trigger = CType(eTrigger.Immediate, Short)
+        _analogInput.AcquisitionControl.Trigger = CType(Trigger.Soft, Short)
 
         'attempt to configure the subsystem
         _analogInput.Config()
@@ -1388,7 +1400,7 @@ Imports DTAcq32Lib
                 ' Each tick selects every listed channel in turn, with its own gain, and reads one
                 ' value from it, so each tick costs one conversion per channel.
                 _analogInput.ChannelNumber = _analogInput.ChannelNumber(selectedChannelPointer)
-                _analogInput.ChannelGain = _analogInput.Gain(selectedChannelPointer)
+                _analogInput.ChannelGain = _analogInput.ChannelGain(selectedChannelPointer)
 
                 ' Operation:
                 ' this reads the value from the analog input and gets the voltage
@@ -1400,7 +1412,7 @@ Imports DTAcq32Lib
                 voltage = _analogInput.SingleVoltage
 
                 ' assign Palette color first. 
-                easyChart.Palette(Convert.ToInt16(selectedChannelPointer)) = Me.PalletColor(selectedChannelPointer)
+                easyChart.set_Palette(Convert.ToInt16(selectedChannelPointer), Me.PalletColor(selectedChannelPointer))
                 ' Operation:
                 ' since we start the chart with an X start of 0, we are plotting in 
                 ' the oscillating sense so we do not need array indexes to plot the bit.

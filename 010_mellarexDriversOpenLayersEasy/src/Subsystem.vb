@@ -180,7 +180,7 @@ Public Class Subsystem
                 Finally
 
                     ' If this subsystem type is buffered, free the buffer.
-                    If _subsystem.SubSysType = SubsystemType.AnalogInput Then
+                    If _subsystem.SubSysType = SubsystemType.AnalogToDigital Then
                         ' Only analog input subsystems free their buffers here. Other
                         ' subsystem types skip straight to releasing the handle.
                         operation = "freeing buffers"
@@ -233,7 +233,7 @@ Public Class Subsystem
         ' negative number. Adding 2^Resolution restores it. For example, at resolution 16, -1
         ' becomes 65535 and -32768 becomes 0. Both conditions are always evaluated because And
         ' does not short-circuit.
-        If (_subsystem.Encoding = Encoding.BinaryOffset) And (value < 0) Then
+        If (_subsystem.Encoding = Encoding.OffsetBinary) And (value < 0) Then
             Return value + Convert.ToInt32(Math.Pow(2.0, _subsystem.Resolution))
         Else
             ' Positive values, and every value under any other encoding, are returned as they
@@ -568,12 +568,12 @@ Public Property ChannelGain(ByVal index As Int16) As Double
         Get
             ' Reads the gain of one list entry straight from the control's GainList. The
             ' parameterless ChannelGain and Gain return a cached copy instead.
-            Return _subsystem.GainList(index)
+            Return _subsystem.get_GainList(index)
         End Get
         Set(ByVal Value As Double)
             ' Takes effect on the hardware only after Config or Start, like every other list
             ' setting.
-            _subsystem.GainList(index) = Value
+            _subsystem.set_GainList(index, Value)
         End Set
     End Property
 
@@ -608,12 +608,12 @@ Public Property ChannelGain(ByVal index As Int16) As Double
         Get
             ' Convert.ToInt16 throws OverflowException for indexes outside the Int16 range,
             ' for example 40000. Values inside that range are passed on to the control's list.
-            Return _subsystem.GainList(Convert.ToInt16(index))
+            Return _subsystem.get_GainList(Convert.ToInt16(index))
         End Get
         Set(ByVal Value As Double)
             ' Uses the same narrowing as the getter, so both overloads address the same list
             ' entry for any index from 0 to 32767.
-            _subsystem.GainList(Convert.ToInt16(index)) = Value
+            _subsystem.set_GainList(Convert.ToInt16(index), Value)
         End Set
     End Property
 
@@ -625,12 +625,12 @@ Public Property ChannelGain(ByVal index As Int16) As Double
         Get
             ' Returns the hardware channel number stored at this position of the control's
             ' ChannelList.
-            Return _subsystem.ChannelList(index)
+            Return _subsystem.get_ChannelList(index)
         End Get
         Set(ByVal Value As Int16)
             ' Writes the channel into the list on the control. SelectChannel and ListItem read
             ' from this same list.
-            _subsystem.ChannelList(index) = value
+            _subsystem.set_ChannelList(index, value)
         End Set
     End Property
 
@@ -642,12 +642,12 @@ Public Property ChannelGain(ByVal index As Int16) As Double
         Get
             ' The Int32 overload narrows the index with Convert.ToInt16 and then behaves like
             ' the Int16 overload. An index above 32767 throws OverflowException.
-            Return _subsystem.ChannelList(Convert.ToInt16(index))
+            Return _subsystem.get_ChannelList(Convert.ToInt16(index))
         End Get
         Set(ByVal Value As Int16)
             ' The setter uses the same narrowing, so each list position reads back the channel
             ' written to it.
-            _subsystem.ChannelList(Convert.ToInt16(index)) = value
+            _subsystem.set_ChannelList(Convert.ToInt16(index), value)
         End Set
     End Property
 
@@ -738,12 +738,12 @@ Public Property ChannelGain(ByVal index As Int16) As Double
                 ' When an index is accepted, the channel number and gain are copied from the
                 ' lists into the cached fields. Later edits to ChannelList or GainList do not
                 ' update these copies until ListItem is set again.
-                _channelNumber = _subsystem.ChannelList(Value)
+                _channelNumber = _subsystem.get_ChannelList(Value)
                 ' This refresh makes Gain and the parameterless ChannelGain report the
                 ' selected entry's gain. Values outside 0 to ListSize - 1 are ignored
                 ' silently; for example, with ListSize 4, setting 4 leaves every cached value
                 ' as it was.
-                _gain = _subsystem.GainList(Value)
+                _gain = _subsystem.get_GainList(Value)
 
             End If
 
@@ -759,7 +759,7 @@ Public Property ChannelGain(ByVal index As Int16) As Double
         Dim i As Int16
         ' When ListSize is zero, the bound is -1 and the loop body never runs.
         For i = 0 To Convert.ToInt16(_subsystem.ListSize) - 1
-            Dim channel As Int16 = _subsystem.ChannelList(i)
+            Dim channel As Int16 = _subsystem.get_ChannelList(i)
             If channel = channelNumber Then
                 ' if match, select this list item.
                 Me.ListItem = i
@@ -867,7 +867,7 @@ Public Property ChannelGain(ByVal index As Int16) As Double
         Get
             ' The index selects one of the gains the board offers. It is passed to the control
             ' unchanged.
-            Return _subsystem.GainValues(gainIndex)
+            Return _subsystem.get_GainValues(gainIndex)
         End Get
     End Property
 
@@ -992,7 +992,7 @@ Public Property ChannelGain(ByVal index As Int16) As Double
         Get
             ' With signed two's-complement encoding, the largest code is 2^(n-1) - 1; for a
             ' 12-bit resolution that is 2047.
-            If _subsystem.Encoding = Encoding.Signed2sCompBinary Then
+            If _subsystem.Encoding = Encoding.TwoComplement Then
                 Return Convert.ToInt32(Math.Pow(2.0, _subsystem.Resolution - 1)) - 1
             Else
                 ' Every other encoding uses the full unsigned span 2^n - 1; for a 12-bit
@@ -1024,7 +1024,7 @@ Public ReadOnly Property MinReading() As Int32
         Get
             ' Signed two's-complement encoding reaches down to -2^(n-1); for 12 bits that is
             ' -2048, which pairs with the 2047 from MaxReading.
-            If _subsystem.Encoding = Encoding.Signed2sCompBinary Then
+            If _subsystem.Encoding = Encoding.TwoComplement Then
                 Return -Convert.ToInt32(Math.Pow(2.0, _subsystem.Resolution - 1))
             Else
                 ' Every other encoding starts at zero.
