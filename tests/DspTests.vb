@@ -2,8 +2,70 @@ Imports mellarex.Dsp
 
 Public Class DspTests
 
+    Private Shared Function magnitude(ByVal reals() As Single, ByVal imaginaries() As Single, ByVal index As Integer) As Double
+        Return Math.Sqrt(reals(index) ^ 2 + imaginaries(index) ^ 2)
+    End Function
+
     <Fact>
-    Public Sub MixedRadixTransformFindsTheToneOfAKnownSignal()
+    Public Sub MixedRadixSpectrumOfAKnownSinePeaksAtItsBinWithHalfItsAmplitude()
+        ' 60 samples take the radix 2, 3 and 5 paths; 7 cycles of amplitude 2 give 1 at bin 7.
+        Dim reals() As Single = Signal.Sine(7.0F, 0.0F, 60)
+        For i As Integer = 0 To reals.Length - 1
+            reals(i) *= 2
+        Next
+        Dim imaginaries(59) As Single
+        Using spectrum As New Spectrum(New MixedRadixFft)
+            spectrum.IsScaleFft = True
+            spectrum.Calculate(reals, imaginaries)
+        End Using
+        Assert.Equal(1.0, magnitude(reals, imaginaries, 7), 3)
+        For i As Integer = 0 To 30
+            If i <> 7 Then Assert.True(magnitude(reals, imaginaries, i) < 0.001, "bin " & i)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub InverseTransformRestoresTheSignal()
+        Dim wave() As Single = mellarex.Dsp.Signal.Sine(3.0F, 0.5F, 45)
+        Dim reals() As Single = CType(wave.Clone, Single())
+        Dim imaginaries(44) As Single
+        Dim fft As New MixedRadixFft
+        fft.Forward(reals, imaginaries)
+        fft.Inverse(reals, imaginaries)
+        For i As Integer = 0 To wave.Length - 1
+            Assert.Equal(wave(i), reals(i) / 45, 3)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub LowPassTaperFilterClearsTheBinsAboveItsFrequency()
+        ' Two tones at 5 and 40 Hz sampled 128 times a second for one second.
+        Dim reals(127) As Single
+        For i As Integer = 0 To 127
+            reals(i) = CSng(Math.Sin(2 * Math.PI * 5 * i / 128) + Math.Sin(2 * Math.PI * 40 * i / 128))
+        Next
+        Dim imaginaries(127) As Single
+        Dim filter As New TaperFilter(TaperFilterType.LowPass)
+        filter.LowFrequency = 20
+        filter.TransitionBand = 4
+        Using spectrum As New Spectrum(New MixedRadixFft)
+            spectrum.SamplingRate = 128
+            spectrum.IsScaleFft = True
+            spectrum.TaperFilter = filter
+            spectrum.Calculate(reals, imaginaries)
+        End Using
+        Assert.Equal(0.5, magnitude(reals, imaginaries, 5), 3)
+        Assert.Equal(0.0, magnitude(reals, imaginaries, 40), 6)
+    End Sub
+
+    <Fact>
+    Public Sub TaperFilterRefusesFrequenciesAboveNyquist()
+        Dim filter As New TaperFilter(TaperFilterType.LowPass)
+        filter.LowFrequency = 100
+        filter.TransitionBand = 4
+        Dim reals(127) As Double
+        Dim imaginaries(127) As Double
+        Assert.Throws(Of mellarex.Dsp.BaseException)(Sub() filter.Taper(128, reals, imaginaries))
     End Sub
 
 End Class

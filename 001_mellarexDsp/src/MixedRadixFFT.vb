@@ -1426,7 +1426,7 @@ Partial Public Class MixedRadixFft
                 End If
                 ' Trial radices 2, 3, 5, 7, 9, ..., each tested once since no square remains.
                 ' Example 30: yields 2, 3, 5.
-                ilRadix = (ilRadix + 1) \ 2 * 2 + 1
+                ilRadix = ((ilRadix + 1) \ 2) * 2 + 1
             Loop While ilRadix <= lwNmber
         End If
 

@@ -813,7 +813,26 @@ Namespace IniSettings
         ''' Numbering starts at 1, matching ReadList().
         ''' </summary>
         Public Function WriteList(ByVal valueCollection As StringCollection) As Boolean
-            Me.WriteList(valueCollection, 1)
+            Return Me.WriteList(valueCollection, 1)
+        End Function
+
+        ''' <summary>
+        ''' Writes the numbered keys SettingName1, SettingName2 and so on from firstItemIndex, and
+        ''' deletes the key after the last so that ReadList reads back the same list.
+        ''' </summary>
+        Public Function WriteList(ByVal valueCollection As StringCollection, ByVal firstItemIndex As Integer) As Boolean
+
+            If valueCollection Is Nothing Then
+                Throw New ArgumentNullException("valueCollection")
+            End If
+
+            Dim listIndex As Integer = firstItemIndex
+            For Each item As String In valueCollection
+                If Not Write(_filePathName, _sectionName, ListSettingName(listIndex), item) Then Return False
+                listIndex += 1
+            Next
+            Return Write(_filePathName, _sectionName, ListSettingName(listIndex), CType(Nothing, String))
+
         End Function
 
         ''' <summary>
