@@ -702,7 +702,7 @@ Public Structure Margins
   ''' Stores the four sizes exactly as given, with no range check.
   ''' </summary>
   Public Sub New(ByVal left As Integer, ByVal right As Integer, ByVal top As Integer, ByVal bottom As Integer)
-    MyBase.New()
+    Me.New()
     onInstantiate(left, right, top, bottom)
   End Sub
 
@@ -711,7 +711,7 @@ Public Structure Margins
   ''' range raise an OverflowException.
   ''' </summary>
   Public Sub New(ByVal left As Double, ByVal right As Double, ByVal top As Double, ByVal bottom As Double)
-    MyBase.New()
+    Me.New()
     onInstantiate(CInt(left), CInt(right), CInt(top), CInt(bottom))
   End Sub
 
@@ -880,7 +880,7 @@ Public Structure MarginsF
   ''' Stores the four sizes exactly as given, with no range check.
   ''' </summary>
   Public Sub New(ByVal left As Single, ByVal right As Single, ByVal top As Single, ByVal bottom As Single)
-    MyBase.New()
+    Me.New()
     onInstantiate(left, right, top, bottom)
   End Sub
 
@@ -889,7 +889,7 @@ Public Structure MarginsF
   ''' lost.
   ''' </summary>
   Public Sub New(ByVal left As Double, ByVal right As Double, ByVal top As Double, ByVal bottom As Double)
-    MyBase.New()
+    Me.New()
     onInstantiate(CSng(left), CSng(right), CSng(top), CSng(bottom))
   End Sub
 

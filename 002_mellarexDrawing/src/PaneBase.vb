@@ -630,7 +630,7 @@ Public MustInherit Class Pane
     ''' <param name="y">The Y location to place the TextBox</param>
     ''' <returns>A <see cref="TextBox"></see> object for the the added text box</returns>
     ''' <remarks></remarks>
-    Public Function AddTextBox(ByVal text As String, _
+    Friend Function AddTextBox(ByVal text As String, _
                                ByVal x As Single, _
                                ByVal y As Single) As Drawing.TextBox
 

@@ -18,6 +18,10 @@ Namespace Reporting
     SubFooter
     ''' <summary>Identifies the super footer.</summary>
     SupFooter
+    ''' <summary>Identifies the date line above the headers.</summary>
+    [Date]
+    ''' <summary>Identifies the copyright line below the footers.</summary>
+    Copyright
   End Enum
 
   ''' <summary>Specifies the justification type.</summary>

@@ -386,12 +386,12 @@ Public Class Heading
                 ' The Sub and Sup variants read the same footer defaults as Footer, and the
                 ' matching header variants below read the header defaults; there are no separate
                 ' defaults for them.
-                Case HeadingType.Footer, HeadingType.SubFooter, HeadingType.SupFooter
+                Case HeadingType.Footer, HeadingType.SubFooter, HeadingType.SupFooter, HeadingType.Copyright
                     Me._visible = FooterDefaults.Visible
                     Me._appearance.Brush = FooterDefaults.Brush.Clone
                     Me._appearance.Font = FooterDefaults.Font.Clone
                     Me._appearance.Justification = FooterDefaults.Justification
-                Case HeadingType.Header, HeadingType.SubHeader, HeadingType.SupHeader
+                Case HeadingType.Header, HeadingType.SubHeader, HeadingType.SupHeader, HeadingType.Date
                     Me._visible = HeaderDefaults.Visible
                     Me._appearance.Brush = HeaderDefaults.Brush.Clone
                     Me._appearance.Font = HeaderDefaults.Font.Clone
