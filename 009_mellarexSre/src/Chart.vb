@@ -873,7 +873,7 @@ Partial Public Class Chart
         Me._chartPane.AxisFrame.FillColor = System.Drawing.Color.WhiteSmoke
 
         ' The ordinate axis is linear, with a dark gray grid drawn over the whitesmoke frame.
-        Me._ordinateAxis = Me._chartPane.AddAxis(Me._ordinateTitle, mellarex.Drawing.Axis.AxisType.Ordinate)
+        Me._ordinateAxis = Me._chartPane.AddAxis(Me._ordinateTitle, mellarex.Drawing.Axis.AxisType.Y)
         Me._ordinateAxis.CoordinateScale = New mellarex.Drawing.CoordinateScale(mellarex.Drawing.CoordinateScaleType.Linear)
         Me._ordinateAxis.Visible = True
         Me._ordinateAxis.Title.Visible = True
@@ -884,7 +884,7 @@ Partial Public Class Chart
 
         ' The abscissa axis also shows major and minor ticks; the ordinate axis above sets
         ' neither.
-        Me._abscissaAxis = Me._chartPane.AddAxis(Me._abscissaTitle, mellarex.Drawing.Axis.AxisType.Abscissa)
+        Me._abscissaAxis = Me._chartPane.AddAxis(Me._abscissaTitle, mellarex.Drawing.Axis.AxisType.X)
         Me._abscissaAxis.CoordinateScale = New mellarex.Drawing.CoordinateScale(mellarex.Drawing.CoordinateScaleType.Linear)
         Me._abscissaAxis.Visible = True
         Me._abscissaAxis.Title.Visible = True
@@ -897,10 +897,10 @@ Partial Public Class Chart
 
         ' The single curve is bound to the two axes just created, so Rescale's limits and
         ' UpdateData's points both go through these fields.
-        Me._curve = Me._chartPane.AddCurve(mellarex.Drawing.Curve.CurveType.Standard, Me._curveTitle, Me._abscissaAxis, Me._ordinateAxis)
+        Me._curve = Me._chartPane.AddCurve(mellarex.Drawing.Curve.CurveType.XY, Me._curveTitle, Me._abscissaAxis, Me._ordinateAxis)
         Me._curve.Cord.LineColor = System.Drawing.Color.Red
         ' this updates the curve kind of the super
-        Me._curve.Cord.Type = mellarex.Drawing.Cord.CordType.Line
+        Me._curve.Cord.Type = mellarex.Drawing.Cord.CordType.Linear
         Me._curve.Cord.LineWidth = 1.0F
         ' this updates the symbol kind of the super
         Select Case Me._kind

@@ -51,11 +51,11 @@ Friend Class ChartProperties
   Private Shared _initializingDefInstance As Boolean
   Private _callingChart As Chart
   ''' <summary>
-  ''' Hides the base ShowDialog: it stores the chart, sets which fields are editable for its kind,
+  ''' Overloads the base ShowDialog: it stores the chart, sets which fields are editable for its kind,
   ''' copies the chart's four limits into the fields, and then shows the form modally through the
   ''' base overload.
   ''' </summary>
-  Public Shadows Function ShowDialog(ByVal callingChart As Chart) As DialogResult
+  Public Overloads Function ShowDialog(ByVal callingChart As Chart) As DialogResult
 
     Me._callingChart = callingChart
     ' Because the default instance is reused, a kind not listed here keeps whatever Enabled states

@@ -3,7 +3,7 @@ Imports mellarex.Dsp.Manager
 #Region " DIRECT MOUNT TRANSMITTER or SRE "
 
 ''' <summary> A Direct Mount Differential Pressure (DP)/SRE sensor. </summary>
-Public Class DPSensor
+Partial Public Class DPSensor
     Inherits mellarex.Sre.Sensor
 
 #Region " CONSTRUCTORS and DESTRUCTORS "

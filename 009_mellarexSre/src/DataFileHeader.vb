@@ -89,7 +89,7 @@ Public Class DataFileHeader
     Me._programVersion = New Support.Product.Version
     ' The program version is parsed from the file version's text, so both report the same version
     ' for legacy data.
-    Me._programVersion.Parse(Me._fileVersion.Version)
+    Me._programVersion.Parse(Me._fileVersion.Value)
 
     ' Marking the data as read from disk makes a later PrepareFile with isNew True throw, until
     ' DetachActiveFile clears the flag.
@@ -99,6 +99,123 @@ Public Class DataFileHeader
     Return True
 
   End Function
+
+#End Region
+
+#Region " SRE 6 "
+
+  ''' <summary>
+  ''' Identifies the file type from the identity written at the start of the data file, and sets
+  ''' <see cref="FileType"/> to it.
+  ''' </summary>
+  ''' <param name="filePathName">The data file.</param>
+  Public Function Identify(ByVal filePathName As String) As ValidationOutcome
+    If filePathName Is Nothing Then Throw New ArgumentNullException("filePathName")
+    If Not IO.File.Exists(filePathName) Then
+      Return New ValidationOutcome(False, "file not found")
+    End If
+    Dim fileId As String = String.Empty
+    Dim reader As IO.BinaryReader = FileManager.OpenBinaryReader(filePathName)
+    Try
+      If reader.BaseStream.Length > fileTypeIdLength Then
+        fileId = DataFileHeader.ReadFileID(reader)
+      End If
+    Finally
+      FileManager.CloseBinaryReader(reader)
+    End Try
+    Me.FileTypeSaved = fileId
+    If Me.SreFile Then
+      Return New ValidationOutcome(True, String.Empty)
+    Else
+      Return New ValidationOutcome(False, "file type not recognized")
+    End If
+  End Function
+
+  ''' <summary>
+  ''' Reads the file type, the file version and the file map from the start of the file, leaving
+  ''' the reader at the header variants.
+  ''' </summary>
+  Public Sub ReadDataFileHeader(ByVal reader As IO.BinaryReader)
+    If reader Is Nothing Then Throw New ArgumentNullException("reader")
+    Me.FileTypeSaved = DataFileHeader.ReadFileID(reader)
+    Me._fileVersion = New Support.Product.Version
+    Me._fileVersion.Parse(reader.ReadString.Trim)
+    Dim mapSize As Integer = reader.ReadInt32
+    Me._fileMap = FileManager.ReadInt64(reader, mapSize)
+    Me._dataFromDisk = True
+  End Sub
+
+  ''' <summary>Reads the header variants that follow the file map.</summary>
+  Public Function ReadVariants(ByVal reader As IO.BinaryReader) As Boolean
+    If reader Is Nothing Then Throw New ArgumentNullException("reader")
+    Me._fileProductName = reader.ReadString.Trim
+    Me._programProductName = reader.ReadString.Trim
+    Me._programVersion = New Support.Product.Version
+    Me._programVersion.Parse(reader.ReadString.Trim)
+    Me._originalFileTitle = reader.ReadString.Trim
+    Me._fileTitle = reader.ReadString.Trim
+    Me._boardId = reader.ReadString.Trim
+    Me._machineName = reader.ReadString.Trim
+    Me._osVersion = reader.ReadString.Trim
+    Me._userDomainName = reader.ReadString.Trim
+    Me._userName = reader.ReadString.Trim
+    Me._siteId = reader.ReadString.Trim
+    Me._moduleName = reader.ReadString.Trim
+    Me._boardDriverVersion = reader.ReadString.Trim
+    Me._boardSoftwareVersion = reader.ReadString.Trim
+    Me._variantsChanged = False
+    Return True
+  End Function
+
+  ''' <summary>Writes a string of fixed length and records its location in the file map.</summary>
+  Private Sub write(ByVal writer As IO.BinaryWriter, ByVal value As String, ByVal length As Integer, ByVal location As FileMapLocation)
+    Me(location) = writer.BaseStream.Position
+    If value Is Nothing Then value = String.Empty
+    FileManager.Write(writer, value, length)
+  End Sub
+
+  ''' <summary>
+  ''' Writes the header from the start of the file: the file type, the file version, room for the
+  ''' file map and the header variants, recording their locations in the file map.
+  ''' </summary>
+  Public Sub WriteVariants(ByVal writer As IO.BinaryWriter)
+    If writer Is Nothing Then Throw New ArgumentNullException("writer")
+    writer.BaseStream.Seek(0, IO.SeekOrigin.Begin)
+    Me.write(writer, Me.FileTypeSaved, fileTypeIdLength, FileMapLocation.FileType)
+    Me.write(writer, Me.FileVersion.Value, productVersionLength, FileMapLocation.FileProductVersion)
+    Me(FileMapLocation.FileMapSize) = writer.BaseStream.Position
+    writer.Write(Me._fileMap.Length)
+    Me(FileMapLocation.FileMap) = writer.BaseStream.Position
+    For Each location As Long In Me._fileMap
+      writer.Write(location)
+    Next
+    Me.write(writer, Me._fileProductName, productNameLength, FileMapLocation.FileProductName)
+    Me.write(writer, Me._programProductName, productNameLength, FileMapLocation.ProgramProductName)
+    Me.write(writer, Me.ProgramVersion.Value, productVersionLength, FileMapLocation.ProgramProductVersion)
+    Me.write(writer, Me._originalFileTitle, fileNameLength, FileMapLocation.OriginalFileTitle)
+    Me.write(writer, Me._fileTitle, fileNameLength, FileMapLocation.FileTitle)
+    Me.write(writer, Me._boardId, BoardIdLength, FileMapLocation.BoardId)
+    Me.write(writer, Me._machineName, productNameLength, FileMapLocation.MachineName)
+    Me.write(writer, Me._osVersion, productNameLength, FileMapLocation.OSVersion)
+    Me.write(writer, Me._userDomainName, productNameLength, FileMapLocation.UserDomainName)
+    Me.write(writer, Me._userName, productNameLength, FileMapLocation.UserName)
+    Me.write(writer, Me._siteId, siteNumberLength, FileMapLocation.SiteId)
+    Me.write(writer, Me._moduleName, moduleNameLength, FileMapLocation.ModuleName)
+    Me.write(writer, Me._boardDriverVersion, boardVersionLength, FileMapLocation.BoardDriverVersion)
+    Me.write(writer, Me._boardSoftwareVersion, boardVersionLength, FileMapLocation.BoardSoftwareVersion)
+    Me._variantsChanged = False
+  End Sub
+
+  ''' <summary>Writes the file map in the room the header keeps for it.</summary>
+  Public Sub WriteFileMap(ByVal writer As IO.BinaryWriter)
+    If writer Is Nothing Then Throw New ArgumentNullException("writer")
+    Dim position As Long = writer.BaseStream.Position
+    writer.BaseStream.Seek(Me(FileMapLocation.FileMap), IO.SeekOrigin.Begin)
+    For Each location As Long In Me._fileMap
+      writer.Write(location)
+    Next
+    writer.BaseStream.Seek(position, IO.SeekOrigin.Begin)
+  End Sub
 
 #End Region
 

@@ -200,7 +200,7 @@ Public NotInheritable Class LicenseManager
     Public Property LicensedProductVersion() As Support.Product.Version
         Get
             If Me._licensedProductVersion Is Nothing OrElse _
-                    Me._licensedProductVersion.Version.Length = 0 Then
+                    Me._licensedProductVersion.Value.Length = 0 Then
                 Me.Read()
             End If
             Return Me._licensedProductVersion
@@ -227,7 +227,7 @@ Public NotInheritable Class LicenseManager
         Get
             Dim buffer As New System.Text.StringBuilder
             Dim delimiter As Char = ":"c
-            buffer.Append(Me._licensedProductVersion.Version)
+            buffer.Append(Me._licensedProductVersion.Value)
             buffer.Append(delimiter)
             buffer.Append(Me._licensedUpgrade.ToString)
             buffer.Append(delimiter)
@@ -306,7 +306,7 @@ Public NotInheritable Class LicenseManager
                     buffer.Append(Environment.NewLine)
                     buffer.Append("Failed reading product options.")
                 End If
-                If Me._licensedProductVersion Is Nothing OrElse Me._licensedProductVersion.Version.Length = 0 Then
+                If Me._licensedProductVersion Is Nothing OrElse Me._licensedProductVersion.Value.Length = 0 Then
                     buffer.Append(Environment.NewLine)
                     buffer.Append("Failed reading product version.")
                 End If
@@ -351,10 +351,10 @@ Public NotInheritable Class LicenseManager
         Dim authenticated As Boolean
         Dim buffer As New System.Text.StringBuilder
         authenticated = True
-        If Me._licensedProductVersion.Version <> license.LicensedProductVersion.Version Then
+        If Me._licensedProductVersion.Value <> license.LicensedProductVersion.Value Then
             authenticated = False
             buffer.Append(String.Format(Gopher.CultureInfo, "PRODUCT VERSION MISMATCH: {0} {1}", _
-                Me._licensedProductVersion.Version, license.LicensedProductVersion.Version))
+                Me._licensedProductVersion.Value, license.LicensedProductVersion.Value))
         End If
         If Me._licensedUpgrade <> license.LicensedUpgrade Then
             authenticated = False
@@ -411,7 +411,7 @@ Public NotInheritable Class LicenseManager
         Dim writer As New IO.BinaryWriter(stream)
         Try
             writer.Write(licenseFileId)
-            writer.Write(license.LicensedProductVersion.Version)
+            writer.Write(license.LicensedProductVersion.Value)
             writer.Write(license.LicensedUpgrade)
             writer.Write(license.LicensedSiteId)
             writer.Write(license.LicensedBoardId)

@@ -6,7 +6,7 @@
 ''' orifice coefficient.
 ''' </summary>
 Public Class Meter
-    Inherits mellarex.Support.BaseClass
+    Inherits BaseClass
 
 #Region " CONSTRUCTORS "
 
@@ -211,6 +211,53 @@ Public Class Meter
             Return String.Format(Gopher.CultureInfo, meterFolderTitleFormat, _number)
         End Get
     End Property
+
+    ''' <summary>Reads the meter from the data file.</summary>
+    Public Function ReadVariants(ByVal reader As System.IO.BinaryReader, ByVal manager As FileManager) As Boolean
+        If reader Is Nothing Then Throw New ArgumentNullException("reader")
+        If manager Is Nothing Then Throw New ArgumentNullException("manager")
+        Me._number = reader.ReadString.Trim
+        Me._size = reader.ReadSingle
+        Me._flow = reader.ReadSingle
+        Me._pressure = reader.ReadSingle
+        Me._dp = reader.ReadSingle
+        Me._orificeCoefficient = reader.ReadDouble
+        Me._temperature = reader.ReadSingle
+        Me._pulsationDescription = reader.ReadString.Trim
+        Me._orificeCoefficientDateTime = Date.FromBinary(reader.ReadInt64)
+        Me._testDate = Date.FromBinary(reader.ReadInt64)
+        Me._legacyPressure = Me._pressure
+        Me._legacyOrificeCoefficient = Me._orificeCoefficient
+        Me._variantsChanged = False
+        Return True
+    End Function
+
+    ''' <summary>Writes the meter to the data file, recording the locations in the file map.</summary>
+    Public Sub WriteVariants(ByVal writer As System.IO.BinaryWriter, ByVal manager As FileManager)
+        If writer Is Nothing Then Throw New ArgumentNullException("writer")
+        If manager Is Nothing Then Throw New ArgumentNullException("manager")
+        manager.Header(FileMapLocation.MeterNumber) = writer.BaseStream.Position
+        FileManager.Write(writer, Me._number, NumberLength)
+        manager.Header(FileMapLocation.MeterSize) = writer.BaseStream.Position
+        writer.Write(Me._size)
+        manager.Header(FileMapLocation.MeterFlow) = writer.BaseStream.Position
+        writer.Write(Me._flow)
+        manager.Header(FileMapLocation.MeterPressure) = writer.BaseStream.Position
+        writer.Write(Me._pressure)
+        manager.Header(FileMapLocation.MeterDP) = writer.BaseStream.Position
+        writer.Write(Me._dp)
+        manager.Header(FileMapLocation.MeterOrificeCoefficient) = writer.BaseStream.Position
+        writer.Write(Me._orificeCoefficient)
+        manager.Header(FileMapLocation.MeterTemperature) = writer.BaseStream.Position
+        writer.Write(Me._temperature)
+        manager.Header(FileMapLocation.MeterPulsationDescription) = writer.BaseStream.Position
+        FileManager.Write(writer, Me._pulsationDescription, PulsationDescriptionLength)
+        manager.Header(FileMapLocation.MeterOrificeCoefficientDateTime) = writer.BaseStream.Position
+        writer.Write(Me._orificeCoefficientDateTime.ToBinary)
+        manager.Header(FileMapLocation.MeterTestDate) = writer.BaseStream.Position
+        writer.Write(Me._testDate.ToBinary)
+        Me._variantsChanged = False
+    End Sub
 
     Public Function ReadVariants(ByVal ini As mellarex.Configuration.IniSettings.Scriber) As Boolean
 

@@ -4,7 +4,7 @@
 ''' from the Tables and Facility sections and then marks them unchanged.
 ''' </summary>
 Public Class Organization
-    Inherits mellarex.Support.BaseClass
+    Inherits BaseClass
 
 
 #Region " CONSTRUCTORS "
@@ -147,6 +147,39 @@ Public Class Organization
     ''' Set the variants parameters from the ini file.
     ''' </summary>
     ''' <remarks></remarks>
+    ''' <summary>Reads the organization from the data file.</summary>
+    Public Function ReadVariants(ByVal reader As System.IO.BinaryReader, ByVal manager As FileManager) As Boolean
+        If reader Is Nothing Then Throw New ArgumentNullException("reader")
+        If manager Is Nothing Then Throw New ArgumentNullException("manager")
+        Me._uniqueId = reader.ReadInt64
+        Me._name = reader.ReadString.Trim
+        Me._address = reader.ReadString.Trim
+        Me._city = reader.ReadString.Trim
+        Me._state = reader.ReadString.Trim
+        Me._zipCode = reader.ReadString.Trim
+        Me._variantsChanged = False
+        Return True
+    End Function
+
+    ''' <summary>Writes the organization to the data file, recording the locations in the file map.</summary>
+    Public Sub WriteVariants(ByVal writer As System.IO.BinaryWriter, ByVal isNew As Boolean, ByVal manager As FileManager)
+        If writer Is Nothing Then Throw New ArgumentNullException("writer")
+        If manager Is Nothing Then Throw New ArgumentNullException("manager")
+        manager.Header(FileMapLocation.OrganizationUniqueId) = writer.BaseStream.Position
+        writer.Write(Me._uniqueId)
+        manager.Header(FileMapLocation.OrganizationName) = writer.BaseStream.Position
+        FileManager.Write(writer, Me._name, NameLength)
+        manager.Header(FileMapLocation.OrganizationAddress) = writer.BaseStream.Position
+        FileManager.Write(writer, Me._address, NameLength)
+        manager.Header(FileMapLocation.OrganizationCity) = writer.BaseStream.Position
+        FileManager.Write(writer, Me._city, NameLength)
+        manager.Header(FileMapLocation.OrganizationState) = writer.BaseStream.Position
+        FileManager.Write(writer, Me._state, NameLength)
+        manager.Header(FileMapLocation.OrganizationZipCode) = writer.BaseStream.Position
+        FileManager.Write(writer, Me._zipCode, ZipCodeLength)
+        Me._variantsChanged = False
+    End Sub
+
     Public Function ReadVariants(ByVal ini As mellarex.Configuration.IniSettings.Scriber) As Boolean
 
         If ini Is Nothing Then Throw New ArgumentNullException("ini")

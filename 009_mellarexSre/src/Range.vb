@@ -689,7 +689,7 @@ Public Class RangeDateTime
     End Property
     Public Shared ReadOnly Property Midrange() As DateTime
         Get
-            Throw New mellarex.Drawing.NotImplementedException
+            Throw New NotImplementedException
         End Get
     End Property
     Public Property Min() As DateTime
@@ -905,7 +905,7 @@ Public Class RangeTimeSpan
 
     Public Shared ReadOnly Property Midrange() As TimeSpan
         Get
-            Throw New mellarex.Drawing.NotImplementedException
+            Throw New NotImplementedException
         End Get
     End Property
     Public Property Min() As TimeSpan

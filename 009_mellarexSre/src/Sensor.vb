@@ -4,6 +4,26 @@
 Partial Public MustInherit Class Sensor
   Inherits BaseClass
 
+  ''' <summary>The shared Gopher members this class reads unqualified.</summary>
+  Private Shared ReadOnly Property Test() As Test
+    Get
+      Return Gopher.Test
+    End Get
+  End Property
+  Private Shared ReadOnly Property AppConfigScriber() As mellarex.Configuration.UserPreferences.Scriber
+    Get
+      Return Gopher.AppConfigScriber
+    End Get
+  End Property
+  Private Shared ReadOnly Property CultureInfo() As Globalization.CultureInfo
+    Get
+      Return Gopher.CultureInfo
+    End Get
+  End Property
+  Private Shared Sub LogShowWarning(ByVal message As String)
+    Gopher.LogShowWarning(message)
+  End Sub
+
 #Region " CONSTRUCTORS "
 
   ''' <summary>

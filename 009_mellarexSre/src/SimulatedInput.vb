@@ -11,6 +11,23 @@ Public NotInheritable Class SimulatedInput
     MyBase.New()
   End Sub
 
+  ''' <summary>The shared Gopher members this class reads unqualified.</summary>
+  Private Shared ReadOnly Property Test() As Test
+    Get
+      Return Gopher.Test
+    End Get
+  End Property
+  Private Shared ReadOnly Property AppConfigScriber() As mellarex.Configuration.UserPreferences.Scriber
+    Get
+      Return Gopher.AppConfigScriber
+    End Get
+  End Property
+  Private Shared ReadOnly Property CultureInfo() As Globalization.CultureInfo
+    Get
+      Return Gopher.CultureInfo
+    End Get
+  End Property
+
   Private Shared _instance As SimulatedInput
   Public Shared ReadOnly Property GetInstance() As SimulatedInput
     Get
@@ -72,7 +89,7 @@ Public NotInheritable Class SimulatedInput
       With Test.DirectMountSensor
         ' The simulated pressure is passed through the direct sensor's conversion line, and the
         ' result is stored as sample i of its Outputs array.
-        .Outputs(i) = .CalibrationLine.ConversionLine.Y(Convert.ToSingle(openPressure))
+        .Outputs(i) = .CalibrationLine.TransductionLine.Y(Convert.ToSingle(openPressure))
       End With
 
       ' The remote sample takes a fresh noise draw and adds the per-epoch GLE offset, which stays
@@ -80,7 +97,7 @@ Public NotInheritable Class SimulatedInput
       Dim closedPressure As Double = MeanDifferentialPressure + 2 * NoiseLevel * (uniformDeviate.NextDouble() - 0.5) + gleAmplitude - oscillationDeviate
 
       With Test.RemoteMountSensor
-        .Outputs(i) = .CalibrationLine.ConversionLine.Y(Convert.ToSingle(closedPressure))
+        .Outputs(i) = .CalibrationLine.TransductionLine.Y(Convert.ToSingle(closedPressure))
       End With
 
       ' Sleep(0) gives up the rest of the time slice every 100 samples, so other ready threads can
@@ -132,11 +149,11 @@ Public NotInheritable Class SimulatedInput
         ' Convert.ToSingle throw FormatException.
         _meanDifferentialPressure = Convert.ToSingle(AppConfigScriber.Value, CultureInfo)
       End If
-      _meanDifferentialPressure = Math.Min(Test.DirectMountSensor.UserHighPressure, Math.Max(Test.DirectMountSensor.UserHighPressure, _meanDifferentialPressure))
+      _meanDifferentialPressure = Math.Min(Test.DirectMountSensor.UserHighPressure, Math.Max(0, _meanDifferentialPressure))
       Return _meanDifferentialPressure
     End Get
     Set(ByVal value As Single)
-      _meanDifferentialPressure = Math.Min(Test.DirectMountSensor.UserHighPressure, Math.Max(Test.DirectMountSensor.UserHighPressure, value))
+      _meanDifferentialPressure = Math.Min(Test.DirectMountSensor.UserHighPressure, Math.Max(0, value))
     End Set
   End Property
 
@@ -151,11 +168,11 @@ Public NotInheritable Class SimulatedInput
         AppConfigScriber.Key = "Simulated Mean GLE Amplitude"
         _meanGleAmplitude = Convert.ToSingle(AppConfigScriber.Value, CultureInfo)
       End If
-      _meanGleAmplitude = Math.Min(Test.DirectMountSensor.UserHighPressure - SimulatedInput.MeanDifferentialPressure, Math.Max(Test.DirectMountSensor.UserHighPressure - SimulatedInput.MeanDifferentialPressure, _meanGleAmplitude))
+      _meanGleAmplitude = Math.Min(Test.DirectMountSensor.UserHighPressure - SimulatedInput.MeanDifferentialPressure, Math.Max(0, _meanGleAmplitude))
       Return _meanGleAmplitude
     End Get
     Set(ByVal value As Single)
-      _meanGleAmplitude = Math.Min(Test.DirectMountSensor.UserHighPressure - SimulatedInput.MeanDifferentialPressure, Math.Max(Test.DirectMountSensor.UserHighPressure - SimulatedInput.MeanDifferentialPressure, value))
+      _meanGleAmplitude = Math.Min(Test.DirectMountSensor.UserHighPressure - SimulatedInput.MeanDifferentialPressure, Math.Max(0, value))
     End Set
   End Property
 

@@ -798,6 +798,34 @@ Partial Public Class Spectrum
     Private _powerSpectrum As mellarex.Dsp.PowerSpectrum
 
     ''' <summary>
+    ''' Writes the averaged densities in the layout <see cref="ReadDensities"/> reads: one Single per
+    ''' bin up to the frequency range, divided by the inverse window power and the zero-frequency
+    ''' bin halved.
+    ''' </summary>
+    Public Sub WriteDensities(ByVal writer As System.IO.BinaryWriter, ByVal manager As FileManager)
+        If writer Is Nothing Then Throw New ArgumentNullException("writer")
+        If manager Is Nothing Then Throw New ArgumentNullException("manager")
+        Dim window As New mellarex.Dsp.BlackmanTaperWindow()
+        window.Create(Convert.ToInt32(manager.Test.SamplingRate * manager.Test.DirectMountSensor.EpochDuration))
+        Dim lastFrequencyIndex As Integer = Convert.ToInt32(Me.FrequencyRange / manager.Test.DirectMountSensor.EpochDuration + 1)
+        For index As Integer = 0 To lastFrequencyIndex - 1
+            Dim density As Double = 0
+            If index < Me._powerSpectrum.DensitiesLength Then
+                density = Me._powerSpectrum.Magnitude(True, index) ^ 2 * window.Power
+                If index = 0 Then density /= 2
+            End If
+            writer.Write(Convert.ToSingle(density))
+        Next
+    End Sub
+
+    ''' <summary>Writes the spectrum variants that <see cref="ReadTestVariants"/> reads.</summary>
+    Public Sub WriteTestVariants(ByVal writer As System.IO.BinaryWriter)
+        If writer Is Nothing Then Throw New ArgumentNullException("writer")
+        writer.Write(Me._peakFrequency)
+        writer.Write(Convert.ToSingle(Me._peakAmplitude))
+    End Sub
+
+    ''' <summary>
     ''' Shows the properties form.
     ''' </summary>
     ''' <remarks>

@@ -171,21 +171,21 @@ Public Class SpectrumProperties
         ' the combo items.
         Me.filterPictureBox.Image = Me.ImageList1.Images(CType(filterType, Integer))
         Select Case filterType
-            Case mellarex.Dsp.TaperFilterType.BandPassFilter
+            Case mellarex.Dsp.TaperFilterType.BandPass
                 Me.highFrequencyTextBox.Enabled = True
                 Me.tipsToolTip.SetToolTip(Me.highFrequencyTextBox, "The high frequency of the pass band. The filter stops frequencies above this frequency.")
                 Me.lowFrequencyTextBox.Enabled = True
                 Me.tipsToolTip.SetToolTip(Me.lowFrequencyTextBox, "The low frequency of the pass band. The filter stops frequencies below this frequency.")
                 Me.transitionBandTextBox.Enabled = True
                 Me.tipsToolTip.SetToolTip(Me.transitionBandTextBox, "The range of frequencies between the pass and stop bands.")
-            Case mellarex.Dsp.TaperFilterType.BandStopFilter
+            Case mellarex.Dsp.TaperFilterType.BandReject
                 Me.highFrequencyTextBox.Enabled = True
                 Me.tipsToolTip.SetToolTip(Me.highFrequencyTextBox, "The high frequency of the stop band. The filter stops frequencies below this frequency and above the low frequency.")
                 Me.lowFrequencyTextBox.Enabled = True
                 Me.tipsToolTip.SetToolTip(Me.lowFrequencyTextBox, "The low frequency of the stop band. The filter stops frequencies above this frequency and below the high frequency.")
                 Me.transitionBandTextBox.Enabled = True
                 Me.tipsToolTip.SetToolTip(Me.transitionBandTextBox, "The range of frequencies between the pass and stop bands.")
-            Case mellarex.Dsp.TaperFilterType.HighPassFilter
+            Case mellarex.Dsp.TaperFilterType.HighPass
                 Me.highFrequencyTextBox.Enabled = True
                 Me.tipsToolTip.SetToolTip(Me.highFrequencyTextBox, "The frequency of the filter. The filter stops frequencies below this frequency.")
                 Me.lowFrequencyTextBox.Enabled = False
@@ -194,7 +194,7 @@ Public Class SpectrumProperties
                 Me.tipsToolTip.SetToolTip(Me.transitionBandTextBox, "The range of frequencies between the pass and stop band.")
             ' For a low-pass filter, only the low box holds the cutoff. The second SetToolTip on
             ' lowFrequencyTextBox replaces the first, so the tip that shows reads "above".
-            Case mellarex.Dsp.TaperFilterType.LowPassFilter
+            Case mellarex.Dsp.TaperFilterType.LowPass
                 Me.highFrequencyTextBox.Enabled = False
                 Me.tipsToolTip.SetToolTip(Me.highFrequencyTextBox, String.Empty)
                 Me.tipsToolTip.SetToolTip(Me.lowFrequencyTextBox, "The frequency of the filter. The filter stops frequencies below this frequency.")

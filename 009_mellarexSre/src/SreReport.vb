@@ -219,7 +219,7 @@ Public Class SreReport
 #Region " PROPERTIES "
 
     ''' <summary> Report at the specified [index].</summary>
-    Default Private ReadOnly Property ReportAt(ByVal index As Integer) As TestReport
+    Default Friend ReadOnly Property ReportAt(ByVal index As Integer) As TestReport
         Get
             ' Index range is not checked here, so an index outside the list fails in the ArrayList
             ' itself.
@@ -312,14 +312,14 @@ Public Class SreReport
             headingText = "SRE Test Report"
         End If
         Me.titleHeading = sreReportDocument.AddHeading(headingText, HeadingType.Title)
-        Me.titleHeading.Appearance.Justification = Drawing.Reporting.LineJustification.Center
+        Me.titleHeading.Appearance.Justification = Drawing.Reporting.LineJustification.Centered
         ' The title keeps its default font family but is set to 14 point, bold and underlined.
         Me.titleHeading.Appearance.Font = New Font(Me.titleHeading.Appearance.Font.FontFamily, 14, FontStyle.Bold Or FontStyle.Underline)
         Me.titleHeading.Appearance.Brush = Brushes.DarkBlue
 
         ' add sub title heading
         Me.subTitleHeading = sreReportDocument.AddHeading(String.Empty, HeadingType.Subtitle)
-        Me.subTitleHeading.Appearance.Justification = Drawing.Reporting.LineJustification.Center
+        Me.subTitleHeading.Appearance.Justification = Drawing.Reporting.LineJustification.Centered
         ' The subtitle takes the title's font family at 12 point bold, so both lines share one
         ' family.
         Me.subTitleHeading.Appearance.Font = New Font(Me.titleHeading.Appearance.Font.FontFamily, 12, FontStyle.Bold)

@@ -232,7 +232,7 @@ Public Class SreTestReport
             temp.Write(e)
 
 
-          Case Dsp.TaperFilterType.Bandstop
+          Case Dsp.TaperFilterType.BandReject
 
             Me.RowTop += boxHeight + TestReport.RowSpace
 

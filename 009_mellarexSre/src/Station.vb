@@ -213,6 +213,36 @@ Public Class Station
   ''' Loads station values from an ini file that keeps Name, Location and Number under "Station"
   ''' and the price as Price under "Session". It always returns True.
   ''' </summary>
+  ''' <summary>Reads the station from the data file.</summary>
+  Public Function ReadVariants(ByVal reader As System.IO.BinaryReader, ByVal manager As FileManager) As Boolean
+    If reader Is Nothing Then Throw New ArgumentNullException("reader")
+    If manager Is Nothing Then Throw New ArgumentNullException("manager")
+    Me._number = reader.ReadString.Trim
+    Me._name = reader.ReadString.Trim
+    Me._locationOne = reader.ReadString.Trim
+    Me._locationTwo = reader.ReadString.Trim
+    Me._gasPrice = reader.ReadDecimal
+    Me._variantsChanged = False
+    Return True
+  End Function
+
+  ''' <summary>Writes the station to the data file, recording the locations in the file map.</summary>
+  Public Sub WriteVariants(ByVal writer As System.IO.BinaryWriter, ByVal manager As FileManager)
+    If writer Is Nothing Then Throw New ArgumentNullException("writer")
+    If manager Is Nothing Then Throw New ArgumentNullException("manager")
+    manager.Header(FileMapLocation.StationNumber) = writer.BaseStream.Position
+    FileManager.Write(writer, Me._number, NumberLength)
+    manager.Header(FileMapLocation.StationName) = writer.BaseStream.Position
+    FileManager.Write(writer, Me._name, LocationLength)
+    manager.Header(FileMapLocation.StationLocationOne) = writer.BaseStream.Position
+    FileManager.Write(writer, Me._locationOne, LocationLength)
+    manager.Header(FileMapLocation.StationLocationTwo) = writer.BaseStream.Position
+    FileManager.Write(writer, Me._locationTwo, LocationLength)
+    manager.Header(FileMapLocation.StationGasPrice) = writer.BaseStream.Position
+    writer.Write(Me._gasPrice)
+    Me._variantsChanged = False
+  End Sub
+
   Public Function ReadVariants(ByVal ini As mellarex.Configuration.IniSettings.Scriber) As Boolean
     If ini Is Nothing Then Throw New ArgumentNullException("ini")
     ini.SectionName = "Tables"

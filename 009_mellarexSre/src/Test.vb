@@ -723,7 +723,7 @@ Partial Public Class Test
   ''' <summary>
   ''' Default indexer over the all-sensors list, so Me(i) is the i-th sensor in allocation order.
   ''' </summary>
-  Default Private ReadOnly Property AnySensor(ByVal index As Integer) As Sensor
+  Default Friend ReadOnly Property AnySensor(ByVal index As Integer) As Sensor
     Get
       If Me._allSensors Is Nothing Then
         Throw New ArgumentException("Sensors not specified.")
@@ -959,7 +959,7 @@ Partial Public Class Test
 
     ' file manager constructor set file location to voltages.
 
-    Me._nextVoltagesFileLocation = Gopher.SreFileManager.Header.FileMapLocation(FileMapLocation.Voltages)
+    Me._nextVoltagesFileLocation = Gopher.SreFileManager.Header.FileLocation(FileMapLocation.Voltages)
 
     Dim ep As Integer
     Dim j As Integer

@@ -90,6 +90,30 @@ Public Class User
 
     End Sub
 
+    ''' <summary>Reads the operator from the data file.</summary>
+    Public Function ReadVariants(ByVal reader As System.IO.BinaryReader, ByVal manager As FileManager) As Boolean
+        If reader Is Nothing Then Throw New ArgumentNullException("reader")
+        If manager Is Nothing Then Throw New ArgumentNullException("manager")
+        Me._uniqueId = reader.ReadInt64
+        Me._name = reader.ReadString.Trim
+        Me._id = reader.ReadString.Trim
+        Me._variantsChanged = False
+        Return True
+    End Function
+
+    ''' <summary>Writes the operator to the data file, recording the locations in the file map.</summary>
+    Public Sub WriteVariants(ByVal writer As System.IO.BinaryWriter, ByVal isNew As Boolean, ByVal manager As FileManager)
+        If writer Is Nothing Then Throw New ArgumentNullException("writer")
+        If manager Is Nothing Then Throw New ArgumentNullException("manager")
+        manager.Header(FileMapLocation.OperatorUniqueId) = writer.BaseStream.Position
+        writer.Write(Me._uniqueId)
+        manager.Header(FileMapLocation.OperatorName) = writer.BaseStream.Position
+        FileManager.Write(writer, Me._name, NameLength)
+        manager.Header(FileMapLocation.OperatorId) = writer.BaseStream.Position
+        FileManager.Write(writer, Me._id, IdLength)
+        Me._variantsChanged = False
+    End Sub
+
     Public Function ReadVariants(ByVal ini As IniSettings.Scriber) As Boolean
 
         If ini Is Nothing Then Throw New ArgumentNullException("ini")
