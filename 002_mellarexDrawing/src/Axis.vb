@@ -1223,7 +1223,9 @@ Public Class Axis
                 End If
 
                 ' Automatic ends are pushed outward by the major tick's date spacing:
-                ' direction -1 for min and 1 for max.
+                ' direction -1 for min and 1 for max. The spacing is first picked for this
+                ' range, so the ends round to its interval type rather than to the last one.
+                _majorTick.SetSpacing(Me)
                 If _min.AutoScale Then _min.Value = _majorTick.getEvenDateSpacing(_min.Value, -1)
                 If _max.AutoScale Then _max.Value = _majorTick.getEvenDateSpacing(_max.Value, 1)
 

@@ -240,8 +240,14 @@ Public Class AxisCollection
     Dim pr As PlanarRangeR = curves.GetRange(ignoreInitial, False)
     Dim pr2 As PlanarRangeR = curves.GetRange(ignoreInitial, True)
     ' X axes serve both groups of curves, so their range combines the X range of the first with
-    ' that of the second.
-    Dim rangeR As RangeR = pr.X.ExtendRange(pr2.X).Copy
+    ' that of the second. A group without curves adds nothing: its range is only the unit
+    ' fallback, which would pull every X axis out to 0 and 1.
+    Dim hasYCurves As Boolean = False, hasY2Curves As Boolean = False
+    For Each curve As Curve In curves
+      If curve.IsY2Axis Then hasY2Curves = True Else hasYCurves = True
+    Next curve
+    Dim rangeR As RangeR = pr.X.Copy
+    If hasY2Curves Then rangeR = If(hasYCurves, pr.X.ExtendRange(pr2.X).Copy, pr2.X.Copy)
 
     ' Axes of a type other than X, Y or Y2 keep their current scale.
     For Each currentAxis As Axis In Me
