@@ -48,7 +48,7 @@ namespace DTAcq32StandIn
         };
 
         private static readonly Dictionary<int, int> digitalLines = new Dictionary<int, int>(); // board -> port value
-        private readonly object sync = new object();
+        private readonly object sync = new object(), ticking = new object();
         private readonly ConnectionPoint events;
         private readonly Stopwatch clock = Stopwatch.StartNew();
         private readonly Random random = new Random();
@@ -448,7 +448,12 @@ namespace DTAcq32StandIn
             double noise = 0;
             if (c.Noise > 0)
             {
-                double u1 = 1.0 - this.random.NextDouble(), u2 = this.random.NextDouble();
+                double u1, u2;
+                lock (this.random)
+                {
+                    u1 = 1.0 - this.random.NextDouble();
+                    u2 = this.random.NextDouble();
+                }
                 noise = c.Noise * Math.Sqrt(-2.0 * Math.Log(u1)) * Math.Cos(2 * Math.PI * u2);
             }
             return c.Mean + c.Amplitude * Math.Sin(2 * Math.PI * c.Frequency * time) + noise;
@@ -488,6 +493,10 @@ namespace DTAcq32StandIn
                 switch (this.type)
                 {
                     case 1:
+                        if (uiChannel < 0 || uiChannel >= this.analogOutputs.Length)
+                        {
+                            throw this.Fail(ErrorBadArgument, "Invalid channel " + uiChannel + ".");
+                        }
                         this.analogOutputs[uiChannel] = this.FromCode(lValue);
                         break;
                     case 3:
@@ -645,6 +654,23 @@ namespace DTAcq32StandIn
         /// buffer (BufferReused), or, having none, stops with OverrunError.
         /// </summary>
         private void Tick(object state)
+        {
+            // Timer callbacks may overlap; one at a time keeps the events in order.
+            if (!Monitor.TryEnter(this.ticking))
+            {
+                return;
+            }
+            try
+            {
+                this.Produce();
+            }
+            finally
+            {
+                Monitor.Exit(this.ticking);
+            }
+        }
+
+        private void Produce()
         {
             List<Action<_DDTAcq32Events>> raised = new List<Action<_DDTAcq32Events>>();
             lock (this.sync)
