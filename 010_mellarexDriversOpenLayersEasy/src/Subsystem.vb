@@ -112,9 +112,10 @@ Public Class Subsystem
 
         ' Free the single data buffer allocated.
         If _dataBufferHandle <> 0 Then
-            ' The data buffer is handed back to the Manager, but _dataBufferHandle keeps its
-            ' old value afterwards. Only the dispose path resets it to zero.
+            ' The data buffer is handed back to the Manager and the handle cleared, so a later
+            ' Start or dispose does not free it a second time.
             Manager.FreeBuffer(_dataBufferHandle)
+            _dataBufferHandle = 0
         End If
 
     End Sub
@@ -463,6 +464,7 @@ Public Class Subsystem
             ' Stop and Abort free the data buffer the same way. Stop only disables the trigger
             ' circuitry, while Abort terminates the active process outright.
             Manager.FreeBuffer(_dataBufferHandle)
+            _dataBufferHandle = 0
         End If
 
     End Sub
@@ -800,7 +802,7 @@ Public Property ChannelGain(ByVal index As Int16) As Double
          Public ReadOnly Property DataBufferHandle() As Int32
         Get
             ' The handle belongs to this subsystem. Stop and Abort pass it to
-            ' Manager.FreeBuffer, and only the dispose path sets it back to zero.
+            ' Manager.FreeBuffer and set it back to zero.
             Return _dataBufferHandle
         End Get
     End Property
