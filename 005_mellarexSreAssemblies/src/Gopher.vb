@@ -20,7 +20,7 @@ Imports mellarex.Support.IO
 ''' </para>
 ''' </remarks>
 Friend NotInheritable Class Gopher
-    Inherits BaseClass
+    Inherits mellarex.Sre.Gopher
 
     ' declare an instance of this gopher
     Private Shared _instance As Gopher
@@ -277,14 +277,14 @@ Friend NotInheritable Class Gopher
         If Not String.IsNullOrEmpty(message) Then
             ' The condition is the switch's TraceError value, which is True when the configured
             ' level is Error, Warning, Info or Verbose, and False only when the level is Off.
-            Gopher.logMessage(_traceLevelSwitch.TraceError, Category.TestDetails, message)
+            Gopher.logMessage(_traceLevelSwitch.TraceError, Category.Error, message)
         End If
 
         If ex IsNot Nothing Then
             ' The short message goes to both the panel and the file, and the full ToString text
             ' with the stack trace is written to the log file only.
-            Gopher.logMessage(_traceLevelSwitch.TraceError, Category.TestDetails, ex.Message)
-            Gopher.LogWriter.WriteLineIf(_traceLevelSwitch.TraceError, Category.TestDetails, ex.ToString)
+            Gopher.logMessage(_traceLevelSwitch.TraceError, Category.Error, ex.Message)
+            Gopher.LogWriter.WriteLineIf(_traceLevelSwitch.TraceError, Category.Error, ex.ToString)
         End If
 
     End Sub
@@ -297,7 +297,7 @@ Friend NotInheritable Class Gopher
         ' Each of these wrappers fixes a level and a category. For example, this one writes only
         ' when the configured level is Info or Verbose, while the warning wrappers also write at
         ' the Warning level.
-        Gopher.logMessage(TraceLevelSwitch.TraceInfo, Category.UserMessage, message)
+        Gopher.logMessage(TraceLevelSwitch.TraceInfo, Category.User, message)
     End Sub
 
 
@@ -305,7 +305,7 @@ Friend NotInheritable Class Gopher
     ''' Adds information to the TEST log
     ''' </summary>
     Public Shared Sub LogVerboseUserMessage(ByVal message As String)
-        Gopher.logMessage(TraceLevelSwitch.TraceVerbose, Category.UserMessage, message)
+        Gopher.logMessage(TraceLevelSwitch.TraceVerbose, Category.User, message)
     End Sub
 
 
@@ -313,14 +313,14 @@ Friend NotInheritable Class Gopher
     ''' Adds warning to the TEST log
     ''' </summary>
     Public Shared Sub LogWarningDeveloperMessage(ByVal message As String)
-        Gopher.logMessage(TraceLevelSwitch.TraceWarning, Category.DeveloperMessage, message)
+        Gopher.logMessage(TraceLevelSwitch.TraceWarning, Category.Developer, message)
     End Sub
 
     ''' <summary>
     ''' Adds warning to the TEST log
     ''' </summary>
     Public Shared Sub LogWarningWarningMessage(ByVal message As String)
-        Gopher.logMessage(TraceLevelSwitch.TraceWarning, Category.WarningMessage, message)
+        Gopher.logMessage(TraceLevelSwitch.TraceWarning, Category.Warning, message)
     End Sub
 
     ''' <summary>
@@ -495,10 +495,10 @@ Friend NotInheritable Class Gopher
         ' if we have a folder path to the Logs folder, use it otherwise, the log file path name will be 
         ' set to the temp or local user's directory in the log writer constructor.
         If path.Length > 0 Then
-            ' The full name is the Logs folder, a backslash, the title that BuildFileTitle builds
+            ' The full name is the Logs folder, a directory separator, the title that BuildFileTitle builds
             ' from an empty prefix and the writer's date format, and then the writer's file
             ' extension.
-            path = String.Format(Gopher.CultureInfo, "{0}\{1}{2}", path, LogWriter.BuildFileTitle(String.Empty, _logWriter.DateFormat, False), _logWriter.FileExtension)
+            path = String.Format(Gopher.CultureInfo, "{0}{3}{1}{2}", path, LogWriter.BuildFileTitle(String.Empty, _logWriter.DateFormat, False), _logWriter.FileExtension, System.IO.Path.DirectorySeparatorChar)
             ' The path is set after construction, so the writer's own default location is replaced
             ' only when the Logs folder was found.
             _logWriter.FilePathName = path

@@ -650,7 +650,7 @@ Partial Friend Class MainPanel
         ' The two automatic-compressor protocols keep their live frames and show no annual
         ' results. Any other protocol hides the live frames and shows the annual result frames
         ' only when hasAnnualData is True.
-        If newProtocol.Number = TestProtocol.SreGleAutomaticCompressor Then
+        If newProtocol.Number = TestProtocol.GleSreNoiseTest Then
 
             Me.currentSreGroupBox.Visible = True
             Me.currentGleGroupBox.Visible = True
@@ -658,7 +658,7 @@ Partial Friend Class MainPanel
             Me.gleResultsGroupBox.Visible = False
             Me.sreResultsGroupBox.Visible = False
 
-        ElseIf newProtocol.Number = TestProtocol.SreAutomaticCompressor Then
+        ElseIf newProtocol.Number = TestProtocol.SreNoiseTest Then
 
             Me.gleResultsGroupBox.Visible = False
             Me.sreResultsGroupBox.Visible = False

@@ -200,13 +200,13 @@ Partial Friend Class MainPanel
         Cursor.Current = Cursors.WaitCursor
         Try
 
-            ' Sends Stop again and again, sleeping 10 ms each pass, until the test reaches None or
+            ' Sends Exit again and again, sleeping 10 ms each pass, until the test reaches None or
             ' the countdown started with 10 runs out. This lets the state machine wind down
             ' without blocking the close forever.
             Dim countdownTimeSpanner As New TimeSpanner
             countdownTimeSpanner.StartCountdown(10)
             Do Until Test.InNoneState Or countdownTimeSpanner.CountedDown
-                processStateTransition(TestSignal.Stop)
+                processStateTransition(TestSignal.Exit)
                 Threading.Thread.Sleep(10)
             Loop
 
@@ -229,8 +229,8 @@ Partial Friend Class MainPanel
     End Sub
 
     ''' <summary>
-    ''' Sets the caption, builds and centres the UI, and sets loaded before sending Initialize, so
-    ''' the state handlers that Initialize triggers find a fully built form.
+    ''' Sets the caption, builds and centres the UI, and sets loaded before sending Start, so
+    ''' the state handlers that Start triggers find a fully built form.
     ''' </summary>
     Private Sub form_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
@@ -245,7 +245,7 @@ Partial Friend Class MainPanel
 
             loaded = True
 
-            processStateTransition(TestSignal.Initialize)
+            processStateTransition(TestSignal.Start)
 
         Catch
             Throw
@@ -395,9 +395,9 @@ Partial Friend Class MainPanel
         leaveSettingsTab()
         leaveMainTab()
 
-        ' Start is sent only from Retrieve state, so picking Measure Mode while already measuring
+        ' Stop is sent only from Retrieve state, so picking Measure Mode while already measuring
         ' does nothing.
-        If Test.InRetrieveState Then processStateTransition(TestSignal.Start)
+        If Test.InRetrieveState Then processStateTransition(TestSignal.Stop)
 
     End Sub
 
@@ -406,8 +406,8 @@ Partial Friend Class MainPanel
         leaveSettingsTab()
         leaveMainTab()
 
-        ' RetrieveData is sent from any state except Retrieve.
-        If Not Test.InRetrieveState Then processStateTransition(TestSignal.RetrieveData)
+        ' Retrieve is sent from any state except Retrieve.
+        If Not Test.InRetrieveState Then processStateTransition(TestSignal.Retrieve)
 
     End Sub
 
@@ -443,14 +443,14 @@ Partial Friend Class MainPanel
             Case e.Button Is sreToolBarButton, e.Button Is gleToolBarButton, e.Button Is biasToolBarButton, e.Button Is noiseToolBarButton
                 processMeasureRequest(e.Button)
 
-            ' When the button reads as pushed, Initialize is sent; otherwise Start is sent. A
+            ' When the button reads as pushed, Start is sent; otherwise Stop is sent. A
             ' hidden button sends nothing, but its caption and image are still refreshed.
             Case e.Button Is startStopToolBarButton
                 If e.Button.Visible Then
                     If e.Button.Pushed Then
-                        processStateTransition(TestSignal.Initialize)
-                    Else
                         processStateTransition(TestSignal.Start)
+                    Else
+                        processStateTransition(TestSignal.Stop)
                     End If
                 End If
                 Me.onStartStopPushChanged()
@@ -522,7 +522,7 @@ Partial Friend Class MainPanel
         Else
 
             ' If the devices are not usable, the program falls back to retrieving saved data.
-            processStateTransition(TestSignal.RetrieveData)
+            processStateTransition(TestSignal.Retrieve)
 
             _statusMessage = "Not Ready."
             Gopher.LogWarningWarningMessage(_statusMessage)
@@ -622,7 +622,7 @@ Partial Friend Class MainPanel
     ''' simulated data and processes it as the next epoch. processAcquisitionSignal runs after every
     ''' tick, whatever the state.
     ''' </summary>
-    Private Sub analogInputTimerEvent(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub analogInputTimerEvent(ByVal sender As Object, ByVal e As System.EventArgs) Handles simulationTimer.Tick
 
 
         If Test.InCalibratingState Then
@@ -635,7 +635,7 @@ Partial Friend Class MainPanel
 
             Try
 
-                ' If processing an epoch fails, the message and exception are logged and Start is
+                ' If processing an epoch fails, the message and exception are logged and Stop is
                 ' sent.
                 Test.ProcessEpoch(Test.CurrentEpochNumber + 1, False)
 
@@ -643,9 +643,9 @@ Partial Friend Class MainPanel
 
                 _statusMessage = "Simulation stopped."
                 statusStatusBarPanel.Text = _statusMessage
-                logMessage(_statusMessage, ex)
+                Gopher.logMessage(_statusMessage, ex)
 
-                processStateTransition(TestSignal.Start)
+                processStateTransition(TestSignal.Stop)
 
             End Try
 
@@ -688,10 +688,10 @@ Partial Friend Class MainPanel
 
                 _statusMessage = "Acquisition stopped."
                 statusStatusBarPanel.Text = _statusMessage
-                logMessage(_statusMessage, ex)
+                Gopher.logMessage(_statusMessage, ex)
 
-                ' After a failure, Start is sent only if the test is still in Measuring state.
-                If Test.InMeasuringState Then processStateTransition(TestSignal.Start)
+                ' After a failure, Stop is sent only if the test is still in Measuring state.
+                If Test.InMeasuringState Then processStateTransition(TestSignal.Stop)
 
             End Try
 
@@ -705,14 +705,14 @@ Partial Friend Class MainPanel
     ''' Handles the overrun error event
     ''' </summary>
     Private Sub analogInputOverrunError(ByVal sender As Object, ByVal e As System.EventArgs)
-        ' The status bar shows the short message and the log gets the longer one; Start is then
+        ' The status bar shows the short message and the log gets the longer one; Stop is then
         ' sent.
         _statusMessage = "Acquisition stopped due to data overrun error."
         statusStatusBarPanel.Text = _statusMessage
         _statusMessage = _
          _statusMessage + " The program failed to release buffers for data acquisition fast enough to keep up."
         Gopher.LogWarningWarningMessage(_statusMessage)
-        processStateTransition(TestSignal.Start)
+        processStateTransition(TestSignal.Stop)
     End Sub
 
     ''' <summary>
@@ -720,13 +720,13 @@ Partial Friend Class MainPanel
     ''' </summary>
     Private Sub analogInputQueueDone(ByVal sender As Object, ByVal e As System.EventArgs)
         ' Same pattern as the overrun handler: short text on the status bar, longer text in the
-        ' log, then Start.
+        ' log, then Stop.
         _statusMessage = "Acquisition stopped prematurely."
         statusStatusBarPanel.Text = _statusMessage
         _statusMessage = _
          _statusMessage + " The program failed to release memory needed for data collection."
         Gopher.LogWarningWarningMessage(_statusMessage)
-        processStateTransition(TestSignal.Start)
+        processStateTransition(TestSignal.Stop)
     End Sub
 
     ''' <summary>
@@ -734,12 +734,12 @@ Partial Friend Class MainPanel
     ''' </summary>
     Private Sub analogInputTriggerError(ByVal sender As Object, ByVal e As System.EventArgs)
 
-        ' A trigger error is logged as a warning and Start is sent.
+        ' A trigger error is logged as a warning and Stop is sent.
         _statusMessage = "Stopped due to analog input trigger error."
         statusStatusBarPanel.Text = _statusMessage
         Gopher.LogWarningWarningMessage(_statusMessage)
 
-        processStateTransition(TestSignal.Start)
+        processStateTransition(TestSignal.Stop)
 
     End Sub
 

@@ -237,7 +237,7 @@ Partial Class MainPanel
         ' The stored signal is cleared first, so each signal is handled once even if stopping the
         ' board raises a new one.
         gopher.AcquisitionSignal = AcquisitionSignal.None
-        If signal = AcquisitionSignal.TestDone OrElse signal = AcquisitionSignal.TerminatedInvalid Then
+        If signal = AcquisitionSignal.Stop OrElse signal = AcquisitionSignal.Exit Then
 
             ' Only end-of-test signals stop the board, save data and settings, and possibly resume
             ' strip charting.
@@ -275,7 +275,7 @@ Partial Class MainPanel
                 End If
 
                 ' turn on strip charting until next time the user pushes the start button.
-                If signal <> AcquisitionSignal.TerminatedInvalid Then
+                If signal <> AcquisitionSignal.Exit Then
 
                     ' A test ended as TerminatedInvalid leaves strip charting off, so the operator
                     ' sees the stopped state instead of live voltages.
@@ -294,7 +294,7 @@ Partial Class MainPanel
 #Region " DATA COLLECTION CONTROL "
 
     ''' <summary>
-    ''' Starts the board for a test that is already configured. In simulation nothing is started.
+    ''' Starts the board for a test that is already configured. In simulation the simulation timer is started.
     ''' When the clock second is a multiple of 7 and the licence is unauthenticated, sampling is
     ''' silently skipped with a warning and no exception. COM errors with one specific code stop the
     ''' test, and every other error goes to the caller.
@@ -309,6 +309,8 @@ Partial Class MainPanel
             If gopher.UsingSimulation Then
 
                 Me.statusStatusBarPanel.Text = "Simulating.  Click Stop to end..."
+                Me.simulationTimer.Interval = Math.Max(1, CInt(1000 * gopher.Test.EpochDuration))
+                Me.simulationTimer.Start()
 
             Else
 
@@ -373,10 +375,10 @@ Partial Class MainPanel
                 ' this jeopardizes the power supply.
 
                 gopher.Test.CurrentState = Test.MeasuringState
-                ' The state is forced to measuring and idling first, so the TestStop transition
+                ' The state is forced to measuring and idling first, so the Stop transition
                 ' runs from a known state.
                 gopher.Test.CurrentSubState = Test.IdlingSubstate
-                processStateTransition(TestSignal.TestStop)
+                processStateTransition(TestSignal.Stop)
                 Try
                     ' Errors from closing are discarded, so the report below is always logged,
                     ' even when the board cannot be closed.
@@ -421,7 +423,7 @@ Partial Class MainPanel
 
             If gopher.UsingSimulation Then
 
-                ' do nothing
+                Me.simulationTimer.Stop()
 
             Else
 
@@ -487,7 +489,7 @@ Partial Class MainPanel
         If gopher.Test.Protocol.MeasuresSre Then
 
             ' A cancel here ends the prompt before the test description dialog is shown.
-            If NoviceMessagePanel.DefInstance.ShowDialog(NoviceMessagePanel.NoviceMessage.Caution, MessageBoxButtons.OKCancel) = DialogResult.Cancel Then
+            If NoviceMessagePanel.DefInstance.ShowDialog(NoviceMessagePanel.NoviceMessage.TestDuration, MessageBoxButtons.OKCancel) = DialogResult.Cancel Then
 
                 Me.startStopToolBarButton.Pushed = False
                 onStartStopPushChanged()
@@ -519,7 +521,7 @@ Partial Class MainPanel
     ''' Moves the test into measuring and runs preparation in order: stop strip charting, clear
     ''' screen data, restore calibration, reset the test, rescale, choose result frames, configure
     ''' the board, create the data file, then start sampling. A failed file write stops the test
-    ''' quietly. Any exception triggers TestStop and is rethrown as a BaseException wrapping the
+    ''' quietly. Any exception triggers Stop and is rethrown as a BaseException wrapping the
     ''' cause.
     ''' </summary>
     Private Sub enterMeasuringState()
@@ -573,7 +575,7 @@ Partial Class MainPanel
 
                 startStopToolBarButton.Pushed = False
                 onStartStopPushChanged()
-                processStateTransition(TestSignal.TestStop)
+                processStateTransition(TestSignal.Stop)
                 ' The Finally block still restores the default cursor on this early exit.
                 Exit Sub
 
@@ -608,7 +610,7 @@ Partial Class MainPanel
 
             Me.statusStatusBarPanel.Text = "Terminating test..."
 
-            processStateTransition(TestSignal.TestStop)
+            processStateTransition(TestSignal.Stop)
 
             Me.statusStatusBarPanel.Text = "Failed starting data collection"
             Me._statusMessage = "Failed starting data collection.  Verify that the GLE/SRE Transmitter Interface is connected and functioning correctly by starting the strip charting."
@@ -705,7 +707,7 @@ Partial Class MainPanel
                 issueEndOfTestWarnings()
                 If gopher.Test.Protocol.MeasuresSre Then
 
-                    NoviceMessagePanel.DefInstance.ShowDialog(NoviceMessagePanel.NoviceMessage.Note, MessageBoxButtons.OK)
+                    NoviceMessagePanel.DefInstance.ShowDialog(NoviceMessagePanel.NoviceMessage.ProcessSre, MessageBoxButtons.OK)
 
                 End If
 
@@ -730,7 +732,7 @@ Partial Class MainPanel
                         System.Windows.Forms.Application.Exit()
 
                     End If
-                Catch caught
+                Catch caught As Exception
                     ' The dialog shown if the exception dialog itself fails.
                     MessageBox.Show(caught.Message, mellarex.Support.Product.File.Title, MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly)
                 End Try
@@ -833,7 +835,7 @@ Partial Class MainPanel
                  AndAlso Not Me.noiseToolBarButton.Pushed Then
 
             ' reset the test
-            processStateTransition(TestSignal.TestStop)
+            processStateTransition(TestSignal.Stop)
             ' The image is updated after the transition so the released button shows its unpushed
             ' picture.
             onMeasureButtonPush(button)
@@ -852,9 +854,9 @@ Partial Class MainPanel
         Else
 
             onMeasureButtonPush(button)
-            ' The image changes before TestStart so the toolbar already shows the new selection
+            ' The image changes before Measure so the toolbar already shows the new selection
             ' when the test begins.
-            processStateTransition(TestSignal.TestStart)
+            processStateTransition(TestSignal.Measure)
 
         End If
 
@@ -869,7 +871,7 @@ Partial Class MainPanel
     ''' </summary>
     Private Sub test_TestDone(ByVal sender As Object, ByVal e As System.EventArgs)
 
-        processStateTransition(TestSignal.TestStop)
+        processStateTransition(TestSignal.Stop)
 
     End Sub
 

@@ -162,7 +162,7 @@ Partial Friend Class MainPanel
 
             ElseIf Not Me.calibrateCheckBox.Checked AndAlso Gopher.Test.InCalibratingState Then
 
-                Me.processStateTransition(TestSignal.Abort)
+                Me.processStateTransition(TestSignal.Stop)
 
             End If
 
@@ -184,7 +184,7 @@ Partial Friend Class MainPanel
 
         ' Either high-voltage label, direct or remote, sets the single test-wide CalibrationSpan;
         ' the click itself applies no voltage.
-        Gopher.Test.CalibrationSpan = Span.FullSpan
+        Gopher.Test.CalibrationSpan = Span.Full
 
     End Sub
 #End Region
@@ -223,7 +223,7 @@ Partial Friend Class MainPanel
 
         ' The low-point counterpart of fullSpan_Click: either low-voltage label sets the shared
         ' CalibrationSpan to LowPointCalibration.
-        Gopher.Test.CalibrationSpan = Span.LowPointCalibration
+        Gopher.Test.CalibrationSpan = Span.Zero
 
     End Sub
 
@@ -374,13 +374,13 @@ Partial Friend Class MainPanel
 
             ' End steps to Ready and is dispatched again, so Ready's End case runs
             ' readyNoneTransition and the test ends in None.
-            Case TestSignal.End
+            Case TestSignal.Exit
 
                 Gopher.Test.CurrentState = Gopher.Test.ReadyState
-                Me.processStateTransition(TestSignal.End)
+                Me.processStateTransition(TestSignal.Exit)
 
             ' Abort only returns to Ready, with no further dispatch and no save.
-            Case TestSignal.Abort
+            Case TestSignal.Stop
 
                 Gopher.Test.CurrentState = Gopher.Test.ReadyState
 
@@ -411,10 +411,10 @@ Partial Friend Class MainPanel
 
                 Me.processStateTransition(TestSignal.Calibrate)
 
-            Case TestSignal.End
+            Case TestSignal.Exit
 
                 Gopher.Test.CurrentState = Gopher.Test.ReadyState
-                Me.processStateTransition(TestSignal.End)
+                Me.processStateTransition(TestSignal.Exit)
 
             Case TestSignal.Measure
 
@@ -438,7 +438,7 @@ Partial Friend Class MainPanel
                 If Me.promptStarting Then Me.enterMeasuringState()
 
             ' Abort drops to Ready without another dispatch.
-            Case TestSignal.Abort
+            Case TestSignal.Stop
 
                 Gopher.Test.CurrentState = Gopher.Test.ReadyState
 
@@ -459,15 +459,15 @@ Partial Friend Class MainPanel
                 _statusMessage = "Illegal signal in Measuring State: " & signal.ToString
                 Me.statusStatusBarPanel.Text = _statusMessage : Gopher.LogWarningDeveloperMessage(_statusMessage)
 
-            Case TestSignal.End 'done: when the measure timer has expired
+            Case TestSignal.Exit 'done: when the measure timer has expired
 
                 ' EndAcquisition is processed before End is dispatched again, so the acquisition
                 ' handling runs while the state is still Measuring. The second dispatch is handled
                 ' by whatever state that processing leaves.
-                Me.processAcquisitionSignal(AcquisitionSignal.EndAcquisition)
-                Me.processStateTransition(TestSignal.End)
+                Me.processAcquisitionSignal(AcquisitionSignal.Exit)
+                Me.processStateTransition(TestSignal.Exit)
 
-            Case TestSignal.Abort
+            Case TestSignal.Stop
 
                 ' Abort has three paths. With no analog input, the data are saved at once, the
                 ' state returns to Measure and settings are written. With input running, only
@@ -501,11 +501,11 @@ Partial Friend Class MainPanel
 
                     ' This only sets the shared flag; the stop is not processed in this call, and
                     ' the state stays Measuring.
-                    Gopher.AcquisitionSignal = AcquisitionSignal.StopAcquisition
+                    Gopher.AcquisitionSignal = AcquisitionSignal.Stop
 
                 Else
 
-                    Me.processAcquisitionSignal(AcquisitionSignal.StopAcquisition)
+                    Me.processAcquisitionSignal(AcquisitionSignal.Stop)
 
                 End If
 
@@ -521,12 +521,12 @@ Partial Friend Class MainPanel
 
         Select Case signal
 
-            Case TestSignal.None, TestSignal.Calibrate, TestSignal.Measure, TestSignal.Retrieve, TestSignal.Abort
+            Case TestSignal.None, TestSignal.Calibrate, TestSignal.Measure, TestSignal.Retrieve, TestSignal.Stop
 
                 _statusMessage = "Illegal signal in None State: " & signal.ToString
                 Me.statusStatusBarPanel.Text = _statusMessage : Gopher.LogWarningDeveloperMessage(_statusMessage)
 
-            Case TestSignal.End
+            Case TestSignal.Exit
 
                 ' already in the none state
 
@@ -663,7 +663,7 @@ Partial Friend Class MainPanel
                 _statusMessage = "Not Calibrated."
                 ' The missing calibration is logged at warning level in the operational category,
                 ' in addition to the alert.
-                Me.LogMessage(Gopher.TraceLevelSwitch.TraceWarning, Support.IO.Category.Operational, _statusMessage)
+                Me.LogMessage(Gopher.TraceLevelSwitch.TraceWarning, Support.IO.Category.Warning, _statusMessage)
 
                 Me.captionToolBarButton.Text = "CALIBRATE Date.Now"
 
@@ -681,7 +681,7 @@ Partial Friend Class MainPanel
 
         Select Case signal
 
-            Case TestSignal.None, TestSignal.Start, TestSignal.Abort
+            Case TestSignal.None, TestSignal.Start, TestSignal.Stop
 
                 _statusMessage = "Illegal signal in Ready State: " & signal.ToString
                 Me.statusStatusBarPanel.Text = _statusMessage : Gopher.LogWarningDeveloperMessage(_statusMessage)
@@ -690,13 +690,13 @@ Partial Friend Class MainPanel
 
                 Me.enterCalibratingState()
 
-            Case TestSignal.End
+            Case TestSignal.Exit
 
                 ' Exiting the system goes back to none on both exit and the push pin.
                 Me.readyNoneTransition()
                 ' readyNoneTransition has left the state at None, so this dispatch reaches None's
                 ' no-op End and the chain stops.
-                Me.processStateTransition(TestSignal.End)
+                Me.processStateTransition(TestSignal.Exit)
 
             Case TestSignal.Measure
 
@@ -772,13 +772,13 @@ Partial Friend Class MainPanel
                 Gopher.Test.CurrentState = Gopher.Test.ReadyState
                 Me.processStateTransition(TestSignal.Calibrate)
 
-            Case TestSignal.End
+            Case TestSignal.Exit
 
                 ' Exiting goes through the ready state.
                 Gopher.Test.CurrentState = Gopher.Test.ReadyState
-                Me.processStateTransition(TestSignal.End)
+                Me.processStateTransition(TestSignal.Exit)
 
-            Case TestSignal.Abort
+            Case TestSignal.Stop
 
                 ' Aborting retrieval goes back to ready.
                 Gopher.Test.CurrentState = Gopher.Test.ReadyState
@@ -841,7 +841,7 @@ Partial Friend Class MainPanel
 
                 ' refresh the controls
 
-                Me.mcfRadioButton.Checked = (Gopher.Units.UserVolumeUnits = VolumeUnit.McfAt14PsiaAnd60Fahrenheit)
+                Me.mcfRadioButton.Checked = (Gopher.Units.UserVolumeUnits = VolumeUnit.MCF)
 
                 ' refresh the user options
                 Me.usingDirectMountOnlyCheckBox.Checked = Gopher.SreFileManager.UsingDirectMountOnly

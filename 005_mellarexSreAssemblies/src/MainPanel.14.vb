@@ -172,7 +172,7 @@ Partial Friend Class MainPanel
 
 				Else
 
-					Units.UserVolumeUnits = VolumeUnit.CubicFoot
+					Units.UserVolumeUnits = VolumeUnit.MMCF
 					Units.UserTimeUnits = TimeUnit.Day
 
 				End If
@@ -298,7 +298,7 @@ Partial Friend Class MainPanel
 				' Title and details are committed here only when the protocol is not Other;
 				' testTextBox_Validating still stores them on each valid edit regardless of
 				' protocol.
-				If Not Test.Protocol.Number = TestProtocol.Other Then
+				If Not Test.Protocol.Number = TestProtocol.None Then
 
 					Test.Title = testTitleTextBox.Text
 					Test.Details = testDetailsTextBox.Text

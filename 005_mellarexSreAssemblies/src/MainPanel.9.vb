@@ -373,10 +373,10 @@ Partial Friend Class MainPanel
         ' failure while reporting a failed read does not escape.
         Try
 
-            ' Fail is signalled only from the retrieve state; in other states only the messages
+            ' Stop is signalled only from the retrieve state; in other states only the messages
             ' below are produced.
             If Test.InRetrieveState Then
-                Me.processStateTransition(TestSignal.Fail)
+                Me.processStateTransition(TestSignal.Stop)
             End If
 
             ' Header.SreFile separates a recognised file that could not be read from a file that
