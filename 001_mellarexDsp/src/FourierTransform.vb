@@ -331,9 +331,9 @@ Public MustInherit Class FourierTransform
             ReDim Me._realCache(elementCount - 1)
             ReDim Me._imaginaryCache(elementCount - 1)
 
-            ' One step of 2*pi/N. Each table entry comes from rotating the previous one by this
+            ' One step of -2*pi/N. Each table entry comes from rotating the previous one by this
             ' angle instead of calling Cos and Sin for every entry.
-            angle = (2 * Math.PI) / Convert.ToDouble(elementCount) ' calculate the phase angle
+            angle = -(2 * Math.PI) / Convert.ToDouble(elementCount) ' calculate the phase angle
 
             cosinStep = Math.Cos(angle)
             sineStep = Math.Sin(angle)
@@ -350,9 +350,9 @@ Public MustInherit Class FourierTransform
             Do
 
                 ' Entries are filled from both ends, with the mirrored slot using cos(-a) = cos a
-                ' and sin(-a) = -sin a. For N = 4 the result is cosine [0, -1, 0, 1] and sine [1,
-                ' 0, -1, 0], so index j holds angle (j + 1) * 2*pi/N, one step ahead of
-                ' BuildDftTables.
+                ' and sin(-a) = -sin a. For N = 4 the result is cosine [0, -1, 0, 1] and sine [-1,
+                ' 0, 1, 0], so index j holds angle -(j + 1) * 2*pi/N, one step ahead of
+                ' BuildDftTables and negated.
                 cosine = cosine2 * cosinStep + sine2 * sineStep
                 sine = cosine2 * sineStep - sine2 * cosinStep
 

@@ -417,7 +417,7 @@ Partial Public Class MixedRadixFft
 
     ''' <summary>
     ''' Set by updateRotationFactors for the current stage and read by fft2, fft4 and applyRotation.
-    ''' _delta is the full step angle 2π / span.
+    ''' _delta is the full step angle −2π / span.
     ''' </summary>
     Private _cosineDelta As Double
     Private _delta As Double
@@ -493,14 +493,14 @@ Partial Public Class MixedRadixFft
     ''' <summary>
     ''' Sets the rotation step for a stage whose span before division is length. The cosine is
     ''' formed as 1 − 2·sin²(π / length), which keeps precision when the angle is tiny. A
-    ''' nonpositive length returns False and leaves the old values. Example length 12: _delta = π/6
+    ''' nonpositive length returns False and leaves the old values. Example length 12: _delta = −π/6
     ''' and _cosineDelta = cos(π/6).
     ''' </summary>
     Private Function updateRotationFactors(ByVal length As Integer) As Boolean
         If length <= 0 Then
             Return False
         End If
-        Dim halfDelta As Double = System.Math.PI / Convert.ToDouble(length)
+        Dim halfDelta As Double = -System.Math.PI / Convert.ToDouble(length)
         Me._delta = halfDelta + halfDelta
         Dim sineHalfDelta As Double = System.Math.Sin(halfDelta)
         Dim sineHalfDeltaSquared As Double = sineHalfDelta * sineHalfDelta
@@ -637,7 +637,7 @@ Partial Public Class MixedRadixFft
                 index = index - (previousSpan - 1)
                 ' Advances the starting rotation for the next offset by a recurrence on
                 ' _cosineDelta and _sineDelta.
-                cosineSuccessive = Me._cosineDelta * previousCosineSuccessive + Me._sineDelta * sineSuccessive
+                cosineSuccessive = Me._cosineDelta * previousCosineSuccessive - Me._sineDelta * sineSuccessive
                 sineSuccessive = Me._sineDelta * previousCosineSuccessive + Me._cosineDelta * sineSuccessive
                 ' 0.5/r² + 0.5 is a first-order estimate of 1/r for r near 1, so the
                 ' multiplication pulls the pair back to unit length and stops rounding drift from
@@ -858,7 +858,7 @@ Partial Public Class MixedRadixFft
                     index += 1
                     ' Advances the rotation by one step and renormalizes as in applyRotation, so
                     ' drift stays bounded across offsets.
-                    reDiff = (Me._cosineDelta * sumRe) + (Me._sineDelta * sumIm)
+                    reDiff = (Me._cosineDelta * sumRe) - (Me._sineDelta * sumIm)
                     imDiff = (Me._sineDelta * sumRe) + (Me._cosineDelta * sumIm)
                     rotationScale = 0.5 / (reDiff * reDiff + imDiff * imDiff) + 0.5
                     sumRe = reDiff * rotationScale
@@ -1023,7 +1023,7 @@ Partial Public Class MixedRadixFft
             '
             ' Collection of the products of the twiddle factors
             '
-            varpr2 = Me._cosineDelta * varpr + Me._sineDelta * varpi
+            varpr2 = Me._cosineDelta * varpr - Me._sineDelta * varpi
             varpi = Me._sineDelta * varpr + Me._cosineDelta * varpi
             varpr = varpr2
             ' W² = (pr² − pi²) + i·2·pr·pi by squaring W; W³ follows as W²·W.
@@ -1495,7 +1495,7 @@ Partial Public Class MixedRadixFft
     ''' Builds the cosine and sine tables for the DFT of the specified factor.
     ''' </summary>
     Public Function mlBuildDFTtables(ByVal vlSize As Integer) As Integer
-        ' Fills gfCosine and gfSine with multiples of the angle 2π / vlSize, so entry j holds cos
+        ' Fills gfCosine and gfSine with multiples of the angle −2π / vlSize, so entry j holds cos
         ' and sin of (j + 1) times that angle and the last entry holds (1, 0). The lower end is
         ' filled by rotation, and the upper end gets the same values with the sine negated,
         ' matching sin((n − m)θ) = −sin(mθ). Tables are rebuilt only when the size differs from
@@ -1512,7 +1512,7 @@ Partial Public Class MixedRadixFft
         Dim ilUpper As Integer
         If builtSize <> vlSize Then
             builtSize = vlSize
-            gfAngle = 8.0 * gfPiover4 / Convert.ToDouble(builtSize)
+            gfAngle = -8.0 * gfPiover4 / Convert.ToDouble(builtSize)
             gfCosStep = System.Math.Cos(gfAngle)
             gfSinStep = System.Math.Sin(gfAngle)
             ilUpper = builtSize - 1
@@ -1623,10 +1623,10 @@ Partial Public Class MixedRadixFft
     ''' </summary>
     Public Function mlSetRotationFactors(ByVal vlSize As Integer) As Integer
         ' gfCd = 2·sin²(π/n) equals 1 − cos(2π/n), so callers use 1 − gfCd as the cosine of the
-        ' step without losing precision at small angles. gfSd is sin(2π/n). A nonpositive size
+        ' step without losing precision at small angles. gfSd is sin(−2π/n). A nonpositive size
         ' leaves the old values. Always returns 0.
         If vlSize > 0 Then
-            gfPiOverN = 4.0 * gfPiover4 / Convert.ToDouble(vlSize)
+            gfPiOverN = -4.0 * gfPiover4 / Convert.ToDouble(vlSize)
             gf2PiOverN = 2.0 * gfPiOverN
             gfCd = System.Math.Sin(gfPiOverN)
             gfCd = 2.0 * gfCd * gfCd
@@ -1719,7 +1719,7 @@ Partial Public Class MixedRadixFft
                 gfSinSucc = gfPrevCos * gfSinSucc
                 gfCosSucc = gfPrevCos * gfCosSucc
             Loop While ilIndex <= ilLimit
-            ' Restarts from an exact Cos and Sin of (index − 1)·2π/n, or from the base step once
+            ' Restarts from an exact Cos and Sin of (index − 1)·(−2π/n), or from the base step once
             ' ilIndex has passed the span.
             If ilIndex < vlSpan Then
                 gfSinSucc = Convert.ToDouble(ilIndex - 1) * gf2PiOverN
