@@ -197,6 +197,10 @@ Partial Friend Class MainPanel
         ' Yields the rest of the time slice to other threads before the shutdown loop starts.
         Thread.Sleep(0)
 
+        ' Mono cancels the close when any control on any tab fails validation, where Windows
+        ' validates only the focused control; this handler validates the controls itself below.
+        e.Cancel = False
+
         Cursor.Current = Cursors.WaitCursor
         Try
 

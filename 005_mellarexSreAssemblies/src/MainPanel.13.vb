@@ -627,7 +627,11 @@ Partial Friend Class MainPanel
                 _statusMessage = "Ready to measure or retrieve"
                 Me.statusStatusBarPanel.Text = StatusMessage
             Else
+                ' The transition's own messages (the settings save) would replace the mode that
+                ' CanUseDevices put on the status bar, so it is put back.
+                Dim modeMessage As String = Me.statusStatusBarPanel.Text
                 Me.processStateTransition(TestSignal.Retrieve)
+                Me.statusStatusBarPanel.Text = modeMessage
             End If
 
             ' reading the arguments is not in the run 
