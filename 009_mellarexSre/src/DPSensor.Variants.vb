@@ -155,7 +155,7 @@ Partial Public Class DPSensor
     Me._epochDPAverages = FileManager.ReadDouble(reader)
     Me._epochSreAverages = FileManager.ReadSingle(reader)
     Me._dps = FileManager.ReadDouble(reader)
-    If Me._sreEpochCount > 0 AndAlso Me._epochSreAverages.Length = Me._epochCount Then
+    If Me._sreEpochCount > 0 AndAlso Me._sreSegmentCount > 0 AndAlso Me._epochSreAverages.Length = Me._epochCount Then
       Me.PopulateSegmentSres()
     End If
     If Me.Kind = SensorKind.Direct AndAlso manager.Test.Protocol.MeasuresSre Then
