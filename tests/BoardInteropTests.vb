@@ -17,32 +17,37 @@ Public Class BoardInteropTests
     ''' </summary>
     <Fact>
     Public Sub BufferDoneAndQueueDoneReachTheWrapperThroughItsOwnSink()
+        Dim setting As String = Environment.GetEnvironmentVariable("SRE_SIMULATED_BOARD")
         Environment.SetEnvironmentVariable("SRE_SIMULATED_BOARD", "boards=1;ch0=2.5,0,0,0")
-        Using control As New AxDTAcq32Lib.AxDTAcq32
-            CType(control, ComponentModel.ISupportInitialize).BeginInit()
-            CType(control, ComponentModel.ISupportInitialize).EndInit()
-            Dim buffersDone As Integer
-            Dim queueDone As New ManualResetEvent(False)
-            AddHandler control.BufferDone, Sub() Interlocked.Increment(buffersDone)
-            AddHandler control.QueueDone, Sub() queueDone.Set()
-            control.Board = "SimBoard0"
-            control.ListSize = 1
-            control.set_ChannelList(0, 0)
-            control.Frequency = 1000
-            Dim buffer As Integer = Manager.AllocateBuffer(50)
-            control.Queue = buffer
-            control.Config()
-            control.Start()
+        Try
+            Using control As New AxDTAcq32Lib.AxDTAcq32
+                CType(control, ComponentModel.ISupportInitialize).BeginInit()
+                CType(control, ComponentModel.ISupportInitialize).EndInit()
+                Dim buffersDone As Integer
+                Dim queueDone As New ManualResetEvent(False)
+                AddHandler control.BufferDone, Sub() Interlocked.Increment(buffersDone)
+                AddHandler control.QueueDone, Sub() queueDone.Set()
+                control.Board = "SimBoard0"
+                control.ListSize = 1
+                control.set_ChannelList(0, 0)
+                control.Frequency = 1000
+                Dim buffer As Integer = Manager.AllocateBuffer(50)
+                control.Queue = buffer
+                control.Config()
+                control.Start()
 
-            Assert.True(queueDone.WaitOne(5000))
-            Assert.Equal(1, buffersDone)
-            Assert.Equal(buffer, control.Queue)
-            Assert.Equal(0, control.Queue)
-            Dim data(49) As Short
-            Assert.Equal(50, Manager.FetchData(buffer, 50, data))
-            Assert.Equal(2.5, Manager.ToVoltage(data(49) And &HFFFF, control.Encoding, control.MinRange, control.MaxRange, control.Resolution), 3)
-            Manager.FreeBuffer(buffer)
-        End Using
+                Assert.True(queueDone.WaitOne(5000))
+                Assert.Equal(1, buffersDone)
+                Assert.Equal(buffer, control.Queue)
+                Assert.Equal(0, control.Queue)
+                Dim data(49) As Short
+                Assert.Equal(50, Manager.FetchData(buffer, 50, data))
+                Assert.Equal(2.5, Manager.ToVoltage(data(49) And &HFFFF, control.Encoding, control.MinRange, control.MaxRange, control.Resolution), 3)
+                Manager.FreeBuffer(buffer)
+            End Using
+        Finally
+            Environment.SetEnvironmentVariable("SRE_SIMULATED_BOARD", setting)
+        End Try
     End Sub
 
 End Class
