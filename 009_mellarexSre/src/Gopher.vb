@@ -9,12 +9,13 @@ Imports mellarex.Support.IO
 ''' Follows the singleton pattern: the program gets the one instance through GetInstance and
 ''' disposes of it on closing; all other members are shared.
 ''' </remarks>
-Public NotInheritable Class Gopher
+Public Class Gopher
   Inherits BaseClass
 
 #Region " CONSTRUCTION and CLEANUP "
 
-  Private Sub New()
+  ''' <summary>Protected so that the program's own gopher can expose these shared members as its own.</summary>
+  Protected Sub New()
     MyBase.New("Sre Gopher")
   End Sub
 

@@ -96,9 +96,12 @@ Public NotInheritable Class SimulatedInput
       ' fixed for the whole epoch.
       Dim closedPressure As Double = MeanDifferentialPressure + 2 * NoiseLevel * (uniformDeviate.NextDouble() - 0.5) + gleAmplitude - oscillationDeviate
 
-      With Test.RemoteMountSensor
-        .Outputs(i) = .CalibrationLine.TransductionLine.Y(Convert.ToSingle(closedPressure))
-      End With
+      ' The remote sensor has outputs only in a test that measures GLE.
+      If Test.Protocol.MeasuresGle Then
+        With Test.RemoteMountSensor
+          .Outputs(i) = .CalibrationLine.TransductionLine.Y(Convert.ToSingle(closedPressure))
+        End With
+      End If
 
       ' Sleep(0) gives up the rest of the time slice every 100 samples, so other ready threads can
       ' run during a long epoch.
