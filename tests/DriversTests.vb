@@ -4,6 +4,14 @@ Imports mellarex.Drivers.OpenLayers.Easy
 ''' <summary>010 Drivers.OpenLayers.Easy on the simulated board (setting: SRE_SIMULATED_BOARD).</summary>
 <Collection("Simulated board")>
 Public Class DriversTests
+    Implements IDisposable
+
+    ' The setting each test found, restored after it so later tests see one board again.
+    Private ReadOnly _setting As String = Environment.GetEnvironmentVariable("SRE_SIMULATED_BOARD")
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        UseBoard(_setting)
+    End Sub
 
     Private Shared Sub UseBoard(ByVal setting As String)
         Environment.SetEnvironmentVariable("SRE_SIMULATED_BOARD", setting)

@@ -1,6 +1,7 @@
 Imports mellarex.Sre
 Imports IniScriber = mellarex.Configuration.IniSettings.Scriber
 
+<Collection("Simulated board")>
 Public Class SreTests
 
     Private Shared Function tempFile(ByVal extension As String) As String
