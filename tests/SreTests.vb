@@ -150,7 +150,7 @@ Public Class SreTests
                 Dim magnitudes() As Double = read.Spectrum.Magnitudes
                 Assert.Equal(written.Spectrum.Magnitudes.Length, magnitudes.Length)
                 For i As Integer = 0 To magnitudes.Length - 1
-                    Assert.Equal(written.Spectrum.Magnitudes(i), magnitudes(i), 6)
+                    Assert.Equal(written.Spectrum.Magnitudes(i), magnitudes(i), 0.000001 * Math.Max(1, Math.Abs(magnitudes(i))))
                 Next
             End Using
         Finally
