@@ -622,7 +622,7 @@ Partial Friend Class MainPanel
     End Sub
 
     ''' <summary>
-    ''' On each timer tick, calibration produces a high calibration voltage and measuring generates
+    ''' On each timer tick, calibration produces a calibration voltage and measuring generates
     ''' simulated data and processes it as the next epoch. processAcquisitionSignal runs after every
     ''' tick, whatever the state.
     ''' </summary>
@@ -631,7 +631,13 @@ Partial Friend Class MainPanel
 
         If Test.InCalibratingState Then
 
-            Test.MakeHighCalibrationVoltage()
+            ' The span last asked for (a click on a ZERO or FULL SPAN voltage) gives the voltage,
+            ' shown and gating the measure buttons as the strip chart's cycle does with devices.
+            If Test.CalibrationSpan = Span.Zero Then Test.MakeLowCalibrationVoltage() Else Test.MakeHighCalibrationVoltage()
+            Me.directMountVoltageLabel.Text = Test.DirectMountSensor.CurrentOutputCaption
+            Me.directMountCurrentDPLabel.Text = Test.DirectMountSensor.CurrentMeasurandCaption
+            Me.lowPressureCalibrationButton.Enabled = Test.NearOrigin
+            Me.highPressureCalibrationButton.Enabled = Test.NearInsertion
 
         ElseIf Test.InMeasuringState Then
 

@@ -959,6 +959,9 @@ Partial Class MainPanel
             ' deactivate the strip chart form
             voltageStripChart.Enabled = False
 
+            ' in simulation the timer makes the calibration voltages (analogInputTimerEvent)
+            If gopher.UsingSimulation Then Me.simulationTimer.Interval = 500 : Me.simulationTimer.Start()
+
             ' The remote-mount group is enabled even when no remote sensor is used; only its
             ' update handler is conditional.
             Me.directMountCalGroupBox.Enabled = True

@@ -1380,6 +1380,8 @@ Partial Public Class DPSensor
         Gopher.LogShowWarning(StatusMessage)
       ElseIf Math.Abs(Me.CalibrationLine.ConversionLine.Insertion.Y - value) > tolerance Then
         Me.CalibrationLine.ConversionLine.Insertion.Y = value
+        ' the user line holds the span the measured points take, the accept compares and is saved
+        Me.CalibrationLine.UserCalibrationLine.Insertion.Y = value
       End If
     End Set
   End Property
