@@ -578,6 +578,8 @@ Partial Friend Class MainPanel
 
                 ' first parse the document and read the settings.
                 Gopher.SreFileManager.ReadSettings()
+                ' the flow captions follow the units just read
+                Me.applyFlowUnits()
 
             Else
 

@@ -1,0 +1,177 @@
+Imports System.Reflection
+Imports mellarex.Sre
+Imports mellarex.Sre.Assemblies
+
+''' <summary> Issue 7 jobs 1, 8 and 10: the SETTINGS tab, the messages and log, closing the window. </summary>
+<Collection("Main window")>
+Public Class JobSettingsTests
+
+    ''' <summary> Runs the body on a window thread, keeping the program's settings file as it was. </summary>
+    Private Shared Sub onWindowThread(ByVal body As Action)
+        Dim settings As String = FileManager.SettingsFilePathName
+        Dim saved As String = If(IO.File.Exists(settings), IO.File.ReadAllText(settings), Nothing)
+        Dim failure As Exception = Nothing
+        Dim thread As New Threading.Thread(Sub()
+                                               Try
+                                                   body()
+                                               Catch ex As Exception
+                                                   failure = ex
+                                               Finally
+                                                   If MainPanel.Instantiated Then MainPanel.DefInstance.Close()
+                                                   mellarex.Sre.Gopher.GetInstance.Dispose()
+                                                   If saved IsNot Nothing Then IO.File.WriteAllText(settings, saved)
+                                               End Try
+                                           End Sub)
+        thread.SetApartmentState(Threading.ApartmentState.STA)
+        thread.Start()
+        thread.Join()
+        If failure IsNot Nothing Then Throw New Exception(failure.ToString(), failure)
+    End Sub
+
+    ''' <summary> Starts the window as Startup.Main does, without devices, the licence file declined. </summary>
+    Private Shared Function startWindow() As MainPanel
+        GetType(LicenseManager).GetField("_userAborted", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(mellarex.Sre.Gopher.Licenser, True)
+        mellarex.Sre.Gopher.AppConfigScriber.Key = "Use Devices"
+        mellarex.Sre.Gopher.AppConfigScriber.Value = False
+        mellarex.Sre.Assemblies.Gopher.AddTraceListeners()
+        Dim gopher As mellarex.Sre.Assemblies.Gopher = mellarex.Sre.Assemblies.Gopher.GetInstance
+        Dim panel As MainPanel = MainPanel.DefInstance
+        panel.Show()
+        Application.DoEvents()
+        Return panel
+    End Function
+
+    ''' <summary> Runs the window's Validating handler of the box as leaving it does; True when refused. </summary>
+    Private Shared Function refused(ByVal panel As MainPanel, ByVal handler As String, ByVal box As TextBox, ByVal text As String) As Boolean
+        box.Text = text
+        Dim e As New ComponentModel.CancelEventArgs()
+        GetType(MainPanel).GetMethod(handler, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(panel, New Object() {box, e})
+        Return e.Cancel
+    End Function
+
+    <Fact>
+    Public Sub SettingsTypedInAreCheckedWrittenAndShownAgainAfterARestart()
+        onWindowThread(Sub()
+                           Dim panel As MainPanel = startWindow()
+                           panel.modeToolBarButton.DropDownMenu.MenuItems(0).PerformClick()
+                           panel.settingsTabControl.SelectedTab = panel.stationTabPage
+                           Assert.True(refused(panel, "stationNumberTextBox_Validating", panel.stationNumberTextBox, "ST/7"))
+                           Assert.False(refused(panel, "stationNumberTextBox_Validating", panel.stationNumberTextBox, "ST-7"))
+                           panel.settingsTabControl.SelectedTab = panel.optionsSttingsTabPage
+                           panel.optionsTabControl.SelectedTab = panel.programOptionsTabPage
+                           panel.mcfRadioButton.Checked = True
+                           panel.settingsTabControl.SelectedTab = panel.meterTabPage
+                           Assert.Contains("[MCF/DAY]", panel.meterFlowRateTextBoxLabel.Text)
+                           panel.meterFlowRateTextBox.Text = "20000"
+                           panel.meterFlowingPressureTextBox.Text = "1500"
+                           Assert.False(refused(panel, "orificeCoefficientCalculation_Validating", panel.meterDPTextBox, "50"))
+                           ' 20000 MCF/day is 833333 cubic feet an hour, over the root of 1500 psig by 50 inH2O
+                           Assert.Equal(3042.9, Double.Parse(panel.meterOrificeCoefficientTextBox.Text, Globalization.CultureInfo.InvariantCulture), 1)
+                           panel.meterNumberTextBox.Text = "M-22"
+                           panel.settingsTabControl.SelectedTab = panel.stationTabPage
+                           panel.Close()
+                           mellarex.Sre.Gopher.GetInstance.Dispose()
+
+                           panel = startWindow()
+                           panel.settingsTabControl.SelectedTab = panel.meterTabPage
+                           Assert.Equal("M-22", panel.meterNumberTextBox.Text)
+                           Assert.Equal("20000.00", panel.meterFlowRateTextBox.Text)
+                           Assert.Contains("[MCF/DAY]", panel.meterFlowRateTextBoxLabel.Text)
+                           Assert.Equal(3042.9, Double.Parse(panel.meterOrificeCoefficientTextBox.Text, Globalization.CultureInfo.InvariantCulture), 1)
+                           panel.settingsTabControl.SelectedTab = panel.stationTabPage
+                           Assert.Equal("ST-7", panel.stationNumberTextBox.Text)
+                       End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub EntriesTheHandlersRefuseAreHeldInTheirBoxes()
+        onWindowThread(Sub()
+                           Dim panel As MainPanel = startWindow()
+                           panel.modeToolBarButton.DropDownMenu.MenuItems(0).PerformClick()
+                           Assert.True(refused(panel, "meterNumberTextBox_Validating", panel.meterNumberTextBox, "M?1"))
+                           Assert.True(refused(panel, "meterNumberTextBox_Validating", panel.meterNumberTextBox, "  "))
+                           Assert.True(refused(panel, "operatorTextBox_Validating", panel.operatorNameTextBox, " "))
+                           Assert.True(refused(panel, "numeric_Validating", panel.stationGasPriceTextBox, "abc"))
+                           Assert.False(refused(panel, "numeric_Validating", panel.testSessionDurationTextBox, "60"))
+                           Assert.Equal(60.0F, mellarex.Sre.Gopher.Test.Duration)
+                           ' a coefficient is computed only from three numbers
+                           Dim coefficient As String = panel.meterOrificeCoefficientTextBox.Text
+                           panel.meterFlowingPressureTextBox.Text = "1500"
+                           panel.meterDPTextBox.Text = "50"
+                           Assert.True(refused(panel, "orificeCoefficientCalculation_Validating", panel.meterFlowRateTextBox, "lots"))
+                           Assert.Equal(coefficient, panel.meterOrificeCoefficientTextBox.Text)
+                       End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub DescriptionDirectMountOnlyAndDataFolderOptionsApply()
+        onWindowThread(Sub()
+                           Dim panel As MainPanel = startWindow()
+                           Dim test As Test = mellarex.Sre.Gopher.Test
+                           panel.modeToolBarButton.DropDownMenu.MenuItems(0).PerformClick()
+                           test.Protocol.Number = TestProtocol.SreTest
+                           panel.settingsTabControl.SelectedTab = panel.testSettingTabPage
+                           panel.testTitleTextBox.Text = "my title"
+                           panel.restoreDefaultDescriptionButton.PerformClick()
+                           Assert.Equal(test.Protocol.ConfigTestTitle, test.Title)
+                           Assert.Equal(test.Protocol.ConfigTestTitle, panel.testTitleTextBox.Text)
+
+                           panel.settingsTabControl.SelectedTab = panel.optionsSttingsTabPage
+                           panel.optionsTabControl.SelectedTab = panel.programOptionsTabPage
+                           Dim files As FileManager = mellarex.Sre.Gopher.SreFileManager
+                           Dim directOnly As Boolean = files.UsingDirectMountOnly
+                           panel.usingDirectMountOnlyCheckBox.Checked = Not directOnly
+                           Assert.Equal(Not directOnly, files.UsingDirectMountOnly)
+                           panel.usingDirectMountOnlyCheckBox.Checked = directOnly
+                           Assert.Equal(directOnly, files.UsingDirectMountOnly)
+                           Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "sre" & Guid.NewGuid.ToString("N"))
+                           IO.Directory.CreateDirectory(folder)
+                           Try
+                               panel.parentDataFolderLabel.Text = folder
+                               panel.settingsTabControl.SelectedTab = panel.operatorTabPage
+                               Assert.Equal(folder, files.ParentDataFolderPathName)
+                               panel.settingsTabControl.SelectedTab = panel.optionsSttingsTabPage
+                               panel.parentDataFolderLabel.Text = IO.Path.Combine(folder, "missing")
+                               panel.settingsTabControl.SelectedTab = panel.operatorTabPage
+                               Assert.Equal(folder, files.ParentDataFolderPathName)
+                           Finally
+                               IO.Directory.Delete(folder, True)
+                           End Try
+                       End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub MessagesAreListedOnTheMessagesTabAndWrittenToTheLogFile()
+        onWindowThread(Sub()
+                           Dim panel As MainPanel = startWindow()
+                           Dim message As String = "pressure check " & Guid.NewGuid.ToString("N")
+                           mellarex.Sre.Assemblies.Gopher.logMessage(True, mellarex.Support.IO.Category.Warning, message)
+                           Assert.Contains("w. " & message, panel.notesMessageList.MessagesTextBox.Lines(0))
+                           Assert.Equal(message, panel.warningEnunciator.GetError(panel.mainTabControl))
+                           panel.mainTabControl.SelectedTab = panel.messagesTabPage
+                           Assert.Equal(String.Empty, panel.warningEnunciator.GetError(panel.mainTabControl))
+                           Dim log As String = mellarex.Sre.Assemblies.Gopher.LogWriter.FilePathName
+                           Assert.Equal("Logs", IO.Path.GetFileName(IO.Path.GetDirectoryName(log)))
+                           Assert.Contains("Warning, " & message, IO.File.ReadAllText(log))
+                       End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ClosingTheWindowDuringATestStopsItAndSavesTheSettings()
+        onWindowThread(Sub()
+                           Dim panel As MainPanel = startWindow()
+                           Dim test As Test = mellarex.Sre.Gopher.Test
+                           panel.modeToolBarButton.DropDownMenu.MenuItems(0).PerformClick()
+                           test.Protocol.Number = TestProtocol.SreTest
+                           GetType(MainPanel).GetMethod("enterMeasuringState", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(panel, Nothing)
+                           Assert.True(test.InMeasuringState)
+                           Dim name As String = "Operator " & Guid.NewGuid.ToString("N").Substring(0, 8)
+                           mellarex.Sre.Gopher.User.Name = name
+                           panel.Close()
+                           Assert.True(test.InNoneState)
+                           Assert.False(CType(GetType(MainPanel).GetProperty("simulationTimer", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(panel), Timer).Enabled)
+                           Assert.Contains("Name=" & name, IO.File.ReadAllText(FileManager.SettingsFilePathName))
+                       End Sub)
+    End Sub
+
+End Class
