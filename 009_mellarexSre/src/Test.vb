@@ -1146,7 +1146,7 @@ Partial Public Class Test
       ' 10.5 / 60 = 0.175 Hz against the 105 seconds needed for 0.1 Hz.
       If Me._protocol.MeasuresSre AndAlso (Me._duration < Me.DesiredTestDuration) Then
         Dim frequencyResolution As Single = Convert.ToSingle(segmentsToAverage / Me._duration)
-        Dim format As String = "Warning! The {0:0} seconds duration selected for this test allows estimating the pulsation frequency to {1:#0.0#} Hz accuracy.  LORNERIO recommends 0.1 Hz, which requires {2} seconds Int64 test.  Select CANCEL to exit and select a new test duration from the Test Settings Tab or OK to proceed with the current test duration."
+        Dim format As String = "Warning! The {0:0} seconds duration selected for this test allows estimating the pulsation frequency to {1:#0.0#} Hz accuracy.  LORNERIO recommends 0.1 Hz, which requires {2} seconds long test.  Select CANCEL to exit and select a new test duration from the Test Settings Tab or OK to proceed with the current test duration."
         Return String.Format(Gopher.CultureInfo, format, Me._duration, frequencyResolution, Me.DesiredTestDuration)
       Else
         Return String.Empty

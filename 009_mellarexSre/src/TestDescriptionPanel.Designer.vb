@@ -131,7 +131,7 @@ Partial Class TestDescriptionPanel
         Me.restoreDefaultFullDescriptionButton.Size = New System.Drawing.Size(248, 23)
         Me.restoreDefaultFullDescriptionButton.TabIndex = 10
         Me.restoreDefaultFullDescriptionButton.Text = "RESTORE DEFAULT &DESCRIPTION"
-        Me.tipsTooltip.SetToolTip(Me.restoreDefaultFullDescriptionButton, "Click to restore the default Int64 description for this test.")
+        Me.tipsTooltip.SetToolTip(Me.restoreDefaultFullDescriptionButton, "Click to restore the default long description for this test.")
         Me.VisualStyleProvider1.SetVisualStyleSupport(Me.restoreDefaultFullDescriptionButton, True)
         '
         'testDetailsTextBoxLabel
