@@ -99,6 +99,9 @@ Partial Friend Class MainPanel
                 Me.peakFrequencyLabel.Text = .Spectrum.PeakFrequencyCaption
                 Me.peakAmplitudeLabel.Text = .Spectrum.PeakAmplitudeCaption
             End With
+            ' the final (scaled) spectrum, as a retrieved file shows it
+            Gopher.SpectrumChart.UpdateData()
+            Me.SpectrumChartPanel.Invalidate()
         End If
 
         If Gopher.Test.Protocol.MeasuresGle Then

@@ -216,7 +216,7 @@ Partial Public Class DPSensor
       Copy(values, voltages)
     ElseIf manager.Header.SreFileVersion6 Then
       ' in version 6.0 and higher, measurand values are written in single precision.
-      voltages = FileManager.ReadSingle(reader, Me.EpochSampleCount)
+      voltages = FileManager.ReadSingle(reader, Me.EpochSampleCount, True)
     End If
 
     ' The voltages become this sensor's Outputs, which the default indexer and the conversion to

@@ -181,12 +181,12 @@ Public Class TestDescriptionPanel
 
         Else
 
-            DialogResult = DialogResult.OK
-            ' These copies must come before Close, because Closing disposes _protocol and sets it
-            ' to Nothing.
+            ' These copies must come before Close and the DialogResult (which closes a modal form
+            ' under Mono), because Closing disposes _protocol and sets it to Nothing.
             Gopher.Test.Protocol.Number = _protocol.Number
             Gopher.Test.Title = testTitleTextBox.Text
             Gopher.Test.Details = testDetailsTextBox.Text
+            DialogResult = DialogResult.OK
             Me.Close()
 
         End If
