@@ -150,6 +150,8 @@ Public Class JobMeasureRetrieveTests
                                Assert.True(panel.modeToolBarButton.DropDownMenu.MenuItems(0).Enabled)
                            End Sub)
         Finally
+            mellarex.Sre.Gopher.AppConfigScriber.Key = "Use Devices"
+            mellarex.Sre.Gopher.AppConfigScriber.Value = False
             Environment.SetEnvironmentVariable("SRE_SIMULATED_BOARD", board)
         End Try
     End Sub
