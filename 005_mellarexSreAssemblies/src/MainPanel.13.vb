@@ -365,6 +365,9 @@ Partial Friend Class MainPanel
     ''' </summary>
     Private Sub processCalibratingStateTransitions(ByVal signal As TestSignal)
 
+        ' Both legal signals leave calibrating, where the simulation timer made the voltages.
+        If signal = TestSignal.Exit OrElse signal = TestSignal.Stop Then Me.simulationTimer.Stop()
+
         Select Case signal
 
             Case TestSignal.None, TestSignal.Calibrate, TestSignal.Measure, TestSignal.Retrieve, TestSignal.Start

@@ -237,7 +237,9 @@ Public NotInheritable Class Manager
             End If
         Next
 
-        Return True
+        ' Mono's ContainerControl.Validate validates nothing; ValidateChildren checks the enabled,
+        ' visible controls, those the loop above can focus.
+        Return validatedContainerControl.ValidateChildren(ValidationConstraints.Enabled Or ValidationConstraints.Visible)
 
     End Function
 
