@@ -501,17 +501,8 @@ Public Class SreReport
         ' handle report page stated event.
         RaiseEvent ReportPageStated(Me, e)
 
-        ' The title and subtitle come from the report at index PageNumber - 1, and only when the
-        ' list holds at least that many reports.
         Dim pageNumber As Integer = e.PageNumber
         Dim report As TestReport
-        ' Checking PageNumber above zero keeps the index from going below zero.
-        If Not Me._testReports Is Nothing AndAlso Me._testReports.Count >= pageNumber AndAlso e.PageNumber > 0 Then
-            report = Me.ReportAt(pageNumber - 1)
-            Me.titleHeading.Appearance.Text = report.Protocol.ConfigName
-            Me.subTitleHeading.Appearance.Text = String.Format(Gopher.CultureInfo, "Station #{0}, Meter #{1}", _
-                Gopher.Station.Number, Gopher.Meter.Number)
-        End If
 
         ' Page 1 is always the cover page drawn by printBody, whatever reports are held.
         If e.PageNumber = 1 Then
@@ -539,6 +530,16 @@ Public Class SreReport
                 ' handle reading files etc.
                 report.OnPrintPageBodyStart(e)
             End If
+        End If
+
+        ' The title and subtitle come from the report drawn on this page (the first on the cover),
+        ' set after its body has read its file, since the reports share the test's protocol.
+        ' Checking PageNumber above zero keeps the index from going below zero.
+        If Not Me._testReports Is Nothing AndAlso Me._testReports.Count >= pageNumber AndAlso e.PageNumber > 0 Then
+            report = Me.ReportAt(pageNumber - 1)
+            Me.titleHeading.Appearance.Text = report.Protocol.ConfigName
+            Me.subTitleHeading.Appearance.Text = String.Format(Gopher.CultureInfo, "Station #{0}, Meter #{1}", _
+                Gopher.Station.Number, Gopher.Meter.Number)
         End If
     End Sub
 

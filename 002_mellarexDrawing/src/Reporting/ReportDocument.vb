@@ -79,11 +79,21 @@ Namespace Reporting
             If preview Then
                 Using dialog As New PrintPreviewDialog
                     dialog.Document = Me
+                    ' Mono's preview dialog (a ToolBar, not a ToolStrip) leaves its print button undone
+                    For Each bar As ToolBar In dialog.Controls.OfType(Of ToolBar)()
+                        AddHandler bar.ButtonClick, Sub(sender, e) If e.Button Is bar.Buttons(0) Then Me.printOnPrinter()
+                    Next
                     dialog.ShowDialog()
                 End Using
             Else
                 MyBase.Print()
             End If
+        End Sub
+
+        ''' <summary>Prints the previewed report on the printer (the preview left its own controller on it).</summary>
+        Private Sub printOnPrinter()
+            Me.PrintController = New StandardPrintController()
+            MyBase.Print()
         End Sub
 
         Protected Overrides Sub OnBeginPrint(ByVal e As PrintEventArgs)

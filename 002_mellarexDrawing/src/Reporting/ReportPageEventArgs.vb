@@ -49,7 +49,12 @@ Namespace Reporting
                 Case Else
                     x = Me._currentX
             End Select
-            Me.Graphics.DrawString(text, font, brush, x, Me._currentY)
+            ' drawn at the origin of a translation: Mono's printer graphics takes the text's own
+            ' coordinates for points, not for hundredths of an inch as it takes a translation
+            Dim state As Drawing2D.GraphicsState = Me.Graphics.Save()
+            Me.Graphics.TranslateTransform(x, Me._currentY)
+            Me.Graphics.DrawString(text, font, brush, 0, 0)
+            Me.Graphics.Restore(state)
         End Sub
 
         ''' <summary>
@@ -69,7 +74,10 @@ Namespace Reporting
                     Case Else
                         format.Alignment = StringAlignment.Near
                 End Select
-                Me.Graphics.DrawString(text, font, brush, area, format)
+                Dim state As Drawing2D.GraphicsState = Me.Graphics.Save()
+                Me.Graphics.TranslateTransform(area.X, area.Y)
+                Me.Graphics.DrawString(text, font, brush, New RectangleF(PointF.Empty, area.Size), format)
+                Me.Graphics.Restore(state)
             End Using
         End Sub
 
