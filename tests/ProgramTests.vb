@@ -1,10 +1,26 @@
 Imports System.Reflection
 Imports mellarex.Sre
 Imports mellarex.Sre.Assemblies
+Imports Xunit.Abstractions
+
+<Assembly: TestCollectionOrderer("SreStation.Tests.MainWindowLast", "SreStation.Tests")>
 
 ''' <summary> The main window shares the Sre Gopher's test with other tests, so it runs alone. </summary>
 <CollectionDefinition("Main window", DisableParallelization:=True)>
 Public Class MainWindowCollection
+End Class
+
+''' <summary>
+''' Runs the main window's collection last: as in the program, its log route and a form made for a
+''' late message stay attached to the Sre Gopher, whose file manager the other tests share.
+''' </summary>
+Public Class MainWindowLast
+    Implements ITestCollectionOrderer
+
+    Public Function OrderTestCollections(ByVal collections As IEnumerable(Of ITestCollection)) As IEnumerable(Of ITestCollection) Implements ITestCollectionOrderer.OrderTestCollections
+        Return collections.OrderBy(Function(c) c.DisplayName.Contains("Main window"))
+    End Function
+
 End Class
 
 <Collection("Main window")>
