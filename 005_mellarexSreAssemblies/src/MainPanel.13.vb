@@ -146,7 +146,7 @@ Partial Friend Class MainPanel
 #Region " FORM CONTROL EVENT HANDLERS "
 
     ''' <summary>
-    ''' Checking the box sends Calibrate and unchecking it sends Abort. The InCalibratingState tests
+    ''' Checking the box sends Calibrate and unchecking it sends Stop. The InCalibratingState tests
     ''' stop a check change that already matches the state from sending the signal again. No signal
     ''' is sent in the None state or while the box is disabled, but the caption below is still
     ''' updated.
@@ -323,8 +323,8 @@ Partial Friend Class MainPanel
     ''' <summary>
     ''' Select Case True runs the first state predicate that is True, so the order of the cases
     ''' decides which handler wins; a signal is dropped if no state matches. Handlers often set a
-    ''' new state and call this method again. For example, End in Retrieve sets Ready and dispatches
-    ''' again; Ready runs readyNoneTransition, which sets None; the final End in None does nothing,
+    ''' new state and call this method again. For example, Exit in Retrieve sets Ready and dispatches
+    ''' again; Ready runs readyNoneTransition, which sets None; the final Exit in None does nothing,
     ''' which ends the chain.
     ''' </summary>
     Private Sub processStateTransition(ByVal signal As TestSignal)
@@ -360,7 +360,7 @@ Partial Friend Class MainPanel
     End Sub
 
     ''' <summary>
-    ''' In the calibrating state only End and Abort are accepted; every other signal is logged as a
+    ''' In the calibrating state only Exit and Stop are accepted; every other signal is logged as a
     ''' developer warning and leaves the state unchanged.
     ''' </summary>
     Private Sub processCalibratingStateTransitions(ByVal signal As TestSignal)
@@ -375,14 +375,14 @@ Partial Friend Class MainPanel
                 _statusMessage = "Illegal signal in Calibrating State: " & signal.ToString
                 Me.statusStatusBarPanel.Text = _statusMessage : Gopher.LogWarningDeveloperMessage(_statusMessage)
 
-            ' End steps to Ready and is dispatched again, so Ready's End case runs
+            ' Exit steps to Ready and is dispatched again, so Ready's Exit case runs
             ' readyNoneTransition and the test ends in None.
             Case TestSignal.Exit
 
                 Gopher.Test.CurrentState = Gopher.Test.ReadyState
                 Me.processStateTransition(TestSignal.Exit)
 
-            ' Abort only returns to Ready, with no further dispatch and no save.
+            ' Stop only returns to Ready, with no further dispatch and no save.
             Case TestSignal.Stop
 
                 Gopher.Test.CurrentState = Gopher.Test.ReadyState
@@ -392,7 +392,7 @@ Partial Friend Class MainPanel
     End Sub
 
     ''' <summary>
-    ''' Measure re-runs refreshProtocol and stays in the Measure state. Calibrate, End and Retrieve
+    ''' Measure re-runs refreshProtocol and stays in the Measure state. Calibrate, Exit and Retrieve
     ''' first step to Ready and dispatch again, so Ready's handling runs for them. Start enters
     ''' measuring only when promptStarting returns True.
     ''' </summary>
@@ -440,7 +440,7 @@ Partial Friend Class MainPanel
                 ' the overall timer as well as start a new rest timer.
                 If Me.promptStarting Then Me.enterMeasuringState()
 
-            ' Abort drops to Ready without another dispatch.
+            ' Stop drops to Ready without another dispatch.
             Case TestSignal.Stop
 
                 Gopher.Test.CurrentState = Gopher.Test.ReadyState
@@ -450,7 +450,7 @@ Partial Friend Class MainPanel
     End Sub
 
     ''' <summary>
-    ''' In the measuring state only End and Abort are accepted; every other signal is logged as
+    ''' In the measuring state only Exit and Stop are accepted; every other signal is logged as
     ''' illegal.
     ''' </summary>
     Private Sub processMeasuringStateTransitions(ByVal signal As TestSignal)
@@ -464,7 +464,7 @@ Partial Friend Class MainPanel
 
             Case TestSignal.Exit 'done: when the measure timer has expired
 
-                ' EndAcquisition is processed before End is dispatched again, so the acquisition
+                ' The acquisition signal Exit is processed before Exit is dispatched again, so the acquisition
                 ' handling runs while the state is still Measuring. The second dispatch is handled
                 ' by whatever state that processing leaves.
                 Me.processAcquisitionSignal(AcquisitionSignal.Exit)
@@ -472,7 +472,7 @@ Partial Friend Class MainPanel
 
             Case TestSignal.Stop
 
-                ' Abort has three paths. With no analog input, the data are saved at once, the
+                ' Stop has three paths. With no analog input, the data are saved at once, the
                 ' state returns to Measure and settings are written. With input running, only
                 ' Gopher.AcquisitionSignal is set to StopAcquisition, and the state is not changed
                 ' here. With input present but stopped, StopAcquisition is processed straight
@@ -518,7 +518,7 @@ Partial Friend Class MainPanel
 
     ''' <summary>
     ''' In the None state only Start does work, running the full transition and reading settings
-    ''' from disk. End is a deliberate no-op that ends the End chains started in the other states.
+    ''' from disk. Exit is a deliberate no-op that ends the Exit chains started in the other states.
     ''' </summary>
     Private Sub processNoneStateTransitions(ByVal signal As TestSignal)
 
@@ -565,7 +565,7 @@ Partial Friend Class MainPanel
         Me.startStopButtonVisible = False
 
         ' On a license mismatch only the caption changes and the state stays None, so later
-        ' signals other than Start and End are reported as illegal.
+        ' signals other than Start and Exit are reported as illegal.
         If Not LicenseManager.LicensedToCurrentVersion(False) Then
 
             Me.captionToolBarButton.Text = "License mismatch with current version"
@@ -683,7 +683,7 @@ Partial Friend Class MainPanel
     End Sub
     ''' <summary>
     ''' From Ready, Calibrate enters calibrating, Measure only sets the Measure state, and Retrieve
-    ''' stops strip charting before setting Retrieve. End saves and drops to None; Start and Abort
+    ''' stops strip charting before setting Retrieve. Exit saves and drops to None; Start and Stop
     ''' are illegal here.
     ''' </summary>
     Private Sub processReadyStateTransitions(ByVal signal As TestSignal)
@@ -704,7 +704,7 @@ Partial Friend Class MainPanel
                 ' Exiting the system goes back to none on both exit and the push pin.
                 Me.readyNoneTransition()
                 ' readyNoneTransition has left the state at None, so this dispatch reaches None's
-                ' no-op End and the chain stops.
+                ' no-op Exit and the chain stops.
                 Me.processStateTransition(TestSignal.Exit)
 
             Case TestSignal.Measure
@@ -762,7 +762,7 @@ Partial Friend Class MainPanel
     End Sub
 
     ''' <summary>
-    ''' From Retrieve, Calibrate and End both go through Ready and dispatch again. Abort returns to
+    ''' From Retrieve, Calibrate and Exit both go through Ready and dispatch again. Stop returns to
     ''' Ready and restarts the strip charting that Ready's Retrieve case had stopped. Illegal
     ''' signals are logged as user warnings here, not developer warnings.
     ''' </summary>
