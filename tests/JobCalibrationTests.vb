@@ -31,31 +31,10 @@ Public Class JobCalibrationTests
         If failure IsNot Nothing Then Throw New Exception(failure.ToString(), failure)
     End Sub
 
-    ''' <summary> Starts the window as Startup.Main does, without devices, the licence file declined. </summary>
-    Private Shared Function startWindow() As MainPanel
-        GetType(LicenseManager).GetField("_userAborted", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(mellarex.Sre.Gopher.Licenser, True)
-        mellarex.Sre.Gopher.AppConfigScriber.Key = "Use Devices"
-        mellarex.Sre.Gopher.AppConfigScriber.Value = False
-        mellarex.Sre.Assemblies.Gopher.AddTraceListeners()
-        Dim gopher As mellarex.Sre.Assemblies.Gopher = mellarex.Sre.Assemblies.Gopher.GetInstance
-        Dim panel As MainPanel = MainPanel.DefInstance
-        panel.Show()
-        Application.DoEvents()
-        Return panel
-    End Function
-
     Private Shared Sub restart(ByRef panel As MainPanel)
         panel.Close()
         mellarex.Sre.Gopher.GetInstance.Dispose()
         panel = startWindow()
-    End Sub
-
-    Private Shared Sub pump(ByVal seconds As Double)
-        Dim until As Date = Date.Now.AddSeconds(seconds)
-        Do While Date.Now < until
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
-        Loop
     End Sub
 
     ''' <summary> Runs a handler of the window with no event arguments of its own, as a click on a label does. </summary>

@@ -6,41 +6,6 @@ Imports mellarex.Sre.Assemblies
 <Collection("Main window")>
 Public Class JobSettingsTests
 
-    ''' <summary> Runs the body on a window thread, keeping the program's settings file as it was. </summary>
-    Private Shared Sub onWindowThread(ByVal body As Action)
-        Dim settings As String = FileManager.SettingsFilePathName
-        Dim saved As String = If(IO.File.Exists(settings), IO.File.ReadAllText(settings), Nothing)
-        Dim failure As Exception = Nothing
-        Dim thread As New Threading.Thread(Sub()
-                                               Try
-                                                   body()
-                                               Catch ex As Exception
-                                                   failure = ex
-                                               Finally
-                                                   If MainPanel.Instantiated Then MainPanel.DefInstance.Close()
-                                                   mellarex.Sre.Gopher.GetInstance.Dispose()
-                                                   If saved IsNot Nothing Then IO.File.WriteAllText(settings, saved)
-                                               End Try
-                                           End Sub)
-        thread.SetApartmentState(Threading.ApartmentState.STA)
-        thread.Start()
-        thread.Join()
-        If failure IsNot Nothing Then Throw New Exception(failure.ToString(), failure)
-    End Sub
-
-    ''' <summary> Starts the window as Startup.Main does, without devices, the licence file declined. </summary>
-    Private Shared Function startWindow() As MainPanel
-        GetType(LicenseManager).GetField("_userAborted", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(mellarex.Sre.Gopher.Licenser, True)
-        mellarex.Sre.Gopher.AppConfigScriber.Key = "Use Devices"
-        mellarex.Sre.Gopher.AppConfigScriber.Value = False
-        mellarex.Sre.Assemblies.Gopher.AddTraceListeners()
-        Dim gopher As mellarex.Sre.Assemblies.Gopher = mellarex.Sre.Assemblies.Gopher.GetInstance
-        Dim panel As MainPanel = MainPanel.DefInstance
-        panel.Show()
-        Application.DoEvents()
-        Return panel
-    End Function
-
     ''' <summary> Runs the window's Validating handler of the box as leaving it does; True when refused. </summary>
     Private Shared Function refused(ByVal panel As MainPanel, ByVal handler As String, ByVal box As TextBox, ByVal text As String) As Boolean
         box.Text = text

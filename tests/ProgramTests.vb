@@ -23,11 +23,16 @@ Public Class MainWindowLast
 
 End Class
 
-<Collection("Main window")>
-Public Class ProgramTests
+''' <summary> The main window as Startup.Main runs it, shared by the tests of the program's jobs. </summary>
+Friend Module MainWindow
 
-    ''' <summary> Runs the body on a thread of its own, where the window lives and its messages are pumped. </summary>
-    Private Shared Sub onWindowThread(ByVal body As Action)
+    ''' <summary>
+    ''' Runs the body on a thread of its own, where the window lives and its messages are pumped,
+    ''' keeping the program's settings file as it was.
+    ''' </summary>
+    Friend Sub onWindowThread(ByVal body As Action)
+        Dim settings As String = FileManager.SettingsFilePathName
+        Dim saved As String = If(IO.File.Exists(settings), IO.File.ReadAllText(settings), Nothing)
         Dim failure As Exception = Nothing
         Dim thread As New Threading.Thread(Sub()
                                                Try
@@ -38,6 +43,7 @@ Public Class ProgramTests
                                                    ' as Startup.Main ends: the window closes, then the gophers are disposed
                                                    If MainPanel.Instantiated Then MainPanel.DefInstance.Close()
                                                    mellarex.Sre.Gopher.GetInstance.Dispose()
+                                                   If saved IsNot Nothing Then IO.File.WriteAllText(settings, saved)
                                                End Try
                                            End Sub)
         thread.SetApartmentState(Threading.ApartmentState.STA)
@@ -47,13 +53,13 @@ Public Class ProgramTests
     End Sub
 
     ''' <summary>
-    ''' Starts the window as Startup.Main does, configured for no devices, with the user declining
-    ''' the licence file the program asks for.
+    ''' Starts the window as Startup.Main does, configured for the devices or not, with the user
+    ''' declining the licence file the program asks for.
     ''' </summary>
-    Private Shared Function startWindow() As MainPanel
+    Friend Function startWindow(Optional ByVal useDevices As Boolean = False) As MainPanel
         GetType(LicenseManager).GetField("_userAborted", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(mellarex.Sre.Gopher.Licenser, True)
         mellarex.Sre.Gopher.AppConfigScriber.Key = "Use Devices"
-        mellarex.Sre.Gopher.AppConfigScriber.Value = False
+        mellarex.Sre.Gopher.AppConfigScriber.Value = useDevices
         mellarex.Sre.Assemblies.Gopher.AddTraceListeners()
         Dim gopher As mellarex.Sre.Assemblies.Gopher = mellarex.Sre.Assemblies.Gopher.GetInstance
         Dim panel As MainPanel = MainPanel.DefInstance
@@ -62,16 +68,21 @@ Public Class ProgramTests
         Return panel
     End Function
 
-    Private Shared Sub signal(ByVal panel As MainPanel, ByVal value As TestSignal)
-        GetType(MainPanel).GetMethod("processStateTransition", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(panel, New Object() {value})
-    End Sub
-
-    Private Shared Sub pump(ByVal seconds As Double)
+    Friend Sub pump(ByVal seconds As Double)
         Dim until As Date = Date.Now.AddSeconds(seconds)
         Do While Date.Now < until
             Application.DoEvents()
             Threading.Thread.Sleep(10)
         Loop
+    End Sub
+
+End Module
+
+<Collection("Main window")>
+Public Class ProgramTests
+
+    Private Shared Sub signal(ByVal panel As MainPanel, ByVal value As TestSignal)
+        GetType(MainPanel).GetMethod("processStateTransition", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(panel, New Object() {value})
     End Sub
 
     <Fact>
