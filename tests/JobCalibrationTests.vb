@@ -6,29 +6,12 @@ Imports mellarex.Sre.Assemblies
 <Collection("Main window")>
 Public Class JobCalibrationTests
 
-    ''' <summary> Runs the body on a window thread, keeping the program's settings file as it was. </summary>
+    ''' <summary> Runs the body on the window thread; closing after a test that failed while calibrating says so. </summary>
     Private Shared Sub onWindowThread(ByVal body As Action)
-        Dim settings As String = FileManager.SettingsFilePathName
-        Dim saved As String = If(IO.File.Exists(settings), IO.File.ReadAllText(settings), Nothing)
-        Dim failure As Exception = Nothing
-        Dim thread As New Threading.Thread(Sub()
-                                               Try
-                                                   body()
-                                               Catch ex As Exception
-                                                   failure = ex
-                                               Finally
-                                                   ' a test failed while calibrating: closing restores the line and says so
-                                                   whenShown("Old Calibration Data", Sub(box) box.DialogResult = DialogResult.OK)
-                                                   whenShown("Incomplete Calibration Data", Sub(box) box.DialogResult = DialogResult.OK)
-                                                   If MainPanel.Instantiated Then MainPanel.DefInstance.Close()
-                                                   mellarex.Sre.Gopher.GetInstance.Dispose()
-                                                   If saved IsNot Nothing Then IO.File.WriteAllText(settings, saved)
-                                               End Try
-                                           End Sub)
-        thread.SetApartmentState(Threading.ApartmentState.STA)
-        thread.Start()
-        thread.Join()
-        If failure IsNot Nothing Then Throw New Exception(failure.ToString(), failure)
+        MainWindow.onWindowThread(body, Sub()
+                                            whenShown("Old Calibration Data", Sub(box) box.DialogResult = DialogResult.OK)
+                                            whenShown("Incomplete Calibration Data", Sub(box) box.DialogResult = DialogResult.OK)
+                                        End Sub)
     End Sub
 
     Private Shared Sub restart(ByRef panel As MainPanel)
@@ -41,14 +24,6 @@ Public Class JobCalibrationTests
     Private Shared Sub handle(ByVal panel As MainPanel, ByVal handler As String)
         GetType(MainPanel).GetMethod(handler, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(panel, New Object() {panel, EventArgs.Empty})
     End Sub
-
-    ''' <summary> Runs the window's Validating handler of the box as leaving it does; True when refused. </summary>
-    Private Shared Function refused(ByVal panel As MainPanel, ByVal handler As String, ByVal box As TextBox, ByVal text As String) As Boolean
-        box.Text = text
-        Dim e As New ComponentModel.CancelEventArgs()
-        GetType(MainPanel).GetMethod(handler, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(panel, New Object() {box, e})
-        Return e.Cancel
-    End Function
 
     ''' <summary> Acts on the form of this type name or caption once its modal loop shows it, as the user would. </summary>
     Private Shared Sub whenShown(ByVal name As String, ByVal act As Action(Of Form))

@@ -6,14 +6,6 @@ Imports mellarex.Sre.Assemblies
 <Collection("Main window")>
 Public Class JobSettingsTests
 
-    ''' <summary> Runs the window's Validating handler of the box as leaving it does; True when refused. </summary>
-    Private Shared Function refused(ByVal panel As MainPanel, ByVal handler As String, ByVal box As TextBox, ByVal text As String) As Boolean
-        box.Text = text
-        Dim e As New ComponentModel.CancelEventArgs()
-        GetType(MainPanel).GetMethod(handler, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(panel, New Object() {box, e})
-        Return e.Cancel
-    End Function
-
     <Fact>
     Public Sub SettingsTypedInAreCheckedWrittenAndShownAgainAfterARestart()
         onWindowThread(Sub()

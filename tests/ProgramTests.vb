@@ -30,7 +30,7 @@ Friend Module MainWindow
     ''' Runs the body on a thread of its own, where the window lives and its messages are pumped,
     ''' keeping the program's settings file as it was.
     ''' </summary>
-    Friend Sub onWindowThread(ByVal body As Action)
+    Friend Sub onWindowThread(ByVal body As Action, Optional ByVal beforeClose As Action = Nothing)
         Dim settings As String = FileManager.SettingsFilePathName
         Dim saved As String = If(IO.File.Exists(settings), IO.File.ReadAllText(settings), Nothing)
         Dim failure As Exception = Nothing
@@ -40,6 +40,7 @@ Friend Module MainWindow
                                                Catch ex As Exception
                                                    failure = ex
                                                Finally
+                                                   If beforeClose IsNot Nothing Then beforeClose()
                                                    ' as Startup.Main ends: the window closes, then the gophers are disposed
                                                    If MainPanel.Instantiated Then MainPanel.DefInstance.Close()
                                                    mellarex.Sre.Gopher.GetInstance.Dispose()
@@ -66,6 +67,14 @@ Friend Module MainWindow
         panel.Show()
         Application.DoEvents()
         Return panel
+    End Function
+
+    ''' <summary> Runs the window's Validating handler of the box as leaving it does; True when refused. </summary>
+    Friend Function refused(ByVal panel As MainPanel, ByVal handler As String, ByVal box As TextBox, ByVal text As String) As Boolean
+        box.Text = text
+        Dim e As New ComponentModel.CancelEventArgs()
+        GetType(MainPanel).GetMethod(handler, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(panel, New Object() {box, e})
+        Return e.Cancel
     End Function
 
     Friend Sub pump(ByVal seconds As Double)
