@@ -73,45 +73,26 @@ Public Class JobStripChartTests
 
     <Fact>
     Public Sub StripChartStaysIdleAndFindFallsBackWhenTheLicenceDoesNotAuthenticate()
-        Dim failure As Exception = Nothing
-        Dim thread As New Threading.Thread(
-            Sub()
-                Try
-                    ' as ProgramTests starts the window, but configured to use the devices
-                    GetType(LicenseManager).GetField("_userAborted", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(mellarex.Sre.Gopher.Licenser, True)
-                    mellarex.Sre.Gopher.AppConfigScriber.Key = "Use Devices"
-                    mellarex.Sre.Gopher.AppConfigScriber.Value = True
-                    mellarex.Sre.Assemblies.Gopher.AddTraceListeners()
-                    Dim gopher As mellarex.Sre.Assemblies.Gopher = mellarex.Sre.Assemblies.Gopher.GetInstance
-                    Dim panel As MainPanel = MainPanel.DefInstance
-                    panel.Show()
-                    Application.DoEvents()
-                    Assert.True(LicenseManager.HardwareExists)
-                    Assert.False(mellarex.Sre.Gopher.UsingDevices)
-                    Assert.Equal("Operating in simulation mode.", panel.statusStatusBarPanel.Text)
-                    For Each page As TabPage In panel.mainTabControl.TabPages
-                        If page.Text = "STRIP CHART" Then panel.mainTabControl.SelectedTab = page
-                    Next
-                    Application.DoEvents()
-                    Assert.False(panel.voltageStripChart.Charting)
-                    ' Find: the boards are located, but the licence keeps the devices out of use
-                    GetType(MainPanel).GetMethod("voltageStripChart_BoardsLocated", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(panel, New Object() {panel.voltageStripChart, EventArgs.Empty})
-                    Assert.False(mellarex.Sre.Gopher.UsingDevices)
-                    Assert.True(mellarex.Sre.Gopher.Test.InRetrieveState)
-                    Assert.False(panel.voltageStripChart.Charting)
-                Catch ex As Exception
-                    failure = ex
-                Finally
-                    mellarex.Sre.Gopher.AppConfigScriber.Key = "Use Devices"
-                    mellarex.Sre.Gopher.AppConfigScriber.Value = False
-                    If MainPanel.Instantiated Then MainPanel.DefInstance.Close()
-                    mellarex.Sre.Gopher.GetInstance.Dispose()
-                End Try
-            End Sub)
-        thread.SetApartmentState(Threading.ApartmentState.STA)
-        thread.Start()
-        thread.Join()
-        If failure IsNot Nothing Then Throw New Exception(failure.ToString(), failure)
+        onWindowThread(Sub()
+                           ' as the other window tests start it, but configured to use the devices
+                           Dim panel As MainPanel = startWindow(True)
+                           Assert.True(LicenseManager.HardwareExists)
+                           Assert.False(mellarex.Sre.Gopher.UsingDevices)
+                           Assert.Equal("Operating in simulation mode.", panel.statusStatusBarPanel.Text)
+                           For Each page As TabPage In panel.mainTabControl.TabPages
+                              If page.Text = "STRIP CHART" Then panel.mainTabControl.SelectedTab = page
+                           Next
+                           Application.DoEvents()
+                           Assert.False(panel.voltageStripChart.Charting)
+                           ' Find: the boards are located, but the licence keeps the devices out of use
+                           GetType(MainPanel).GetMethod("voltageStripChart_BoardsLocated", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(panel, New Object() {panel.voltageStripChart, EventArgs.Empty})
+                           Assert.False(mellarex.Sre.Gopher.UsingDevices)
+                           Assert.True(mellarex.Sre.Gopher.Test.InRetrieveState)
+                           Assert.False(panel.voltageStripChart.Charting)
+                       End Sub, Sub()
+                                    mellarex.Sre.Gopher.AppConfigScriber.Key = "Use Devices"
+                                    mellarex.Sre.Gopher.AppConfigScriber.Value = False
+                                End Sub)
     End Sub
 
 End Class
