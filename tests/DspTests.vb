@@ -38,6 +38,34 @@ Public Class DspTests
     End Sub
 
     <Fact>
+    Public Sub DiscreteTransformAndItsSlidingUpdateGiveTheSpectrumOfTheWindow()
+        ' 15 samples: a constant 1 and a cosine of amplitude 2 and 3 cycles; then one new sample, 4.
+        Dim samples(15) As Double
+        For i As Integer = 0 To 14
+            samples(i) = 1 + 2 * Math.Cos(2 * Math.PI * 3 * i / 15)
+        Next
+        samples(15) = 4
+        Dim reals(14) As Double, imaginaries(14) As Double
+        Array.Copy(samples, reals, 15)
+        Assert.True(New DiscreteFourierTransform().Forward(reals, imaginaries))
+        Assert.Equal(15.0, reals(0), 9)
+        Assert.Equal(15.0, Math.Sqrt(reals(3) ^ 2 + imaginaries(3) ^ 2), 9)
+        Dim sliding As New SlidingFourierTransform()
+        sliding.Initialize(reals, imaginaries)
+        sliding.Update(samples(15), 0, samples(0), 0)
+        ' the slid spectrum is that of samples 1 to 15
+        Dim shifted(14) As Double, shiftedImaginaries(14) As Double
+        Array.Copy(samples, 1, shifted, 0, 15)
+        Call New DiscreteFourierTransform().Forward(shifted, shiftedImaginaries)
+        Dim cache = Function(name As String) CType(GetType(FourierTransform).GetMethod(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(sliding, Nothing), Double())
+        Assert.Equal(15, cache("RealCache").Length)
+        For k As Integer = 0 To 14
+            Assert.Equal(shifted(k), cache("RealCache")(k), 9)
+            Assert.Equal(shiftedImaginaries(k), cache("ImaginaryCache")(k), 9)
+        Next
+    End Sub
+
+    <Fact>
     Public Sub LowPassTaperFilterClearsTheBinsAboveItsFrequency()
         ' Two tones at 5 and 40 Hz sampled 128 times a second for one second.
         Dim reals(127) As Single

@@ -85,6 +85,7 @@ Public Class JobCalibrationTests
                            Assert.Equal(insertion, line.Insertion.X, 4)
                            Assert.Equal(200.0F, line.Insertion.Y)
                            Assert.Equal("200.0", panel.directMountHighPressureTextBox.Text)
+                           Assert.True(mellarex.Sre.Gopher.Test.Calibrated)
                        End Sub)
     End Sub
 
@@ -95,9 +96,10 @@ Public Class JobCalibrationTests
                            panel.modeToolBarButton.DropDownMenu.MenuItems(0).PerformClick()
                            Assert.True(refused(panel, "directMountHighPressureTextBox_Validating", panel.directMountHighPressureTextBox, "200"))
                            panel.calibrateCheckBox.CheckState = CheckState.Checked
+                           Dim before As Single = mellarex.Sre.Gopher.Test.DirectMountSensor.UserHighPressure
                            Assert.True(refused(panel, "directMountHighPressureTextBox_Validating", panel.directMountHighPressureTextBox, "lots"))
                            Assert.True(refused(panel, "directMountHighPressureTextBox_Validating", panel.directMountHighPressureTextBox, " "))
-                           Assert.NotEqual(200.0F, mellarex.Sre.Gopher.Test.DirectMountSensor.UserHighPressure)
+                           Assert.Equal(before, mellarex.Sre.Gopher.Test.DirectMountSensor.UserHighPressure)
                            ' leaving calibration stops the simulated transmitter; the line kept is not of this session
                            whenShown("Old Calibration Data", Sub(box) box.DialogResult = DialogResult.OK)
                            whenShown("Incomplete Calibration Data", Sub(box) box.DialogResult = DialogResult.OK)

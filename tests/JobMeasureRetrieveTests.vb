@@ -86,7 +86,8 @@ Public Class JobMeasureRetrieveTests
                                Dim panel As MainPanel = startWindow(False)
                                measure(panel, folder, "Job four run")
                                Dim measured As New List(Of String)
-                               For Each label As Control In New Control() {panel.srePercentLabel, panel.sreDPLabel, panel.sreFlowLabel, panel.annualSreFlowLabel, panel.annualSreCostLabel, panel.segmentSreLabel(0), panel.segmentSreLabel(9)}
+                               Assert.NotEqual(String.Empty, panel.peakFrequencyLabel.Text)
+                               For Each label As Control In New Control() {panel.srePercentLabel, panel.sreDPLabel, panel.sreFlowLabel, panel.annualSreFlowLabel, panel.annualSreCostLabel, panel.segmentSreLabel(0), panel.segmentSreLabel(9), panel.peakFrequencyLabel, panel.peakAmplitudeLabel}
                                    measured.Add(label.Text)
                                    label.Text = String.Empty
                                Next
@@ -94,7 +95,7 @@ Public Class JobMeasureRetrieveTests
                                Assert.True(mellarex.Sre.Gopher.Test.InRetrieveState)
                                Assert.Equal(TestProtocol.SreTest, mellarex.Sre.Gopher.Test.Protocol.Number)
                                Assert.Equal("Job four run", mellarex.Sre.Gopher.Test.Title)
-                               Assert.Equal(measured.ToArray(), New String() {panel.srePercentLabel.Text, panel.sreDPLabel.Text, panel.sreFlowLabel.Text, panel.annualSreFlowLabel.Text, panel.annualSreCostLabel.Text, panel.segmentSreLabel(0).Text, panel.segmentSreLabel(9).Text})
+                               Assert.Equal(measured.ToArray(), New String() {panel.srePercentLabel.Text, panel.sreDPLabel.Text, panel.sreFlowLabel.Text, panel.annualSreFlowLabel.Text, panel.annualSreCostLabel.Text, panel.segmentSreLabel(0).Text, panel.segmentSreLabel(9).Text, panel.peakFrequencyLabel.Text, panel.peakAmplitudeLabel.Text})
                            End Sub)
         Finally
             IO.Directory.Delete(folder, True)

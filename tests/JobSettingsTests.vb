@@ -61,6 +61,24 @@ Public Class JobSettingsTests
     End Sub
 
     <Fact>
+    Public Sub LeavingTheSettingsWithANonNumberIsRefusedAndAValidEntryIsCommitted()
+        onWindowThread(Sub()
+                           Dim panel As MainPanel = startWindow()
+                           panel.settingsTabControl.SelectedTab = panel.stationTabPage
+                           Dim price As Decimal = mellarex.Sre.Gopher.Station.GasPrice
+                           panel.ActiveControl = panel.stationGasPriceTextBox
+                           panel.stationGasPriceTextBox.Text = "abc"
+                           ' focus leaves the settings tab control, as Tab from the last box does
+                           panel.ActiveControl = panel.mainTabControl
+                           Assert.Same(panel.stationGasPriceTextBox, panel.ActiveControl)
+                           Assert.Equal(price, mellarex.Sre.Gopher.Station.GasPrice)
+                           panel.stationGasPriceTextBox.Text = "14.5"
+                           panel.ActiveControl = panel.mainTabControl
+                           Assert.Equal(14.5D, mellarex.Sre.Gopher.Station.GasPrice)
+                       End Sub)
+    End Sub
+
+    <Fact>
     Public Sub DescriptionDirectMountOnlyAndDataFolderOptionsApply()
         onWindowThread(Sub()
                            Dim panel As MainPanel = startWindow()

@@ -114,6 +114,7 @@ Public Class ProgramTests
         onWindowThread(Sub()
                            Dim panel As MainPanel = startWindow()
                            Dim test As Test = mellarex.Sre.Gopher.Test
+                           Assert.False(panel.startStopToolBarButton.Visible)
                            panel.modeToolBarButton.DropDownMenu.MenuItems(0).PerformClick()
                            Assert.True(test.InReadyState)
                            Assert.Equal("MEASURE MODE", panel.modeToolBarButton.Text)
@@ -124,6 +125,7 @@ Public Class ProgramTests
                            Assert.True(panel.startStopToolBarButton.Visible)
                            panel.modeToolBarButton.DropDownMenu.MenuItems(1).PerformClick()
                            Assert.True(test.InRetrieveState)
+                           Assert.False(panel.startStopToolBarButton.Visible)
                        End Sub)
     End Sub
 

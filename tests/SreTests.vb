@@ -240,7 +240,7 @@ Public Class SreTests
             If chart.ChartPane Is Nothing Then chart.CreateChart(New mellarex.Drawing.ChartControl())
         Next
         Dim path As String = tempFile(FileManager.SreFileExtension)
-        Dim folder As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        Dim folder As String = IO.Path.Combine("/var/spool/cups-pdf", Environment.UserName)
         Dim before As Integer = If(IO.Directory.Exists(folder), IO.Directory.GetFiles(folder).Length, 0)
         Try
             Gopher.SreFileManager.ActiveFilePathName = path

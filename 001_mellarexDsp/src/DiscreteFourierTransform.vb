@@ -123,6 +123,8 @@ Public Class DiscreteFourierTransform
 
         Next k
 
+        Return True
+
     End Function
 
     ''' <summary>
@@ -189,6 +191,8 @@ Public Class DiscreteFourierTransform
             imaginaries(k) = CSng(xx)
 
         Next
+
+        Return True
 
     End Function
 

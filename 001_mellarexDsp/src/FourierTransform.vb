@@ -466,12 +466,11 @@ Public MustInherit Class FourierTransform
         If reals Is Nothing Then Throw New ArgumentNullException("reals")
         If imaginaries Is Nothing Then Throw New ArgumentNullException("imaginaries")
 
-        ' ReDim with upper bound Length makes each cache one element longer than the input. CopyTo
-        ' fills indices 0 to Length - 1, the last stays zero, and any cache sized by
-        ' BuildShiftedDftTables is replaced.
-        ReDim _realCache(reals.Length)
+        ' Each cache is as long as the input, and any cache sized by BuildShiftedDftTables is
+        ' replaced.
+        ReDim _realCache(reals.Length - 1)
         reals.CopyTo(_realCache, 0)
-        ReDim _imaginaryCache(imaginaries.Length)
+        ReDim _imaginaryCache(imaginaries.Length - 1)
         imaginaries.CopyTo(_imaginaryCache, 0)
 
     End Sub
@@ -486,11 +485,11 @@ Public MustInherit Class FourierTransform
         If reals Is Nothing Then Throw New ArgumentNullException("reals")
         If imaginaries Is Nothing Then Throw New ArgumentNullException("imaginaries")
 
-        ReDim _realCache(reals.Length)
+        ReDim _realCache(reals.Length - 1)
         ' Manager.Copy widens each Single to Double over the shared index range, which is the
-        ' whole input since the cache is longer.
+        ' whole input.
         Manager.Copy(reals, _realCache)
-        ReDim _imaginaryCache(imaginaries.Length)
+        ReDim _imaginaryCache(imaginaries.Length - 1)
         Manager.Copy(imaginaries, _imaginaryCache)
 
     End Sub

@@ -729,14 +729,12 @@ Partial Friend Class MainPanel
             Return Me.startStopToolBarButton.Visible
         End Get
         Set(ByVal Value As Boolean)
-            ' The outer parentheses group everything, but inside them operator precedence still
-            ' lets UsingSimulation alone make the button visible.
             Me.startStopToolBarButton.Visible = (Value AndAlso
                 (Gopher.Test.InMeasureState OrElse
                 Gopher.Test.InMeasuringState) AndAlso
-                Gopher.Test.Calibrated AndAlso
+                (Gopher.Test.Calibrated AndAlso
                 Gopher.UsingDevices OrElse
-                Gopher.UsingSimulation)
+                Gopher.UsingSimulation))
         End Set
     End Property
 

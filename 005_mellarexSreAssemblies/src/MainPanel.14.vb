@@ -414,11 +414,12 @@ Partial Friend Class MainPanel
 
 	''' <summary>
 	''' Like the options Leave handler, this commits the current settings page when focus leaves the
-	''' control without a tab change.
+	''' control without a tab change; it runs once the page's boxes have validated, as Leave comes
+	''' before their Validating.
 	''' </summary>
 	Private Sub settingsTabControl_Leave( _
 		 ByVal sender As System.Object, _
-		 ByVal e As System.EventArgs) Handles settingsTabControl.Leave
+		 ByVal e As System.EventArgs) Handles settingsTabControl.Validated
 
 		leaveSettingsTab()
 

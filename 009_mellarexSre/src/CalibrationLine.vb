@@ -335,7 +335,10 @@ Public Class CalibrationLine : Inherits BaseClass
       iniScriber.SettingName = CalibrationLine.dateTimeSettingName
       iniScriber.SettingValue = Me._dateTime.ToLocalTime.ToString(Gopher.CultureInfo)
 
-      ' Slope, offset and time are always saved; the six point values are saved only in full mode,
+      iniScriber.SettingName = CalibrationLine.calibratedSettingName
+      iniScriber.SettingValue = Me._calibrated
+
+      ' Slope, offset, time and the calibrated flag are always saved; the six point values are saved only in full mode,
       ' matching what ReadSettings reads back in that mode.
       If Not Me._saveSlopeOffsetOnly Then
 

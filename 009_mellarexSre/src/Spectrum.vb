@@ -355,7 +355,7 @@ Partial Public Class Spectrum
         Dim lowFrequency As Single = reader.ReadSingle()
         Dim highFrequency As Single = reader.ReadSingle()
 
-        ' hasSpectrum is set only by ReadTestVariants, so that must have run first for the peak
+        ' hasSpectrum is set by ReadTestVariants, so that must have run first for the peak
         ' amplitude to be rescaled here.
         If ignoreData OrElse Not Me.hasSpectrum Then Return True
 
@@ -393,8 +393,8 @@ Partial Public Class Spectrum
     End Function
 
     ''' <summary>
-    ''' True only when the last ReadTestVariants found a positive peak frequency. It gates the
-    ''' legacy amplitude scaling and both peak captions.
+    ''' True when the last ReadTestVariants found a positive peak frequency or a live acquisition
+    ''' computed the peak. It gates the legacy amplitude scaling and both peak captions.
     ''' </summary>
     Private hasSpectrum As Boolean
 
@@ -530,6 +530,7 @@ Partial Public Class Spectrum
         ' The fields are written directly, bypassing the setter thresholds, so every new peak is
         ' stored.
         Me._peakAmplitude = Me._powerSpectrum.Magnitude(True, peakIndex)
+        Me.hasSpectrum = True
 
     End Sub
 
@@ -726,8 +727,6 @@ Partial Public Class Spectrum
     Public ReadOnly Property PeakFrequencyCaption() As String
         Get
             If Me.hasSpectrum Then
-                ' The caption depends on hasSpectrum, which only ReadTestVariants sets, so it can
-                ' be empty even after a live acquisition.
                 Return Me._peakFrequency.ToString(pulsationFrequencyFormat, gopher.CultureInfo)
             Else
                 Return String.Empty

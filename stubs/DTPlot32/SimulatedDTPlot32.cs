@@ -20,7 +20,7 @@ namespace DTPlot32StandIn
     [Guid("81820E40-3A07-11CF-B697-0020AFEB10A0")]
     public class SimulatedDTPlot32 : Control, _DDTPlot32
     {
-        private static readonly Color[] defaultPalette = { Color.Yellow, Color.Lime, Color.Cyan, Color.Magenta, Color.Orange, Color.White, Color.Red, Color.DodgerBlue };
+        private static readonly Color[] defaultPalette = { Color.Yellow, Color.Lime, Color.Blue, Color.Magenta, Color.Orange, Color.White, Color.Red, Color.DodgerBlue };
         private readonly Dictionary<short, uint> palette = new Dictionary<short, uint>();
         private List<float>[] points = new List<float>[0];
         private int buffer, nextChannel;
