@@ -75,6 +75,15 @@ Public Class JobSettingsTests
                            panel.stationGasPriceTextBox.Text = "14.5"
                            panel.ActiveControl = panel.mainTabControl
                            Assert.Equal(14.5D, mellarex.Sre.Gopher.Station.GasPrice)
+                           ' closing validates the whole window, with focus in the refused entry: nothing is committed or thrown
+                           Dim thrown As Exception = Nothing
+                           Dim handler As Threading.ThreadExceptionEventHandler = Sub(sender, e) thrown = e.Exception
+                           AddHandler Application.ThreadException, handler
+                           panel.ActiveControl = panel.stationGasPriceTextBox
+                           panel.stationGasPriceTextBox.Text = "abc"
+                           panel.Close()
+                           RemoveHandler Application.ThreadException, handler
+                           Assert.Null(thrown)
                        End Sub)
     End Sub
 
