@@ -415,7 +415,8 @@ Partial Friend Class MainPanel
 	''' <summary>
 	''' Like the options Leave handler, this commits the current settings page when focus leaves the
 	''' control without a tab change. It runs once the boxes left have validated, as Leave comes
-	''' before their Validating; a validation of the whole form leaves focus inside and commits nothing.
+	''' before their Validating; a validation of the whole form leaves focus inside and commits
+	''' nothing.
 	''' </summary>
 	Private Sub settingsTabControl_Leave( _
 		 ByVal sender As System.Object, _

@@ -338,8 +338,8 @@ Public Class CalibrationLine : Inherits BaseClass
       iniScriber.SettingName = CalibrationLine.calibratedSettingName
       iniScriber.SettingValue = Me._calibrated
 
-      ' Slope, offset, time and the calibrated flag are always saved; the six point values are saved only in full mode,
-      ' matching what ReadSettings reads back in that mode.
+      ' Slope, offset, time and the calibrated flag are always saved; the six point values are
+      ' saved only in full mode, matching what ReadSettings reads back in that mode.
       If Not Me._saveSlopeOffsetOnly Then
 
         iniScriber.SettingName = CalibrationLine.lowVoltageSettingName
