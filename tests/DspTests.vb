@@ -58,10 +58,11 @@ Public Class DspTests
         Array.Copy(samples, 1, shifted, 0, 15)
         Call New DiscreteFourierTransform().Forward(shifted, shiftedImaginaries)
         Dim cache = Function(name As String) CType(GetType(FourierTransform).GetMethod(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(sliding, Nothing), Double())
-        Assert.Equal(15, cache("RealCache").Length)
+        Dim slidReals() As Double = cache("RealCache"), slidImaginaries() As Double = cache("ImaginaryCache")
+        Assert.Equal(15, slidReals.Length)
         For k As Integer = 0 To 14
-            Assert.Equal(shifted(k), cache("RealCache")(k), 9)
-            Assert.Equal(shiftedImaginaries(k), cache("ImaginaryCache")(k), 9)
+            Assert.Equal(shifted(k), slidReals(k), 9)
+            Assert.Equal(shiftedImaginaries(k), slidImaginaries(k), 9)
         Next
     End Sub
 
