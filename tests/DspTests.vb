@@ -52,7 +52,7 @@ Public Class DspTests
         Assert.Equal(15.0, Math.Sqrt(reals(3) ^ 2 + imaginaries(3) ^ 2), 9)
         Dim sliding As New SlidingFourierTransform()
         sliding.Initialize(reals, imaginaries)
-        sliding.Update(samples(15), 0, samples(0), 0)
+        Assert.True(sliding.Update(samples(15), 0, samples(0), 0))
         ' the slid spectrum is that of samples 1 to 15
         Dim shifted(14) As Double, shiftedImaginaries(14) As Double
         Array.Copy(samples, 1, shifted, 0, 15)
@@ -64,6 +64,7 @@ Public Class DspTests
             Assert.Equal(shifted(k), slidReals(k), 9)
             Assert.Equal(shiftedImaginaries(k), slidImaginaries(k), 9)
         Next
+        Assert.True(sliding.Update(1.0F, 0.0F, 1.0F, 0.0F))
     End Sub
 
     <Fact>

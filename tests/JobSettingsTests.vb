@@ -75,7 +75,9 @@ Public Class JobSettingsTests
                            panel.stationGasPriceTextBox.Text = "14.5"
                            panel.ActiveControl = panel.mainTabControl
                            Assert.Equal(14.5D, mellarex.Sre.Gopher.Station.GasPrice)
-                           ' closing validates the whole window, with focus in the refused entry: nothing is committed or thrown
+                           ' closing while a file is reviewed (the substate Compute and RETRIEVE set) validates the whole window, with focus in the refused entry:
+                           ' nothing is committed or thrown
+                           mellarex.Sre.Gopher.Test.CurrentSubState = mellarex.Sre.Gopher.Test.ReviewingSubstate
                            Dim thrown As Exception = Nothing
                            Dim handler As Threading.ThreadExceptionEventHandler = Sub(sender, e) thrown = e.Exception
                            AddHandler Application.ThreadException, handler
@@ -84,6 +86,7 @@ Public Class JobSettingsTests
                            panel.Close()
                            RemoveHandler Application.ThreadException, handler
                            Assert.Null(thrown)
+                           Assert.Equal(14.5D, mellarex.Sre.Gopher.Station.GasPrice)
                        End Sub)
     End Sub
 

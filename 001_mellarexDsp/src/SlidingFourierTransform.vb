@@ -171,6 +171,8 @@ Public Class SlidingFourierTransform
       ImaginaryCache(ns) = CosineTable(ns) * newImaginary + SineTable(ns) * newReal
     Next
 
+    Return True
+
   End Function
 
   ''' <summary>Returns true if the filter is valid.</summary>
@@ -236,6 +238,8 @@ Public Class SlidingFourierTransform
       ' parts.
       ImaginaryCache(ns) = CosineTable(ns) * newImaginary + SineTable(ns) * newReal
     Next
+
+    Return True
 
   End Function
 

@@ -829,8 +829,9 @@ Partial Friend Class MainPanel
         Me.statusStatusBarPanel.Text = Me._statusMessage
         Gopher.LogVerboseUserMessage(Me._statusMessage)
 
-        ' The settings tab is left before any pending metadata or variant changes are written.
-        Me.leaveSettingsTab()
+        ' The settings tab is left before any pending metadata or variant changes are written,
+        ' unless focus is still in it, as in a refused entry while the window closes.
+        If Not Me.settingsTabControl.Contains(Me.ActiveControl) Then Me.leaveSettingsTab()
 
         ' write the metadata if changed
         If SreFileManager.MetadataChanged Then SreFileManager.WriteMetafile()
