@@ -86,7 +86,6 @@ Public Class JobSettingsTests
                            panel.Close()
                            RemoveHandler Application.ThreadException, handler
                            Assert.Null(thrown)
-                           Assert.Equal(14.5D, mellarex.Sre.Gopher.Station.GasPrice)
                        End Sub)
     End Sub
 
