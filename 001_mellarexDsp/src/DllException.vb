@@ -96,9 +96,10 @@ Imports System.Runtime.Serialization
     ''' <exception cref="SerializationException">The class name is null or <see cref="Exception.HResult"/> is zero (0). </exception>
     ''' <filterpriority>1</filterpriority>
     Protected Sub New(ByVal info As System.Runtime.Serialization.SerializationInfo, ByVal context As System.Runtime.Serialization.StreamingContext)
-        ' The runtime calls this when rebuilding a serialized instance; all reading is
-        ' delegated to the base class.
+        ' The runtime calls this when rebuilding a serialized instance; the base class reads
+        ' its own data and the error number is read here.
         MyBase.New(info, context)
+        Me._errorNumber = info.GetInt32("ErrorNumber")
     End Sub
 
 
@@ -125,6 +126,7 @@ Imports System.Runtime.Serialization
     ''' <param name="context">The <see cref="System.Runtime.Serialization.StreamingContext" /> parameter.</param>
     Public Overrides Sub GetObjectData(ByVal info As System.Runtime.Serialization.SerializationInfo, ByVal context As System.Runtime.Serialization.StreamingContext)
         MyBase.GetObjectData(info, context)
+        info.AddValue("ErrorNumber", Me._errorNumber)
     End Sub
 
 #End Region
