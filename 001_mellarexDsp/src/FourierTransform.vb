@@ -107,7 +107,7 @@ Public MustInherit Class FourierTransform
     ''' if the user does not call <see Cref="Dispose()">Dispose.</see>
     ''' </remarks>
     Protected Overrides Sub Finalize()
-        Dispose(True)
+        Dispose(False)
 
         ' Chains to the Object finalizer after this class's cleanup.
         MyBase.Finalize()
@@ -179,7 +179,7 @@ Public MustInherit Class FourierTransform
         If reals.Length < 2 Then Throw New ArgumentOutOfRangeException("reals", "Array must be longer  than 1")
 
         ' process the inverse transform by switching the real and imaginary parts and inverting the results.
-        Forward(imaginaries, reals)
+        Return Forward(imaginaries, reals)
 
     End Function
 
@@ -201,7 +201,7 @@ Public MustInherit Class FourierTransform
         If reals.Length < 2 Then Throw New ArgumentOutOfRangeException("reals", "Array must be longer  than 1")
 
         ' process the inverse transform by switching the real and imaginary parts and inverting the results.
-        Forward(imaginaries, reals)
+        Return Forward(imaginaries, reals)
 
     End Function
 
