@@ -111,10 +111,10 @@ Public NotInheritable Class Signal
   ''' <param name="elements">Specifies the number of elements.</param>
   ''' <param name="sampleInterval">Specifies the Sampling interval.</param>
   Public Shared Function Frequencies(ByVal sampleInterval As Single, ByVal elements As Int32) As Single()
-    ' The increment is 1 / sampleInterval, so element i is i times that reciprocal. Example:
-    ' sampleInterval 0.001 gives 0, 1000, 2000 and so on. An integer divided by a Single stays
-    ' Single, which selects the Single Ramp.
-    Return Ramp(1 / sampleInterval, elements)
+    ' The increment is 1 / (sampleInterval * elements), so element i is i times that reciprocal.
+    ' Example: sampleInterval 0.001 and elements 1000 give 0, 1, 2 and so on. An integer divided
+    ' by a Single stays Single, which selects the Single Ramp.
+    Return Ramp(1 / (sampleInterval * elements), elements)
   End Function
 
   ''' <summary>Returns the frequencies given the Sampling interval.
@@ -123,7 +123,7 @@ Public NotInheritable Class Signal
   ''' <param name="sampleInterval">Specifies the Sampling interval.</param>
   Public Shared Function Frequencies(ByVal sampleInterval As Double, ByVal elements As Int32) As Double()
     ' The Double division here selects the Double Ramp.
-    Return Ramp(1 / sampleInterval, elements)
+    Return Ramp(1 / (sampleInterval * elements), elements)
   End Function
 
   ''' <summary>
