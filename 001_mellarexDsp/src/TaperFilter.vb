@@ -376,7 +376,7 @@ Public NotInheritable Class TaperFilter
 
     ' taper values
     Dim hamming As Double
-    Dim theta As Double = 0
+    Dim theta As Double = Math.PI / 2
     ' more efficient method, assumes that the frequency + half the transition band  < maximumIndex
     Dim increment As Double = Math.PI / 2 / Convert.ToSingle(transitionBankCount)
     Do Until fromIndex >= highCutoff
@@ -386,7 +386,7 @@ Public NotInheritable Class TaperFilter
       imaginaries(fromIndex) *= hamming ' taper a data point 
       reals(lastIndex) *= hamming  ' taper a data point on the other side
       imaginaries(lastIndex) *= hamming ' taper a data point 
-      theta += increment
+      theta -= increment
       fromIndex += 1
       lastIndex -= 1
     Loop
@@ -624,7 +624,7 @@ Public NotInheritable Class TaperFilter
 
     ' taper values
     Dim hamming As Double
-    Dim theta As Double = 0
+    Dim theta As Double = Math.PI / 2
     ' more efficient method, assumes that the frequency + half the transition band  < maximumIndex
     Dim increment As Double = Math.PI / 2 / Convert.ToSingle(transitionBankCount)
     Do Until fromIndex >= highCutoff
@@ -633,7 +633,7 @@ Public NotInheritable Class TaperFilter
       imaginaries(fromIndex) *= hamming ' taper a data point 
       reals(lastIndex) *= hamming  ' taper a data point on the other side
       imaginaries(lastIndex) *= hamming ' taper a data point 
-      theta += increment
+      theta -= increment
       fromIndex += 1
       lastIndex -= 1
     Loop
@@ -754,6 +754,7 @@ Public NotInheritable Class TaperFilter
         ' None leaves both arrays exactly as supplied.
         Return True
     End Select
+    Return True
 
   End Function
 
@@ -808,6 +809,7 @@ Public NotInheritable Class TaperFilter
       Case TaperFilterType.None
         Return True
     End Select
+    Return True
 
   End Function
 
