@@ -595,9 +595,8 @@ Public Class CosineTaperWindow
 #Region " PROPERTIES AND METHODS "
 
     ''' <summary>
-    ''' Amplitude reads the coefficients on every call. A window already built by Create keeps
-    ''' its old amplitudes, though, because Create with an unchanged count returns the stored
-    ''' power without recomputing.
+    ''' Amplitude reads the coefficients on every call. Changing a coefficient rebuilds a
+    ''' window already built by Create, so its amplitudes and power follow the new value.
     ''' </summary>
     Private _A0 As Double = 0.42
     Public Property A0() As Double
@@ -606,6 +605,7 @@ Public Class CosineTaperWindow
         End Get
         Set(ByVal Value As Double)
             Me._A0 = Value
+            Me.Rebuild()
         End Set
     End Property
 
@@ -616,6 +616,7 @@ Public Class CosineTaperWindow
         End Get
         Set(ByVal Value As Double)
             Me._A1 = Value
+            Me.Rebuild()
         End Set
     End Property
 
@@ -626,6 +627,7 @@ Public Class CosineTaperWindow
         End Get
         Set(ByVal Value As Double)
             Me._A2 = Value
+            Me.Rebuild()
         End Set
     End Property
 
@@ -636,8 +638,18 @@ Public Class CosineTaperWindow
         End Get
         Set(ByVal Value As Double)
             Me._A3 = Value
+            Me.Rebuild()
         End Set
     End Property
+
+    ' Recomputes the amplitudes and power of a window that has already been built.
+    Private Sub Rebuild()
+        Dim count As Integer = MyBase.ElementCount
+        If count > 1 Then
+            MyBase.ElementCount = 0
+            Me.Create(count)
+        End If
+    End Sub
 
     Protected Overrides Property ElementCount() As Integer
         Get
