@@ -44,7 +44,7 @@ Public Class AutoValue
     ''' Gets a hash code for the elements making up this object.
     ''' </summary>
     ''' <returns>Returns an integer hash code.</returns>
-    Public Overloads Function GetHashCode() As Integer
+    Public Overrides Function GetHashCode() As Integer
         ' Equal objects always give equal sums. Int32 hashes to itself and Boolean hashes to 1
         ' or 0, so a value of 5 with autoscale on hashes to 6, the same as a value of 6 with
         ' autoscale off.
@@ -55,7 +55,7 @@ Public Class AutoValue
     ''' Creates a string that describes the elements of this <see cref="AutoValue" /> class.
     ''' </summary>
     ''' <returns>A string representing this object.</returns>
-    Public Overloads Function ToString() As String
+    Public Overloads Overrides Function ToString() As String
         ' Only the value is rendered, and the autoscale flag never appears. The current
         ' culture supplies the negative sign.
         Return _value.ToString(Globalization.CultureInfo.CurrentCulture)
