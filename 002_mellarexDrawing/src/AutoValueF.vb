@@ -45,7 +45,7 @@ Public Class AutoValueF
     ''' Gets a hash code for the elements making up this object.
     ''' </summary>
     ''' <returns>Returns an integer hash code.</returns>
-    Public Overloads Function GetHashCode() As Integer
+    Public Overrides Function GetHashCode() As Integer
         ' The Single and Boolean hash codes are added, so objects that compare equal always
         ' hash alike.
         Return _value.GetHashCode + _autoScale.GetHashCode
@@ -55,7 +55,7 @@ Public Class AutoValueF
     ''' Creates a string that describes the elements of this <see cref="AutoValueF" /> class.
     ''' </summary>
     ''' <returns>A string representing this object.</returns>
-    Public Overloads Function ToString() As String
+    Public Overloads Overrides Function ToString() As String
         ' Only the value is rendered, using the current culture, so 2.5 prints as "2,5" under
         ' a culture that uses a comma decimal separator.
         Return _value.ToString(Globalization.CultureInfo.CurrentCulture)
