@@ -44,7 +44,7 @@ Public Class AutoValueR
     ''' Gets a hash code for the elements making up this object.
     ''' </summary>
     ''' <returns>Returns an integer hash code.</returns>
-    Public Overloads Function GetHashCode() As Integer
+    Public Overrides Function GetHashCode() As Integer
         ' The Double and Boolean hash codes are added, so instances that compare equal always
         ' hash alike.
         Return _value.GetHashCode + _autoScale.GetHashCode
@@ -54,7 +54,7 @@ Public Class AutoValueR
     ''' Creates a string that describes the elements of this <see cref="AutoValueR" /> class.
     ''' </summary>
     ''' <returns>A string representing this object.</returns>
-    Public Overloads Function ToString() As String
+    Public Overloads Overrides Function ToString() As String
         ' Renders only the value in the current culture. The flag is omitted, and the default
         ' format shows at most 15 significant digits, so values that differ only beyond that
         ' print the same.
