@@ -651,12 +651,16 @@ Public Class Axis
         If Valid Then
 
             ' Draw the axis line
-            If _visible Then graphicsDevice.DrawLine( _
-                New Pen(_majorTick.LineColor, _majorTick.LineWidth), _
-                _transformedArea.Left, _
-                _transformedArea.Bottom, _
-                _transformedArea.Right, _
-                _transformedArea.Bottom)
+            If _visible Then
+                Using axisPen As New Pen(_majorTick.LineColor, _majorTick.LineWidth)
+                    graphicsDevice.DrawLine( _
+                        axisPen, _
+                        _transformedArea.Left, _
+                        _transformedArea.Bottom, _
+                        _transformedArea.Right, _
+                        _transformedArea.Bottom)
+                End Using
+            End If
 
             ' Tick locations are recomputed from the current scale unless the axis is a strip
             ' chart, which keeps whatever locations were last set. Ticks, grid and labels are
@@ -900,7 +904,7 @@ Public Class Axis
         If _coordinateScale.IsText AndAlso Not _tickLabels.TextLabels() Is Nothing Then
             nTxt = _tickLabels.TextLabels.Length
         End If
-        Dim coords(nTxt) As Double
+        Dim coords(nTxt - 1) As Double
         Dim i As Integer
         ' Fills the slots with 0, 1, 2 and so on, so each slot's position equals its index.
         For i = 0 To nTxt - 1
