@@ -87,9 +87,10 @@ Public Class Cord
 
     ' A new pen is built on each call from the current color, width and dash style, so property
     ' changes show on the next draw.
-    Dim myPen As New Pen(Me._LineColor, Me._LineWidth)
+    Using myPen As New Pen(Me._LineColor, Me._LineWidth)
     myPen.DashStyle = Me._DashStyle
     graphicsDevice.DrawLine(myPen, x1, y1, x2, y2)
+    End Using
   End Sub
 
   Public Sub Draw(ByVal graphicsDevice As System.Drawing.Graphics, ByVal x() As Single, ByVal y() As Single)
@@ -108,7 +109,7 @@ Public Class Cord
     Dim i1 As Integer
     Dim i2 As Integer
 
-    Dim myPen As New Pen(_LineColor, _LineWidth)
+    Using myPen As New Pen(_LineColor, _LineWidth)
 
     myPen.DashStyle = Me._DashStyle
 
@@ -141,6 +142,7 @@ Public Class Cord
 
       End If
     Next
+    End Using
   End Sub
 
   ''' <summary>
@@ -162,7 +164,7 @@ Public Class Cord
     Dim i1 As Integer
     Dim i2 As Integer
 
-    Dim myPen As New Pen(_LineColor, _LineWidth)
+    Using myPen As New Pen(_LineColor, _LineWidth)
 
     myPen.DashStyle = Me._DashStyle
 
@@ -191,6 +193,7 @@ Public Class Cord
 
       End If
     Next
+    End Using
   End Sub
 
   ''' <summary> Gets or sets a value specifying the style in which the
