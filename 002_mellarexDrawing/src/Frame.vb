@@ -211,17 +211,19 @@ Public Class Frame
 
         ' The fill is painted before the outline so the border stays on top of the filled area.
         If Me._filled Then
-            Dim solidBrush As New SolidBrush(Me._fillColor)
-            ' Rectangle.Round rounds each coordinate and size separately, so (10.4, 20.6, 100.6,
-            ' 50.2) becomes (10, 21, 101, 50).
-            graphicsDevice.FillRectangle(solidBrush, Rectangle.Round(frameArea))
+            Using solidBrush As New SolidBrush(Me._fillColor)
+                ' Rectangle.Round rounds each coordinate and size separately, so (10.4, 20.6, 100.6,
+                ' 50.2) becomes (10, 21, 101, 50).
+                graphicsDevice.FillRectangle(solidBrush, Rectangle.Round(frameArea))
+            End Using
         End If
 
         ' Fill and outline are switched independently, so with both off a visible frame draws
         ' nothing.
         If Me._isOutline Then
-            Dim pen As New System.Drawing.Pen(Me._lineColor, Me._lineWidth)
-            graphicsDevice.DrawRectangle(pen, System.Drawing.Rectangle.Round(frameArea))
+            Using pen As New System.Drawing.Pen(Me._lineColor, Me._lineWidth)
+                graphicsDevice.DrawRectangle(pen, System.Drawing.Rectangle.Round(frameArea))
+            End Using
         End If
 
     End Sub
