@@ -69,9 +69,20 @@ Public Class GraphicsDoubleBuffer
             Return Me._canvas
         End Get
         Set(ByVal Value As Bitmap)
-            ' Replacing the bitmap does not re-target GraphicsDevice, which still draws into the
-            ' bitmap made by the constructor.
+            ' Replacing the bitmap releases the previous bitmap and re-targets GraphicsDevice
+            ' onto the new one.
+            If Value Is Me._canvas Then Return
+            If Not Me._graphics Is Nothing Then
+                Me._graphics.Dispose() : Me._graphics = Nothing
+            End If
+            If Not Me._canvas Is Nothing Then
+                Me._canvas.Dispose()
+            End If
             Me._canvas = Value
+            If Not Value Is Nothing Then
+                Me._graphics = Graphics.FromImage(Value)
+                Me._graphics.SmoothingMode = SmoothingMode.None
+            End If
         End Set
     End Property
 
@@ -127,6 +138,7 @@ Public Class GraphicsDoubleBuffer
         ' otherwise the function ends with its default of False.
         graphicsDevice = Graphics.FromImage(Me._canvas)
         If Not graphicsDevice Is Nothing Then
+            graphicsDevice.Dispose()
             Return True
         End If
 
