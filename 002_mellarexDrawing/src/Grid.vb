@@ -218,6 +218,7 @@ Public Class Grid
                 graphicsDevice.DrawLine(pen, index, 0, index, topPix)
             End If
         Next
+        pen.Dispose()
 
     End Sub
 
