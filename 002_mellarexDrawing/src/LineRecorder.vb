@@ -37,6 +37,9 @@ Imports System.Threading
   ''' <summary>Aborts the thread.</summary>
   Public Sub [Stop]()
     If Not _thread Is Nothing Then
+      If (_thread.ThreadState And ThreadState.Suspended) = ThreadState.Suspended Then
+        _thread.Resume()
+      End If
       _thread.Abort()
     End If
   End Sub
@@ -54,6 +57,7 @@ Imports System.Threading
         _mover += _divisionSize
       End If
 
+      SyncLock _amplitudes
       If _amplitudes.Count < Width / _divisionSize Then
         _amplitudes.Add(_amplitude)
       Else
@@ -63,6 +67,7 @@ Imports System.Threading
         Next i
         _amplitudes(_amplitudes.Count - 1) = _amplitude
       End If
+      End SyncLock
 
       Invalidate()
       Thread.Sleep(_refreshInterval)
@@ -71,6 +76,9 @@ Imports System.Threading
 
   Private Sub onDisposeManagedResources()
     If Not _thread Is Nothing Then
+      If (_thread.ThreadState And ThreadState.Suspended) = ThreadState.Suspended Then
+        _thread.Resume()
+      End If
       _thread.Abort()
     End If
   End Sub
@@ -79,7 +87,7 @@ Imports System.Threading
   Private Function onInstantiate() As Boolean
     SetStyle(ControlStyles.AllPaintingInWmPaint Or _
         ControlStyles.UserPaint Or ControlStyles.DoubleBuffer Or _
-        ControlStyles.CacheText Or ControlStyles.ResizeRedraw Or ControlStyles.Opaque, True)
+        ControlStyles.CacheText Or ControlStyles.ResizeRedraw, True)
     UpdateStyles()
     Return True
   End Function
@@ -364,14 +372,17 @@ Imports System.Threading
       Dim zone As Rectangle = New Rectangle(0, Convert.ToInt32(amplitudeScale * (Maximum - UpperLimit)), Width, Convert.ToInt32(amplitudeScale * (UpperLimit - LowerLimit)))
       Dim g As Graphics = pevent.Graphics
       g.FillRectangle(overbrush, zone)
+      overbrush.Dispose()
     End If
   End Sub
 
   Protected Overloads Overrides Sub OnResize(ByVal e As System.EventArgs)
     MyBase.OnResize(e)
+    SyncLock _amplitudes
     If _amplitudes.Count > Width / _divisionSize Then
       _amplitudes.RemoveRange(0, _amplitudes.Count - Convert.ToInt32(Width / _divisionSize))
     End If
+    End SyncLock
   End Sub
 
 #End Region
