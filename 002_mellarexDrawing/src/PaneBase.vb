@@ -208,10 +208,16 @@ Public MustInherit Class Pane
             Me._paneFrame = model._paneFrame.Copy
             Me._axisFrame = model._axisFrame.Copy
 
-            ' Only the fields assigned in this block come from the model. The X, Y and Y2
-            ' shortcuts, the draw-area margins, the scale factor, the status message and the
-            ' computed draw and axis areas keep their defaults. onInstantiate is not called on
-            ' this path.
+            ' The axis collection copy is shallow, so the X, Y and Y2 shortcuts are the model's
+            ' own axes, which the copied collection holds.
+            Me._xAxis = model._xAxis
+            Me._yAxis = model._yAxis
+            Me._y2Axis = model._y2Axis
+
+            ' Only the fields assigned in this block come from the model. The scale factor,
+            ' the status message and the computed draw and axis areas keep their defaults.
+            ' onInstantiate is not called on this path.
+            Me._drawAreaMargins = model._drawAreaMargins
             Me._ignoreInitial = model._ignoreInitial
             Me._baseDimension = model._baseDimension
             Me._innerGap = model._innerGap
@@ -773,8 +779,8 @@ Public MustInherit Class Pane
                 ' therefore, render graphics without needing to scale up
                 scale1 = 0.01 * Me._paneArea.Width
                 ' Devices above 150 dpi use fixed fractions of the pane size instead of dividing
-                ' by resolution. An 800 by 600 pane gives scale1 = 8 and scale2 = 60.
-                scale2 = 0.1 * Me._paneArea.Height
+                ' by resolution. An 800 by 600 pane gives scale1 = 8 and scale2 = 6.
+                scale2 = 0.01 * Me._paneArea.Height
 
             Else
 
