@@ -104,7 +104,7 @@ Public Structure PlanarRangeR
     ''' Returns a unique hash value.
     ''' </summary>
     ''' <returns>The hash value as <see cref="Integer"></see></returns>
-    Public Function GetHashCode() As Integer
+    Public Overrides Function GetHashCode() As Integer
 
         ' Combines the two RangeR hashes with Xor, so swapping the X and Y ranges gives the
         ' same hash.
@@ -160,7 +160,9 @@ Public Structure PlanarRangeR
         ' array are ignored.
         Dim estimatedPoints As Integer = Convert.ToInt32(Math.Min(x.Length, y.Length))
 
-        ' The bounds start from the first pair, so that pair is always inside the result.
+        ' The bounds start from the first pair and restart from the first pair that is not
+        ' skipped; the first pair remains the result only when every pair is skipped.
+        Dim seeded As Boolean = False
         Dim yValue As Double = y(0)
         Dim xValue As Double = x(0)
         Dim minValueX As Double = xValue
@@ -184,6 +186,11 @@ Public Structure PlanarRangeR
                 ' A pair with either coordinate at Double.MaxValue is always left out of the
                 ' bounds, whatever the flag.
                 If xValue <> System.Double.MaxValue AndAlso yValue <> System.Double.MaxValue Then
+                    If Not seeded Then
+                        minValueX = xValue : maxValueX = xValue
+                        minValueY = yValue : maxValueY = yValue
+                        seeded = True
+                    End If
                     ' ElseIf is enough because a value cannot be both below the current
                     ' minimum and above the current maximum.
                     If xValue < minValueX Then
