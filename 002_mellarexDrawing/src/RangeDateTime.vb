@@ -111,7 +111,7 @@ Public Class RangeDateTime
     ''' <returns>  </returns>
     ''' <remarks> </remarks>
     Public Function Contains(ByVal point As DateTime, ByVal tolerance As DateTime) As Boolean
-      If point.Subtract(Me._min.Subtract(tolerance)).Ticks < 0 OrElse Me.Max.Subtract(point.Subtract(tolerance)).Ticks < 0 Then
+      If point.Ticks < Me._min.Ticks - tolerance.Ticks OrElse point.Ticks > Me._max.Ticks + tolerance.Ticks Then
         Return False
       End If
       Return True
@@ -172,7 +172,7 @@ Public Class RangeDateTime
     ''' </summary>
     ''' <returns> </returns>
     ''' <remarks> </remarks>
-    Public Overloads Function GetHashCode() As Integer
+    Public Overrides Function GetHashCode() As Integer
       ' Xor is symmetric, so a range and its swapped counterpart, Min and Max exchanged, get the
       ' same hash.
       Return _min.GetHashCode Xor _max.GetHashCode
