@@ -137,7 +137,7 @@ Public Class RangeF
     ''' Returns a unique hash value that can be used to quickly access <b>RangeF</b> structure.
     ''' </summary>
     ''' <returns>The hash value as <see cref="System.Int32">Int32</see>.</returns>
-    Public Function GetHashCode() As System.Int32
+    Public Overrides Function GetHashCode() As System.Int32
         ' Xor of the two Single hashes; swapped bounds hash alike.
         Return Me._min.GetHashCode Xor Me._max.GetHashCode()
     End Function
