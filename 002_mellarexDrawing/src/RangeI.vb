@@ -141,7 +141,7 @@ Public Class RangeI
     ''' Returns a unique hash value that can be used to quickly access <b>RangeI</b> structure.
     ''' </summary>
     ''' <returns>The hash value as <see cref="Int32">Int32</see>.</returns>
-    Public Function GetHashCode() As Int32
+    Public Overrides Function GetHashCode() As Int32
         ' Xor of the two bound hashes, so (1,2) and (2,1) hash alike; equality still depends
         ' on the order.
         Return Me._min.GetHashCode Xor Me._max.GetHashCode()
