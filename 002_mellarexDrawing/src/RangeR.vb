@@ -163,7 +163,7 @@ Public Class RangeR
     ''' Returns a unique hash value that can be used to quickly access <b>RangeR</b> structure.
     ''' </summary>
     ''' <returns>The hash value as <see cref="System.Int32">Int32</see>.</returns>
-    Public Function GetHashCode() As System.Int32
+    Public Overrides Function GetHashCode() As System.Int32
         ' Xor of the Double hashes. Equal bounds under the exact overload give equal hashes.
         Return Me._min.GetHashCode Xor Me._max.GetHashCode()
     End Function
