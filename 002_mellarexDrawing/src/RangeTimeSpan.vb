@@ -89,7 +89,7 @@ Public Class RangeTimeSpan
     ''' <returns>  </returns>
     ''' <remarks> </remarks>
     Public Function Contains(ByVal point As DateTime) As Boolean
-      If point.CompareTo(Me._min) < 0 OrElse point.CompareTo(Me._max) > 0 Then
+      If TimeSpan.FromTicks(point.Ticks).CompareTo(Me._min) < 0 OrElse TimeSpan.FromTicks(point.Ticks).CompareTo(Me._max) > 0 Then
         Return False
       End If
       Return True
@@ -163,7 +163,7 @@ Public Class RangeTimeSpan
     ''' </summary>
     ''' <returns> </returns>
     ''' <remarks> </remarks>
-    Public Overloads Function GetHashCode() As Integer
+    Public Overrides Function GetHashCode() As Integer
       ' Xor is symmetric, so swapping Min and Max does not change the hash.
       Return _min.GetHashCode Xor _max.GetHashCode
     End Function
