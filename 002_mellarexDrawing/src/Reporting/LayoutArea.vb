@@ -130,17 +130,19 @@ Public Class LayoutArea
         ' Fill and outline are independent flags: with both set, as the defaults are, the fill is
         ' painted first and the outline over it; with neither set nothing is drawn.
         If Me._filled Then
-            Dim solidBrush As SolidBrush = New SolidBrush(Me._fillColor)
+            Using solidBrush As SolidBrush = New SolidBrush(Me._fillColor)
             ' Rectangle.Round rounds X, Y, Width and Height separately, so (10.4, 0, 20.6, 5) is
             ' painted as (10, 0, 21, 5).
             graphicsDevice.FillRectangle(solidBrush, Rectangle.Round(layoutArea))
+            End Using
         End If
 
         If Me._isOutline Then
             ' Uses the current LineColor and LineWidth; with the defaults this is a black border
             ' of width 1.
-            Dim linePen As Pen = New Pen(Me._lineColor, Me._lineWidth)
-            graphicsDevice.DrawRectangle(linePen, Rectangle.Round(layoutArea))
+            Using linePen As Pen = New Pen(Me._lineColor, Me._lineWidth)
+                graphicsDevice.DrawRectangle(linePen, Rectangle.Round(layoutArea))
+            End Using
         End If
 
     End Sub
