@@ -51,6 +51,7 @@ Namespace Reporting
             _text = model._text
             ' The font and brush are cloned so that each copy owns its own drawing objects.
             ' Disposing the copy or the source then leaves the other's font and brush usable.
+            _font.Dispose()
             _font = CType(model._font.Clone, Font)
             _brush = CType(model._brush.Clone, Brush)
             ' The justification and text are plain values and are shared by assignment.
@@ -374,6 +375,7 @@ Namespace Reporting
                 Me._text = text
                 ' The font and brush are stored as given, not cloned; this instance then owns and
                 ' disposes them.
+                If Me._font IsNot Nothing Then Me._font.Dispose()
                 Me._font = font
                 Me._brush = brush
                 Me._justification = justification
@@ -569,6 +571,7 @@ Namespace Reporting
 
             ' write the text
             textDimensions = text.Write(e, Me._layout)
+            text.Dispose()
 
             ' return the printed dimensions
             captionHeight = textDimensions.Height
