@@ -305,8 +305,8 @@ Public Class Scale : Implements ICloneable : Implements IDisposable
     Dim activity As String = String.Empty
     Try
 
-      ' Reversed always starts False here, independent of ScaleDefaults.
-      activity = "instantiating" : Me._reversed = False
+      ' Reversed starts from ScaleDefaults like the other settings.
+      activity = "instantiating" : Me._reversed = ScaleDefaults.Reversed
       Me._visible = ScaleDefaults.Visible
       Me._max = ScaleDefaults.Max
       Me._min = ScaleDefaults.Min
