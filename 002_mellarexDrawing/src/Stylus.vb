@@ -83,16 +83,16 @@ Public Class Stylus : Implements ICloneable
     Dim x As Single = axisArea.X + axisArea.Width
     ' Clear the area of the stylus.  In case this is higher resolution, could use a backing store to remember what is under the stylus.  In general, thought, the values from
     ' the chart data will overwrite this anyway.
-    graphicsDevice.FillRectangle(New SolidBrush(Color.Black), x, axisArea.Y - s / 2, s, axisArea.Height + s)
-    Dim brush As New SolidBrush(Me._lineColor)
-    Dim pen As New Pen(Me._lineColor, Me._lineWidth)
-    ' Filled chooses between FillPolygon with the brush and DrawPolygon with the pen. Both use
-    ' LineColor, and the pen is LineWidth wide.
-    If Me._filled Then
-      Me.fill(graphicsDevice, x, y, scaleFactor, brush)
-    Else
-      Me.outline(graphicsDevice, x, y, scaleFactor, pen)
-    End If
+    graphicsDevice.FillRectangle(Brushes.Black, x, axisArea.Y - s / 2, s, axisArea.Height + s)
+    Using brush As New SolidBrush(Me._lineColor), pen As New Pen(Me._lineColor, Me._lineWidth)
+      ' Filled chooses between FillPolygon with the brush and DrawPolygon with the pen. Both use
+      ' LineColor, and the pen is LineWidth wide.
+      If Me._filled Then
+        Me.fill(graphicsDevice, x, y, scaleFactor, brush)
+      Else
+        Me.outline(graphicsDevice, x, y, scaleFactor, pen)
+      End If
+    End Using
 
   End Sub
 
