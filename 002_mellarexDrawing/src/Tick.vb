@@ -312,7 +312,7 @@ Public Class Tick
         ' loop.
         Dim tickSize As Single = Me.getScaledLength(scaleFactor)
         ' One pen with this tick's color and width is built per call and used for every tick line.
-        Dim tickPen As New Pen(Me._lineColor, Me._lineWidth)
+        Using tickPen As New Pen(Me._lineColor, Me._lineWidth)
         Dim i As Integer
         ' Only the first _validTickCount locations are drawn, so layout must have run first. For
         ' minor and strip chart ticks SetLocations sets that count; for other major ticks
@@ -322,6 +322,7 @@ Public Class Tick
             ' axis-line and border placements.
             Draw(graphicsDevice, tickPen, Me._locations(i), axis.TransformedArea, tickSize)
         Next
+        End Using
 
     End Sub
 
@@ -834,15 +835,15 @@ Public Class Tick
                 Dim result As JulianDate = JulianDate.Add(value, tickItem * Me._spacing, Me._timeIntervalType)
                 Return result.JulianDay
 
-            Case CoordinateScaleType.Linear, CoordinateScaleType.StripChart
+            Case CoordinateScaleType.Linear, CoordinateScaleType.StripChart, CoordinateScaleType.Text
                 ' Ticks are evenly spaced: first tick 4 with spacing 2 gives 4, 6 and 8 for
                 ' tickItem 0, 1 and 2.
                 Return firstMajorTickValue + Me._spacing * tickItem
 
             Case CoordinateScaleType.Log
-                ' Log ticks multiply the first value by ten per step. Text and unlisted scales
+                ' Log ticks raise ten to the first exponent plus the step. Unlisted scales
                 ' return 0.
-                Return firstMajorTickValue * Math.Pow(10, tickItem)
+                Return Math.Pow(10, firstMajorTickValue + tickItem)
 
 
         End Select
@@ -1000,7 +1001,7 @@ Public Class Tick
             Case CoordinateScaleType.Log
                 ' The factor 1 + (tickItem Mod 9) cycles through 1 to 9 as a non-negative tickItem
                 ' advances.
-                Return firstMajorTickValue * Math.Pow(10, tickItem / 9) * (1 + (tickItem Mod 9))
+                Return firstMajorTickValue * Math.Pow(10, Math.Floor(tickItem / 9)) * (1 + (((tickItem Mod 9) + 9) Mod 9))
 
         End Select
 
@@ -1278,6 +1279,7 @@ Public Class Tick
             Dim i As Integer
             Dim value As Double
             i = 0
+            Me._validTickCount = 0
             ' The guard above keeps _tickCount at least 1, so i reaches _tickCount exactly and the
             ' Loop Until ends.
             Do
@@ -1286,8 +1288,8 @@ Public Class Tick
                 ' becomes one past the last stored index. E.g., values 0 to 10 in steps of 2 on a
                 ' 0 to 10 axis all pass, giving 6.
                 If axis.UserScaleRange.Contains(value, halfSpacing) Then
-                    Me._values(i) = value
-                    Me._validTickCount = i + 1
+                    Me._values(Me._validTickCount) = value
+                    Me._validTickCount += 1
                 End If
                 i += 1
             Loop Until i = Me._tickCount
