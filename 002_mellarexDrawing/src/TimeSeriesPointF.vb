@@ -31,10 +31,10 @@ Public Structure TimeSeriesPointF
     ''' </summary>
     ''' <value>Returns the time in seconds from the value expressed in ticks.</value>
   Public Shared Function GetDateTime(ByVal seconds As Double) As System.DateTime
-    ' CLng rounds to the nearest whole second, with ties going to the even number, before the
-    ' value is scaled by ten million ticks. So 2.5 becomes 2 seconds and any fraction is lost, and
+    ' The value is scaled by ten million ticks before CLng rounds it to the nearest tick. So 2.5
+    ' becomes 2.5 seconds and the fraction is kept, and
     ' a negative result makes the DateTime constructor throw.
-    Dim value As New System.DateTime(CLng(seconds) * TimeSpan.TicksPerSecond)
+    Dim value As New System.DateTime(CLng(seconds * TimeSpan.TicksPerSecond))
     Return value
   End Function
 
@@ -149,7 +149,7 @@ Public Structure TimeSeriesPointF
     ''' <summary>
     ''' Returns the hash code for the object.
     ''' </summary>
-  Public Shadows Function GetHashCode() As Integer
+  Public Overrides Function GetHashCode() As Integer
     ' Combines the hashes of the same two fields that Equals compares, so equal points give equal
     ' results from this method.
     Return _t.GetHashCode Xor _
