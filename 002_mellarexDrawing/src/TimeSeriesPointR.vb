@@ -30,9 +30,8 @@ Public Structure TimeSeriesPointR
     ''' </summary>
     ''' <value>Returns the time in seconds from the value expressed in ticks.</value>
   Public Shared Function GetDateTime(ByVal seconds As Double) As System.DateTime
-    ' Keeps whole seconds only. CLng rounds half to even, so 3.5 becomes 4 and 2.5 becomes 2; each
-    ' second then becomes ten million ticks.
-    Dim value As New System.DateTime(CLng(seconds) * TimeSpan.TicksPerSecond)
+    ' Each second becomes ten million ticks; the fraction is kept, rounded to the nearest tick.
+    Dim value As New System.DateTime(CLng(seconds * TimeSpan.TicksPerSecond))
     Return value
   End Function
 
@@ -40,13 +39,12 @@ Public Structure TimeSeriesPointR
   ''' Gets The <see cref="AmplitudeRange">amplitude range</see> in Y of the <paramref name="timeSeries">data in the time series points selected</paramref>.
   ''' </summary>
   Public Shared Function GetAmplitudeRange(ByVal timeSeries() As TimeSeriesPointR) As RangeR
-    ' A Nothing array returns RangeR.Unity instead of throwing.
-    If timeSeries Is Nothing Then
+    ' A Nothing or empty array returns RangeR.Unity instead of throwing.
+    If timeSeries Is Nothing OrElse timeSeries.Length = 0 Then
       Return RangeR.Unity
     Else
       Dim count As Integer = timeSeries.Length
-      ' Seeds both bounds with the first Y. An empty array that is not Nothing throws
-      ' IndexOutOfRangeException on this read.
+      ' Seeds both bounds with the first Y.
       Dim tempValue As Double = timeSeries(0).Y
       Dim minimumAmplitude As Double = tempValue
       Dim maximumAmplitude As Double = tempValue
@@ -174,7 +172,7 @@ Public Structure TimeSeriesPointR
     ''' <summary>
     ''' Returns the hash code for the object.
     ''' </summary>
-  Public Shadows Function GetHashCode() As Integer
+  Public Overrides Function GetHashCode() As Integer
     ' Built from T and Y, the two fields that Equals compares.
     Return _t.GetHashCode Xor _
             _y.GetHashCode
