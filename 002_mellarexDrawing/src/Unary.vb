@@ -82,9 +82,9 @@ Public NotInheritable Class Unary
         If value = 0 Then
             Exponent = 0
         ElseIf useEngineeringScale Then
-            ' VB integer division truncates toward zero, so exponents 4 and 5 give 3, while -4
-            ' gives -3 and -2 gives 0.
-            Exponent = 3 * (Unary.Exponent(value) \ 3)
+            ' The division is floored, so exponents 4 and 5 give 3, while -4 gives -6 and -2
+            ' gives -3.
+            Exponent = 3 * Convert.ToInt32(Math.Floor(Unary.Exponent(value) / 3.0))
         Else
             Exponent = Unary.Exponent(value)
         End If
