@@ -103,6 +103,12 @@ Partial Class MainPanel
     Private _statusMessage As String
 
     ''' <summary>
+    ''' Set by startSampling when the board reported the handled start error and the test was
+    ''' stopped there.
+    ''' </summary>
+    Private _samplingStartFailed As Boolean
+
+    ''' <summary>
     ''' Owned by this form. openAnalogInput replaces it with a new instance, and stopSampling closes
     ''' it through closeAnalogInput.
     ''' </summary>
@@ -303,6 +309,7 @@ Partial Class MainPanel
 
         Me._statusMessage = "Starting data acquisition..."
         Me.statusStatusBarPanel.Text = Me._statusMessage
+        _samplingStartFailed = False
 
         Try
 
@@ -391,8 +398,9 @@ Partial Class MainPanel
                 Me._statusMessage = String.Format(gopher.CultureInfo, _
                   "{0}. The Transmitter Interface Board reported an exception.  Data acquisition was stopped.  Using the strip chart, verify that the GLE/SRE Transmitter Interface is connected to the computer and functioning properly.", Me._statusMessage)
                 ' After this the exception is handled here; enterMeasuringState does not see it
-                ' and continues.
+                ' but ends its preparation on the flag set below.
                 gopher.logMessage(Me._statusMessage, ex)
+                _samplingStartFailed = True
 
             Else
 
@@ -587,6 +595,9 @@ Partial Class MainPanel
 
             ' send config to board and begin measurement 
             startSampling()
+            If _samplingStartFailed Then
+                Exit Sub
+            End If
 
             Me._statusMessage = "Test in progress..."
             Me.statusStatusBarPanel.Text = Me._statusMessage
@@ -661,7 +672,11 @@ Partial Class MainPanel
                 gopher.LogVerboseUserMessage(Me._statusMessage)
                 ' The final write goes to the temporary file first, so an interrupted save does
                 ' not leave a partial file in the meter folder.
-                gopher.SreFileManager.Write(False, True)
+                If Not gopher.SreFileManager.Write(False, True) Then
+                    Me._statusMessage = "Failed saving final data to temporary file {0}."
+                    Me._statusMessage = String.Format(gopher.CultureInfo, Me._statusMessage, gopher.SreFileManager.TempActiveFilePathName)
+                    Throw New BaseException(Me._statusMessage)
+                End If
 
                 Me._statusMessage = "Creating final data file {0}."
                 Me._statusMessage = String.Format(gopher.CultureInfo, Me._statusMessage, gopher.SreFileManager.ActiveFileTitle)
