@@ -674,7 +674,7 @@ Partial Friend Class MainPanel
                 ' in addition to the alert.
                 Me.LogMessage(Gopher.TraceLevelSwitch.TraceWarning, Support.IO.Category.Warning, _statusMessage)
 
-                Me.captionToolBarButton.Text = "CALIBRATE Date.Now"
+                Me.captionToolBarButton.Text = "CALIBRATE " & Date.Now.ToString(Gopher.CultureInfo)
 
             End If
 
