@@ -378,7 +378,7 @@ Partial Friend Class MainPanel
 		directMountCalGroupBox.Cursor = Cursors.Hand
 
 		' The remote group gets a menu and cursor only when a remote sensor is in use; otherwise
-		' it is shown without either.
+		' it is hidden.
 		If UsingRemoteSensor Then
 
 			' load and visible needed here to have font setting work.
@@ -388,7 +388,7 @@ Partial Friend Class MainPanel
 
 		Else
 
-			remoteMountCalGroupBox.Visible = True
+			remoteMountCalGroupBox.Visible = False
 
 		End If
 
