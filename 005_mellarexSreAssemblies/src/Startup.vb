@@ -46,6 +46,8 @@ Class Startup
         ' startup work begins.
         System.Threading.Thread.Sleep(0)
 
+        Dim exitCode As Integer = 0
+
         Try
             ' The inner Try splits startup failures in two: errors already of type BaseException
             ' are shown as they are, and any other exception is first wrapped so the same display
@@ -75,7 +77,7 @@ Class Startup
 
                 ' Application.Run returns only when the main window's message loop ends, and the
                 ' process then ends with exit code 0.
-                Environment.Exit(0) : Return
+                exitCode = 0 : Return
 
             Catch ex As BaseException
                 ' If showing the ExceptionDisplay itself throws, a plain message box is shown
@@ -104,7 +106,7 @@ Class Startup
                 ' Logging happens only after the user has dismissed the dialog, and the process
                 ' then ends with -1 whatever the dialog returned.
                 Gopher.LogWriter.WriteErrorLine(ex.Message)
-                Environment.Exit(-1) : Return
+                exitCode = -1 : Return
 
             Catch ex As Exception
 
@@ -130,11 +132,11 @@ Class Startup
                 End Try
 
                 ' log any error
-                Trace.WriteLineIf(Gopher.TraceLevelSwitch.TraceError, baseEx.Message)
-                ' As in the branch above, the trace and the log file both get the wrapper's
-                ' message, and then the process ends with -1.
-                Gopher.LogWriter.WriteErrorLine(baseEx.Message)
-                Environment.Exit(-1) : Return
+                Trace.WriteLineIf(Gopher.TraceLevelSwitch.TraceError, ex.Message)
+                ' The trace gets the caught exception's message and the log file its full text,
+                ' and then the process ends with -1.
+                Gopher.LogWriter.WriteErrorLine(ex.ToString)
+                exitCode = -1 : Return
 
             End Try
         Finally
@@ -150,6 +152,8 @@ Class Startup
 
             ' clean up.
             GC.Collect()
+
+            Environment.Exit(exitCode)
 
         End Try
 
