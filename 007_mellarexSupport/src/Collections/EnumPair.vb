@@ -104,9 +104,9 @@ Public Class EnumItemEnumerator : Implements System.Collections.IEnumerator
   ''' </summary>
   Private fieldInfo() As System.Reflection.FieldInfo
   ''' <summary>
-  ''' Starts at zero by default and goes back to zero on Reset.
+  ''' Starts before the first element and goes back there on Reset.
   ''' </summary>
-  Private index As Integer
+  Private index As Integer = -1
 
   ''' <summary> Constructor. </summary>
   Public Sub New(ByVal fieldInfo() As Reflection.FieldInfo)
@@ -117,7 +117,7 @@ Public Class EnumItemEnumerator : Implements System.Collections.IEnumerator
   ''' Resets the enumerator to the base of the collection.
   ''' </summary>
   Public Sub Reset() Implements System.Collections.IEnumerator.Reset
-    Me.index = 0
+    Me.index = -1
   End Sub
 
   ''' <summary>
@@ -136,8 +136,8 @@ Public Class EnumItemEnumerator : Implements System.Collections.IEnumerator
   ''' Moves the enumerator to the next object.
   ''' </summary>
   Public Function MoveNext() As Boolean Implements System.Collections.IEnumerator.MoveNext
-    ' The index never passes the last element. With three fields it moves to 1, then 2, then
-    ' returns False. With an empty array GetLength(0) - 1 is -1, so the first call returns False.
+    ' The index never passes the last element. With three fields it moves to 0, then 1, then 2,
+    ' then returns False. With an empty array GetLength(0) - 1 is -1, so the first call returns False.
     If Not ((Me.index >= ((Me.fieldInfo.GetLength(0) - 1)))) Then
       Me.index = (Me.index + 1)
       Return True
