@@ -268,7 +268,7 @@ Public MustInherit Class ConnectBaseClass
         Get
 
             ' if we have an instance name, just report it.
-            If Me._instanceName.Length > 0 Then
+            If Me._instanceName IsNot Nothing AndAlso Me._instanceName.Length > 0 Then
                 Return Me._instanceName
             Else
                 ' MyBase here is Object, so the fallback is the full type name, the same as
