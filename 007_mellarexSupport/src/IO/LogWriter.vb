@@ -169,8 +169,9 @@ Public Class LogWriter
         End If
 
         ' add the time and type fields
+        Dim timestamp As DateTime = DateTime.Now
         data = String.Format(Gopher.CultureInfo, "{0:hh:mm:ss}.{1:000}{2}{3}{2}{4}", _
-            DateTime.Now, DateTime.Now.Millisecond, Me._delimiter, category.ToString(Gopher.CultureInfo), data)
+            timestamp, timestamp.Millisecond, Me._delimiter, category.ToString(Gopher.CultureInfo), data)
 
         ' write to the file
         writer.WriteLine(data)
