@@ -66,7 +66,7 @@ Public NotInheritable Class Tracers
     '''&lt;/configuration&gt;
     ''' </code>
     ''' </remarks>
-    Public Shared Sub AddTextWriterTracer(ByVal traceLog As Stream, ByVal textWriterTraceListener As TextWriterTraceListener)
+    Public Shared Sub AddTextWriterTracer(ByRef traceLog As Stream, ByRef textWriterTraceListener As TextWriterTraceListener)
 
         Dim failureCaption As String = String.Empty
         Dim logFileName As String = String.Empty
@@ -124,21 +124,20 @@ Public NotInheritable Class Tracers
     ''' <paramref name="eventLogTraceListener">eventLogTraceListener</paramref> so that
     ''' they can be disposed of properly.
     ''' </remarks>
-    Public Shared Sub AddEventLogTracer(ByVal eventLog As EventLog, _
-        ByVal eventLogTraceListener As EventLogTraceListener, _
+    Public Shared Sub AddEventLogTracer(ByRef eventLog As EventLog, _
+        ByRef eventLogTraceListener As EventLogTraceListener, _
         ByVal applicationPathName As String)
 
         Dim failureCaption As String = String.Empty
         Dim logName As String = String.Empty
         Try
 
-            ' For example, "Tool.exe" yields "Tool"; the string is cut at its first dot wherever
-            ' it occurs, so a path whose folders contain a dot is cut inside the folder part, and
-            ' Nothing or empty falls back to "generic".
+            ' For example, "Tool.exe" yields "Tool"; the folders are dropped and the file name is
+            ' cut at its first dot, and Nothing or empty falls back to "generic".
             If applicationPathName Is Nothing OrElse applicationPathName.Length = 0 Then
                 logName = "generic"
             Else
-                logName = applicationPathName.Split(New Char() {"."c})(0)
+                logName = Path.GetFileName(applicationPathName).Split(New Char() {"."c})(0)
             End If
             ' The same name serves as both the event log name and the event source name.
             addEventLogTraceListener(logName, logName, eventLog, eventLogTraceListener)
@@ -229,7 +228,7 @@ Public NotInheritable Class Tracers
     ''' instance on return to the new event log trace listener.
     ''' </param>
     Private Shared Function addEventLogTraceListener(ByVal logName As String, ByVal sourceName As String, _
-        ByVal newEventLog As EventLog, ByVal newEventLogTraceListener As EventLogTraceListener) As Boolean
+        ByRef newEventLog As EventLog, ByRef newEventLogTraceListener As EventLogTraceListener) As Boolean
 
         ' Empty names are rejected as well as Nothing, both with ArgumentNullException, which
         ' AddEventLogTracer wraps into TracerException.
@@ -271,8 +270,8 @@ Public NotInheritable Class Tracers
     ''' The caller is responsible for disposing of these resources once trace logging
     ''' is done.
     ''' </remarks>
-    Private Shared Function addTextWriterTraceListener(ByVal pathName As String, ByVal newTraceLog As Stream, _
-                    ByVal newTextWriterTraceListener As System.Diagnostics.TextWriterTraceListener) As Boolean
+    Private Shared Function addTextWriterTraceListener(ByVal pathName As String, ByRef newTraceLog As Stream, _
+                    ByRef newTextWriterTraceListener As System.Diagnostics.TextWriterTraceListener) As Boolean
 
         ' The path is the date-based name built by AddTextWriterTracer; an empty path is rejected
         ' just like Nothing.
