@@ -28,8 +28,9 @@ Namespace Processes
             ' activate the second instance.
             If processes.Length > 1 Then
 
-                ' Pick the first process (the second instance of this application)
+                ' Pick a process other than the calling one (another instance of this application)
                 Dim p As Process = processes(0)
+                If p.Id = Process.GetCurrentProcess().Id Then p = processes(1)
 
                 ' Get the process id
                 Dim hWnd As Integer = CInt(p.Id)
@@ -37,8 +38,7 @@ Namespace Processes
                 ' Activate the process.
                 AppActivate(CInt(hWnd))
                 ' True means at least two processes share the name; the one passed to AppActivate
-                ' by its process id is the array's first entry, which may be the calling process
-                ' itself.
+                ' by its process id is an entry other than the calling process.
                 Return True
 
             End If
