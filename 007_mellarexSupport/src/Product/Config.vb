@@ -33,7 +33,7 @@ Namespace Product
     Public Shared Function XmlDocument() As XmlDocument
       ' Resolves the running executable's path and loads its .config file through the string
       ' overload.
-      Return XmlDocument(Application.ExecutablePath)
+      Return XmlDocument(FilePathName())
     End Function
 
     ''' <summary>
@@ -139,7 +139,7 @@ Namespace Product
 
       Dim xmlDoc As New XmlDocument
       Dim isUpdated As Boolean = False
-      Dim xmlElem As XmlElement
+      Dim xmlElem As XmlNode
 
       ' Loads through XmlDocument, so a missing file throws FileNotFoundException before anything
       ' is changed.
