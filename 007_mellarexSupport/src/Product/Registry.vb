@@ -115,7 +115,7 @@ Namespace Product
         Dim item As Object
         ' Opens HKEY_LOCAL_MACHINE plus the company subkey of the running executable; a missing
         ' subkey yields Nothing.
-        Dim key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(CompanySubkeyName(company), True)
+        Dim key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(CompanySubkeyName(company), False)
         If key Is Nothing Then
           item = Nothing
         Else
