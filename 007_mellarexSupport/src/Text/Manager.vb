@@ -187,7 +187,7 @@ Namespace Text
         ' delimiter.Length characters from that point. For example, tokens "ab,cd" with ","
         ' returns "ab" and leaves "cd".
         Dim i As Integer = tokens.IndexOf(delimiter(0))
-        If i > 0 Then
+        If i >= 0 Then
           values = tokens.Substring(0, i)
           tokens = tokens.Substring(i + delimiter.Length)
         Else
