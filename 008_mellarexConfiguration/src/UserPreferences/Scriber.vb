@@ -88,9 +88,6 @@ Namespace UserPreferences
                     ' clear the preferences collection
                     Me._preferences = Nothing
 
-                    ' dispose of the shared encoding
-                    _encodingPage = Nothing
-
 
                     ' the class is disposing, so there is no need to have Finalize
                     ' or Terminate called.
@@ -146,7 +143,7 @@ Namespace UserPreferences
             Get
                 ' An empty name makes the getter report the base representation, which is the
                 ' type's full name, instead of an empty string.
-                If _instanceName.Length > 0 Then
+                If Not _instanceName Is Nothing AndAlso _instanceName.Length > 0 Then
                     Return _instanceName
                 Else
                     Return MyBase.ToString()
@@ -631,6 +628,7 @@ Namespace UserPreferences
 
                 Dim listing As PersistData()
 
+                Try
                 ' Construct a Formatter and use it to deserialize the data from the stream.
                 If Me.UseSoap Then
 
@@ -666,10 +664,9 @@ Namespace UserPreferences
 
                 End If
 
-                ' close the file.
-                Try
-                    fileStream.Close()
                 Finally
+                    ' close the file.
+                    fileStream.Close()
                 End Try
 
                 ' create a setting for each element in the array.
