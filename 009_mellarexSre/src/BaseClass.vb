@@ -104,7 +104,7 @@ Public MustInherit Class BaseClass : Implements IDisposable
     Get
       ' MyBase.ToString here is Object.ToString, not this class's override, so an empty name
       ' yields the default type text without recursion.
-      If Me._instanceName.Length > 0 Then
+      If Me._instanceName IsNot Nothing AndAlso Me._instanceName.Length > 0 Then
         Return Me._instanceName
       Else
         Return MyBase.ToString
