@@ -203,8 +203,7 @@ Partial Public Class Chart
         Me.OrdinateMax = New mellarex.Drawing.AutoValueR(silentValue, silentAutoScale)
 
         ' Only the metafile flag is cleared. _settingsChanged stays set when any limit read
-        ' differs from memory, and that is what lets the WriteSettings call in ReadSettings
-        ' write the file.
+        ' differs from memory.
         Me._metafileSettingsChanged = False
 
     End Sub
@@ -224,6 +223,7 @@ Partial Public Class Chart
 
         ' override legacy setting
         Me.OverrideSettings()
+        Me._settingsChanged = True
 
         ' Write the current settings (fix the settings file to set missing settings or otherwise reflect
         ' the decisions made above; Otherwise, the next time the settings are read, the metafile settings
@@ -295,8 +295,8 @@ Partial Public Class Chart
             Throw New ArgumentNullException("iniScriber")
         End If
 
-        ' Writes only when a limit setter has raised the flag since the last write;
-        ' SetDefaults and OverrideSettings assign the fields directly and never raise it.
+        ' Writes only when a limit setter or ReadSettings has raised the flag since the last
+        ' write; SetDefaults and OverrideSettings assign the fields directly and never raise it.
         If Me.SettingsChanged Then
 
             ' save the metafile settings
@@ -1137,6 +1137,7 @@ Partial Public Class Chart
 
         ' The properties item is added last, below the separator.
         Me.chartContextMenu.MenuItems.Add(Me.propertiesMenuItem)
+        RemoveHandler Me.propertiesMenuItem.Click, AddressOf Me.chartContextMenuProperties_Click
         AddHandler Me.propertiesMenuItem.Click, AddressOf Me.chartContextMenuProperties_Click
 
         ' The same menu instance is returned on every call.
@@ -1222,6 +1223,7 @@ Partial Public Class Chart
             g.DrawString(header, headerFont, Brushes.Black, Me._printWindow.Right - headerSize.Width, Me._printWindow.Top - headerSize.Height)
             headerHeight = headerSize.Height
         End If
+        headerFont.Dispose()
         settings = Nothing
     End Sub
 
