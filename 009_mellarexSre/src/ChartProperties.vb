@@ -15,7 +15,7 @@ Friend Class ChartProperties
     If _instance Is Nothing Then
       If _initializingDefInstance Then
         _instance = Me
-      ElseIf System.Reflection.Assembly.GetExecutingAssembly().EntryPoint.DeclaringType Is Me.GetType() Then
+      ElseIf System.Reflection.Assembly.GetExecutingAssembly().EntryPoint IsNot Nothing AndAlso System.Reflection.Assembly.GetExecutingAssembly().EntryPoint.DeclaringType Is Me.GetType() Then
         _instance = Me
       End If
     End If
@@ -203,6 +203,10 @@ Friend Class ChartProperties
       Me.Close()
     Catch ex As BaseException
       ' The text is kept for StatusMessage and also shown to the user.
+      Me._statusMessage = String.Format(Windows.Forms.Application.CurrentCulture, "Failed closing {0}{1}", Environment.NewLine, ex.Message)
+      MessageBox.Show(Me._statusMessage, Me.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+    Catch ex As Exception When TypeOf ex Is FormatException OrElse TypeOf ex Is OverflowException
+      Me.DialogResult = Windows.Forms.DialogResult.None
       Me._statusMessage = String.Format(Windows.Forms.Application.CurrentCulture, "Failed closing {0}{1}", Environment.NewLine, ex.Message)
       MessageBox.Show(Me._statusMessage, Me.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Try
