@@ -125,7 +125,7 @@ Public Class PointI
     ''' Returns a hash code for the coordinate pair.
     ''' </summary>
     ''' <returns>A hash code for a coordinate pair.</returns>
-    Public Function GetHashCode() As Integer
+    Public Overrides Function GetHashCode() As Integer
         ' An Integer hashes to its own value, so (3, 5) gives 3 Xor 5 = 6. Equal points always
         ' hash alike, but swapped pairs such as (5, 3) collide, and every point with X = Y hashes
         ' to 0.
@@ -333,7 +333,7 @@ Public Class PointF
     ''' Returns a hash code for the coordinate pair.
     ''' </summary>
     ''' <returns>A hash code for a coordinate pair.</returns>
-    Public Function GetHashCode() As Integer
+    Public Overrides Function GetHashCode() As Integer
         ' XOR of the two Single hash codes. Equal points always hash alike, while (a, b) and (b,
         ' a) always collide.
         Return _x.GetHashCode Xor _y.GetHashCode
@@ -538,7 +538,7 @@ Public Class PointR
     ''' Returns a hash code for the coordinate pair.
     ''' </summary>
     ''' <returns>A hash code for a coordinate pair.</returns>
-    Public Function GetHashCode() As Integer
+    Public Overrides Function GetHashCode() As Integer
         ' XOR of the Double hashes. Swapped coordinates give the same hash, which is allowed since
         ' only equal points must share one.
         Return _x.GetHashCode Xor _y.GetHashCode
