@@ -865,9 +865,9 @@ Partial Public Class DPSensor
     ' find the segment nearest time value
     Dim sreSegmentNumber As Integer = -1
     Dim sreEpochIndex As Integer = 0
-    ' This is the number of epochs per segment used to scale the slope; 600 epochs over 10
-    ' segments gives 60.0.
-    Dim sreSegmentEndEpochIndex As Single = Convert.ToSingle(_sreEpochCount / _sreSegmentCount)
+    ' This is the number of epochs between segment values used to scale the slope; 540 epochs
+    ' over 10 segments (9 intervals) gives 60.0.
+    Dim sreSegmentEndEpochIndex As Single = Convert.ToSingle(_sreEpochCount / (_sreSegmentCount - 1))
     Dim sreSegmentAverageSlope As Single
     For epochIndex As Integer = 0 To Me._epochSreAverages.GetUpperBound(0)
       ' start a new segment when we reach the segment end point
