@@ -59,7 +59,7 @@ Partial Class DataFileDialog
         If _instance Is Nothing Then
             If _initializingDefInstance Then
                 _instance = Me
-            ElseIf System.Reflection.Assembly.GetExecutingAssembly.EntryPoint.DeclaringType Is Me.GetType Then
+            ElseIf System.Reflection.Assembly.GetExecutingAssembly.EntryPoint IsNot Nothing AndAlso System.Reflection.Assembly.GetExecutingAssembly.EntryPoint.DeclaringType Is Me.GetType Then
                 _instance = Me
             End If
         End If
@@ -323,7 +323,7 @@ Partial Class DataFileDialog
                         Me.errorEnunciator.SetError(Me.filePatternComboBox, Me._statusMessage)
                     End If
 
-                ElseIf Me._fileManager.Header.SreFile Then
+                ElseIf Not Me._fileManager.Header.SreFile Then
                     Me.operatorLabel.Text = "NOT AN SRE FILE"
                 Else
                     Me.operatorLabel.Text = "READING FAILED"
@@ -439,10 +439,9 @@ Partial Class DataFileDialog
     Private Sub fileTitleTextBox_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles filePathNameTextBox.TextChanged
         Me.errorEnunciator.SetError(Me.filePathNameTextBox, String.Empty)
         Dim value As String = Me.filePathNameTextBox.Text
-        ' The sum of the two positions must be positive: *.sre gives 0 plus -1 and is not applied,
-        ' a* gives 1 plus -1 and is not applied, while ab* gives 2 plus -1 and becomes the list
-        ' filter.
-        If value.IndexOf("*") + value.IndexOf("?") > 0 Then Me.dataFileListBox.Pattern = value
+        ' Text containing a star or a question mark anywhere, such as *.sre, a* or ab*, becomes
+        ' the list filter.
+        If value.IndexOf("*") >= 0 OrElse value.IndexOf("?") >= 0 Then Me.dataFileListBox.Pattern = value
     End Sub
 
     ''' <summary>
