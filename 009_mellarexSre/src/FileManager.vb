@@ -405,7 +405,7 @@ Public Class FileManager
         Get
             ' This is True only when an active path is set and that file exists on disk;
             ' DetachActiveFile sets the path to empty, which makes this False.
-            Return Me._activeFilePathName.Length > 0 AndAlso Manager.FileExists(Me._activeFilePathName)
+            Return Me._activeFilePathName IsNot Nothing AndAlso Me._activeFilePathName.Length > 0 AndAlso Manager.FileExists(Me._activeFilePathName)
         End Get
     End Property
 
@@ -790,11 +790,17 @@ Public Class FileManager
             If Gopher.Test.InReviewingSubstate OrElse Gopher.Test.InRetrievingSubstate Then
                 If Me._metaSettingsScriber Is Nothing _
                     OrElse Not Me.MetafilePathName.Equals(Me._metaSettingsScriber.FilePathName) Then
+                    If Me._metaSettingsScriber IsNot Nothing Then
+                        Me._metaSettingsScriber.Dispose()
+                    End If
                     Me._metaSettingsScriber = New Configuration.IniSettings.Scriber(Me.MetafilePathName)
                 End If
             Else
                 If Me._metaSettingsScriber Is Nothing _
                     OrElse Not FileManager.SettingsFilePathName.Equals(Me._metaSettingsScriber.FilePathName) Then
+                    If Me._metaSettingsScriber IsNot Nothing Then
+                        Me._metaSettingsScriber.Dispose()
+                    End If
                     Me._metaSettingsScriber = New Configuration.IniSettings.Scriber(FileManager.SettingsFilePathName)
                 End If
             End If
@@ -880,13 +886,17 @@ Public Class FileManager
         ' ReadMetafile reads are written in the same order, so the two methods stay
         ' symmetrical.
         Dim iniscriber As New Configuration.IniSettings.Scriber(Me.MetafilePathName)
-        Me._test.WriteMetafile(iniscriber)
+        Try
+            Me._test.WriteMetafile(iniscriber)
 
-        Me._station.WriteMetafile(iniscriber)
+            Me._station.WriteMetafile(iniscriber)
 
-        Gopher.Charts.WriteMetafile(iniscriber)
+            Gopher.Charts.WriteMetafile(iniscriber)
 
-        Gopher.Units.WriteMetafile(iniscriber)
+            Gopher.Units.WriteMetafile(iniscriber)
+        Finally
+            iniscriber.Dispose()
+        End Try
 
     End Sub
 
@@ -1997,7 +2007,7 @@ Public Class FileManager
             Catch ex As System.IO.IOException
                 Me.StatusMessage = "Failed moving temporary file {0} to data file {1}.  The program reports for following exception: {2}"
                 Me.StatusMessage = String.Format(Gopher.CultureInfo, Me.StatusMessage, _
-                  Me.TempActiveFilePathName, Me.ActiveFolderPathName, ex.Message)
+                  Me.TempActiveFilePathName, Me.ActiveFilePathName, ex.Message)
                 Gopher.LogShowError(Me.StatusMessage)
                 ' do not erase but keep the file for dealing with the error.
                 Throw
