@@ -279,7 +279,7 @@ Public Class Meter
         ini.SectionName = "Meter"
         ' A stored 2 with conversion factor f becomes 2f in program units, and the result must
         ' still reach the Flow setter's minimum of 1.
-        ini.DefaultValue = Me.Flow
+        ini.DefaultValue = Me.Flow / Convert.ToSingle(UnitsManager.ToProgram(VolumeUnit.MMCF, TimeUnit.Day))
         ini.SettingName = flowSettingName
         ' flow stored in MMCF per day in the INI file.
         ' this needs to be converted to program units
