@@ -551,9 +551,9 @@ Public NotInheritable Class Unary
         If value = 0 Then
             Return 0
         ElseIf useEngineeringScale Then
-            ' The \ operator truncates toward zero, so exponent 4 gives 3 and exponent -4 gives
-            ' -3, while exponent -2 gives 0.
-            Return 3 * (Unary.Exponent(value) \ 3)
+            ' Rounds down to the next lower multiple of three, so exponent 4 gives 3, exponent -4
+            ' gives -6 and exponent -2 gives -3.
+            Return 3 * System.Convert.ToInt32(Math.Floor(Unary.Exponent(value) / 3.0))
         Else
             Return Unary.Exponent(value)
         End If
