@@ -285,7 +285,7 @@ Partial Public Class Protocol
     ''' -1 when the protocol is not activated.
     ''' </summary>
     Public Shared Function SelectActiveNameIndex(ByVal protocol As TestProtocol) As Integer
-        For p As Integer = 0 To _activatedProtocols.Count - 1
+        For p As Integer = 0 To ActivatedNames.Count - 1
             If SelectActiveNameProtocol(p) = protocol Then
                 Return p
             End If
@@ -306,7 +306,7 @@ Partial Public Class Protocol
             Dim item As TestProtocol
             ' Both lists are built together once, on first access, and the cached names list is
             ' returned after that.
-            If Protocol._activatedNames Is Nothing Then
+            If Protocol._activatedNames Is Nothing OrElse Protocol._activatedProtocols Is Nothing Then
                 Protocol._activatedProtocols = New System.Collections.ArrayList
                 Protocol._activatedNames = New System.Collections.ArrayList
                 ' Values are added in enum order; the Gle protocols appear only when
