@@ -129,7 +129,7 @@ Public Class RangeF
     ''' Combines the hash codes of the two bounds with Xor, so swapping min and max gives the same
     ''' hash.
     ''' </summary>
-    Public Shadows Function GetHashCode() As Integer
+    Public Overrides Function GetHashCode() As Integer
         Return Me._min.GetHashCode Xor Me._max.GetHashCode
     End Function
 
@@ -375,9 +375,9 @@ Public Class RangeR
         If Me._max < range.Max Then
             Me.Max = range.Max
         End If
-        ' Unlike the other range classes this returns a copy, so the caller gets a separate object
-        ' while this instance has still been widened.
-        Return Me.Copy
+        ' Returns this same instance, modified in place, so a call can be chained or its result
+        ' ignored.
+        Return Me
     End Function
 
     ''' <summary>
@@ -396,7 +396,7 @@ Public Class RangeR
         Return Convert.ToInt32(Math.Max(Unary.Exponent(Me._min, useEngineeringScale), Unary.Exponent(Me._max, useEngineeringScale)))
     End Function
 
-    Public Shadows Function GetHashCode() As Integer
+    Public Overrides Function GetHashCode() As Integer
         Return Me._min.GetHashCode Xor Me._max.GetHashCode
     End Function
 
@@ -577,7 +577,7 @@ Public Class RangeDateTime
     ''' Tests whether a given point value is contained within this range.
     ''' </summary>
     Public Function Contains(ByVal point As DateTime, ByVal tolerance As DateTime) As Boolean
-        Return point.Subtract(Me._min.Subtract(tolerance)).Ticks >= 0 AndAlso Me.Max.Subtract(point.Subtract(tolerance)).Ticks >= 0
+        Return point.Ticks >= Me._min.Ticks - tolerance.Ticks AndAlso point.Ticks <= Me._max.Ticks + tolerance.Ticks
     End Function
 
     Public Overrides Function Equals(ByVal obj As Object) As Boolean
@@ -615,7 +615,7 @@ Public Class RangeDateTime
         Return Me
     End Function
 
-    Public Shadows Function GetHashCode() As Integer
+    Public Overrides Function GetHashCode() As Integer
         Return Me._min.GetHashCode Xor Me._max.GetHashCode
     End Function
 
@@ -788,7 +788,7 @@ Public Class RangeTimeSpan
     ''' </summary>
     ''' <param name="point">The point.</param>
     Public Function Contains(ByVal point As DateTime) As Boolean
-        Return point.CompareTo(Me._min) >= 0 AndAlso point.CompareTo(Me._max) <= 0
+        Return point.Ticks >= Me._min.Ticks AndAlso point.Ticks <= Me._max.Ticks
     End Function
 
     ''' <summary>
@@ -831,7 +831,7 @@ Public Class RangeTimeSpan
         Return Me
     End Function
 
-    Public Shadows Function GetHashCode() As Integer
+    Public Overrides Function GetHashCode() As Integer
         Return Me._min.GetHashCode Xor Me._max.GetHashCode
     End Function
 
