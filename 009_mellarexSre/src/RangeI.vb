@@ -211,7 +211,7 @@ Public Class RangeI
   ''' <returns>
   ''' A hash code for the current <see cref="System.Object" />.
   ''' </returns>
-  Public Shadows Function GetHashCode() As Integer
+  Public Overrides Function GetHashCode() As Integer
 
     ' XOR of the two bounds means (2,5) and (5,2) hash alike, and any range with equal ends, such
     ' as (3,3), hashes to 0.
