@@ -221,8 +221,8 @@ Partial Public MustInherit Class Sensor
                                            ByVal manager As Sre.FileManager, _
                                            ByVal transmitter As Sre.LegacyTransmitter) As Boolean
 
-    ' The only effect here is to clear the settings-changed flag.
-    Me._settingsChanged = False
+    ' The only effect here is to clear the variants-changed flag.
+    Me._variantsChanged = False
 
   End Function
 
