@@ -191,26 +191,25 @@ Partial Public Class Spectrum
 
         iniScriber.DefaultValue = Me.ResonanceFilterLowFrequency
         iniScriber.SettingName = resonanceFilterLowFrequencySettingName
-        ' The stored value goes through Convert.ToInt32 with the application culture, so the
-        ' filter and band frequencies are read back as whole numbers even though the properties
-        ' hold Single or Double values.
-        Me.ResonanceFilterLowFrequency = Convert.ToInt32(iniScriber.SettingValue, gopher.CultureInfo)
+        ' The stored value goes through Convert with the application culture, so the filter and
+        ' band frequencies are read back as the Single or Double values the properties hold.
+        Me.ResonanceFilterLowFrequency = Convert.ToSingle(iniScriber.SettingValue, gopher.CultureInfo)
 
         iniScriber.DefaultValue = Me.ResonanceFilterHighFrequency
         iniScriber.SettingName = resonanceFilterHighFrequencySettingName
-        Me.ResonanceFilterHighFrequency = Convert.ToInt32(iniScriber.SettingValue, gopher.CultureInfo)
+        Me.ResonanceFilterHighFrequency = Convert.ToSingle(iniScriber.SettingValue, gopher.CultureInfo)
 
         iniScriber.DefaultValue = Me.ResonanceFilterTransitionBand
         iniScriber.SettingName = resonanceFilterTransitionBandSettingName
-        Me.ResonanceFilterTransitionBand = Convert.ToInt32(iniScriber.SettingValue, gopher.CultureInfo)
+        Me.ResonanceFilterTransitionBand = Convert.ToSingle(iniScriber.SettingValue, gopher.CultureInfo)
 
         iniScriber.DefaultValue = Me.ResonanceBandLowFrequency
         iniScriber.SettingName = resonanceBandLowFrequencySettingName
-        Me.ResonanceBandLowFrequency = Convert.ToInt32(iniScriber.SettingValue, gopher.CultureInfo)
+        Me.ResonanceBandLowFrequency = Convert.ToDouble(iniScriber.SettingValue, gopher.CultureInfo)
 
         iniScriber.DefaultValue = Me.ResonanceBandHighFrequency
         iniScriber.SettingName = resonanceBandHighFrequencySettingName
-        Me.ResonanceBandHighFrequency = Convert.ToInt32(iniScriber.SettingValue, gopher.CultureInfo)
+        Me.ResonanceBandHighFrequency = Convert.ToDouble(iniScriber.SettingValue, gopher.CultureInfo)
 
         ' This only warns; the values are kept. A band of 120 to 122 Hz warns here, and
         ' RelativeResonancePower may later throw for the same band.
@@ -454,9 +453,9 @@ Partial Public Class Spectrum
         Dim window As New mellarex.Dsp.BlackmanTaperWindow()
         ' round number of epoch time
         window.Create(Convert.ToInt32(manager.Test.SamplingRate * manager.Test.DirectMountSensor.EpochDuration))
-        ' The number of stored bins is FrequencyRange divided by EpochDuration, plus one, rounded
+        ' The number of stored bins is FrequencyRange multiplied by EpochDuration, plus one, rounded
         ' by Convert.ToInt32. For example, 250 Hz and 1 s give 251 values.
-        Dim lastFrequencyIndex As Integer = Convert.ToInt32(Me.FrequencyRange / manager.Test.DirectMountSensor.EpochDuration + 1)
+        Dim lastFrequencyIndex As Integer = Convert.ToInt32(Me.FrequencyRange * manager.Test.DirectMountSensor.EpochDuration + 1)
         ' Exactly lastFrequencyIndex Single values are taken from the reader, which leaves it
         ' right after the density block.
         Dim spectrumData As Single() = FileManager.ReadSingle(reader, lastFrequencyIndex)
@@ -806,7 +805,7 @@ Partial Public Class Spectrum
         If manager Is Nothing Then Throw New ArgumentNullException("manager")
         Dim window As New mellarex.Dsp.BlackmanTaperWindow()
         window.Create(Convert.ToInt32(manager.Test.SamplingRate * manager.Test.DirectMountSensor.EpochDuration))
-        Dim lastFrequencyIndex As Integer = Convert.ToInt32(Me.FrequencyRange / manager.Test.DirectMountSensor.EpochDuration + 1)
+        Dim lastFrequencyIndex As Integer = Convert.ToInt32(Me.FrequencyRange * manager.Test.DirectMountSensor.EpochDuration + 1)
         For index As Integer = 0 To lastFrequencyIndex - 1
             Dim density As Double = 0
             If index < Me._powerSpectrum.DensitiesLength Then
@@ -1030,8 +1029,8 @@ Partial Public Class Spectrum
         Dim waveSpectrum As New Dsp.Spectrum(New mellarex.Dsp.MixedRadixFft)
         With waveSpectrum
             .IsRemoveMean = True
-            ' The sampling rate given to the filter is the transform size, not the sensor's rate.
-            .SamplingRate = fftSize
+            ' The sampling rate given to the filter is the sensor's rate.
+            .SamplingRate = Me._sensor.SamplingRate
             .TaperFilter = New TaperFilter(Me.ResonanceFilterType)
             .TaperFilter.HighFrequency = Me.ResonanceFilterHighFrequency
             .TaperFilter.LowFrequency = Me.ResonanceFilterLowFrequency
