@@ -17,7 +17,7 @@ Public Class SpectrumProperties
         If _instance Is Nothing Then
             If _initializingDefInstance Then
                 _instance = Me
-            ElseIf System.Reflection.Assembly.GetExecutingAssembly().EntryPoint.DeclaringType Is Me.GetType() Then
+            ElseIf System.Reflection.Assembly.GetExecutingAssembly().EntryPoint IsNot Nothing AndAlso System.Reflection.Assembly.GetExecutingAssembly().EntryPoint.DeclaringType Is Me.GetType() Then
                 _instance = Me
             End If
         End If
@@ -79,6 +79,8 @@ Public Class SpectrumProperties
         ' happen when the shared instance is reused. The enum value must match the combo order: No
         ' Filter, Low, High, Band Pass, Band Stop.
         Me.FilterTypeComboBox.SelectedIndex = CType(_callingSpectrum.ResonanceFilterType, Integer)
+        ' Validation also runs directly, because the event above may not fire.
+        validateTaperFilter()
 
         Return Me.ShowDialog()
     End Function
@@ -99,7 +101,12 @@ Public Class SpectrumProperties
         Dim filterType As mellarex.Dsp.TaperFilterType = CType(Me.FilterTypeComboBox.SelectedIndex, mellarex.Dsp.TaperFilterType)
         Dim lowFrequency As Double = Double.Parse(Me.lowFrequencyTextBox.Text, Gopher.CultureInfo)
         Dim highFrequency As Double = Double.Parse(Me.highFrequencyTextBox.Text, Gopher.CultureInfo)
-        Dim tansitionBand As Double = Double.Parse(Me.transitionBandTextBox.Text, Gopher.CultureInfo)
+        Dim tansitionBand As Double
+        If Not Double.TryParse(Me.transitionBandTextBox.Text, System.Globalization.NumberStyles.Float Or System.Globalization.NumberStyles.AllowThousands, Gopher.CultureInfo, tansitionBand) Then
+            Me.validationErrorProvider.SetError(Me.FilterTypeComboBox, "Please enter numeric value")
+            Me.okButton.Enabled = False
+            Return
+        End If
         Dim outcome As mellarex.Dsp.ValidationOutcome = mellarex.Dsp.TaperFilter.ValidateFilterFrequencies(filterType, samplingRate, lowFrequency, highFrequency, tansitionBand)
         If outcome.Validated Then
             ' An empty string clears the error icon.
@@ -227,12 +234,19 @@ Public Class SpectrumProperties
             Exit Sub
         End If
 
+        Dim transitionBand As Single
+        If Not Single.TryParse(Me.transitionBandTextBox.Text, System.Globalization.NumberStyles.Float Or System.Globalization.NumberStyles.AllowThousands, Gopher.CultureInfo, transitionBand) Then
+            Me.validationErrorProvider.SetError(Me.FilterTypeComboBox, "Please enter numeric value")
+            Me.DialogResult = Windows.Forms.DialogResult.None
+            Exit Sub
+        End If
+
         ' The values are stored as Single, while validateTaperFilter checked them as Double, so a
         ' value can round slightly when it is saved.
         _callingSpectrum.ResonanceFilterType = CType(Me.FilterTypeComboBox.SelectedIndex, mellarex.Dsp.TaperFilterType)
         _callingSpectrum.ResonanceFilterLowFrequency = Single.Parse(Me.lowFrequencyTextBox.Text, Gopher.CultureInfo)
         _callingSpectrum.ResonanceFilterHighFrequency = Single.Parse(Me.highFrequencyTextBox.Text, Gopher.CultureInfo)
-        _callingSpectrum.ResonanceFilterTransitionBand = Single.Parse(Me.transitionBandTextBox.Text, Gopher.CultureInfo)
+        _callingSpectrum.ResonanceFilterTransitionBand = transitionBand
         Me.DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()
 
