@@ -23,7 +23,9 @@ Friend Class BoardChooser
             If _initializingDefInstance Then
                 _instance = Me
             Else
-                Dim t As Type = System.Reflection.Assembly.GetExecutingAssembly.EntryPoint.DeclaringType
+                Dim entryPoint As System.Reflection.MethodInfo = System.Reflection.Assembly.GetExecutingAssembly.EntryPoint
+                Dim t As Type = Nothing
+                If Not entryPoint Is Nothing Then t = entryPoint.DeclaringType
 
                 ' Normal forms don't have VB$StaticProcedures Class/module
                 If t Is Me.GetType Then
