@@ -178,8 +178,8 @@ Public Class MemoryException
     ''' Also derives directly from BaseException, so it is caught neither as
     ''' DataAcquisitionException nor as DataProcessingException.
     ''' </summary>
-    Private Const _defMessage As String = "failed accessing Open Layers data processing subsystem."
-    Private Const _messageFormat As String = "failed accessing Open Layers data processing subsystem using the function '<{0}>' which returned error code '{1}' saying: '{2}'"
+    Private Const _defMessage As String = "failed accessing Open Layers memory management subsystem."
+    Private Const _messageFormat As String = "failed accessing Open Layers memory management subsystem using the function '<{0}>' which returned error code '{1}' saying: '{2}'"
 
     ''' <summary>Initializes a new instance of the exception.</summary>
     Public Sub New()
