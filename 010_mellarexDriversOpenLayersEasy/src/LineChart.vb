@@ -188,9 +188,9 @@ Public Class LineChart
 
         ' Set the y-axis values to the current minimum and maximum values
         Me._chart.yMax = 10
-        ' Fixed range of plus or minus 10; y autoscale is not touched here, so it keeps whatever
-        ' the control last had, e.g. True after PrepareContinuousFft.
+        ' Fixed range of plus or minus 10 with y autoscale off, whatever the control last had.
         Me._chart.yMin = -10
+        Me._chart.yAutoScale = False
 
         ' ######## sets the ranges
         ' Set the strip chart mode to True
@@ -356,8 +356,8 @@ Public Class LineChart
         ' signal and strip setups.
         Me._chart.yMax = 0
         Me._chart.yMin = -120
-        ' yAutoScale stays True afterwards; PrepareContinuousDisplay sets it back to False, but
-        ' PrepareStripChart and StartStripChart do not.
+        ' yAutoScale stays True afterwards; PrepareContinuousDisplay and PrepareStripChart set it
+        ' back to False, but StartStripChart does not.
         Me._chart.yAutoScale = True
 
     End Sub
