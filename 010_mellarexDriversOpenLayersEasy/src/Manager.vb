@@ -414,6 +414,7 @@ Public NotInheritable Class Manager
     If errorCode <> 0 Then
       Throw New DataAcquisitionException("olDaFlushFromBufferInprocess", errorCode)
     End If
+    Return Manager.GetValidSamples(bufferHandle)
   End Function
 
   ''' <summary>Returns the board information for the device (driver) with the specified 
@@ -918,7 +919,7 @@ Public NotInheritable Class Manager
 
     ' Mirrors the Short overload: copy up to maxSamples values into the Single array, then
     ' report the buffer's valid-sample count.
-    Dim errorCode As Integer = SafeNativeMethods.olDmCopyFromBuffer(CType(bufferHandle, Single), _
+    Dim errorCode As Integer = SafeNativeMethods.olDmCopyFromBuffer(bufferHandle, _
                                                              data, maxSamples)
 
     If errorCode <> 0 Then
@@ -1199,6 +1200,7 @@ Public NotInheritable Class Manager
 
       ' With no boards found, or a COMException during enumeration, the caller gets an empty
       ' list rather than Nothing.
+      subsystem.Dispose()
       Return New ArrayList
 
     End If
@@ -1333,13 +1335,16 @@ Public NotInheritable Class Manager
     ' A temporary subsystem spares the caller from opening one; SelectBoard(boardName) returns
     ' the name unchanged when it is listed, otherwise the single board's name or the chooser
     ' dialog's choice. Board is set on the temporary control before its DeviceHandle is read.
-    If HardwareExists(subsystem) Then
-      subsystem.AcquisitionControl.Board = SelectBoard(boardName)
-      driverVersion = DeviceDriverVersion(subsystem.DeviceHandle)
-    End If
-    ' Disposal runs whether or not hardware was found, but is skipped when DeviceDriverVersion
-    ' throws.
-    subsystem.Dispose()
+    Try
+      If HardwareExists(subsystem) Then
+        subsystem.AcquisitionControl.Board = SelectBoard(boardName)
+        driverVersion = DeviceDriverVersion(subsystem.DeviceHandle)
+      End If
+    Finally
+      ' Disposal runs whether or not hardware was found, and also when DeviceDriverVersion
+      ' throws.
+      subsystem.Dispose()
+    End Try
     subsystem = Nothing
     Return driverVersion
 
@@ -1387,15 +1392,18 @@ Public NotInheritable Class Manager
   ''' </remarks>
   Public Overloads Shared Function DeviceHardwareInfo(ByVal boardName As String) As Int64()
     ' This default array is returned unchanged when no hardware is found.
-    Dim hardwareInfo() As Int64 = {0, 0, 0, 0}
+    Dim hardwareInfo() As Int64 = {0, 0, 0, 0, 0}
     Dim subsystem As New Subsystem
     ' Same temporary-subsystem sequence as DeviceDriverVersion(boardName): enumerate, select the
     ' named board (possibly through the dialog), read, then dispose.
-    If HardwareExists(subsystem) Then
-      subsystem.AcquisitionControl.Board = SelectBoard(boardName)
-      hardwareInfo = Manager.DeviceHardwareInfo(subsystem)
-    End If
-    subsystem.Dispose()
+    Try
+      If HardwareExists(subsystem) Then
+        subsystem.AcquisitionControl.Board = SelectBoard(boardName)
+        hardwareInfo = Manager.DeviceHardwareInfo(subsystem)
+      End If
+    Finally
+      subsystem.Dispose()
+    End Try
     subsystem = Nothing
     Return hardwareInfo
   End Function
@@ -1427,11 +1435,14 @@ Public NotInheritable Class Manager
     Dim uniqueId As Long
     Dim subsystem As New Subsystem
     ' Follows the enumerate, select, read, dispose sequence of the other name-based overloads.
-    If HardwareExists(subsystem) Then
-      subsystem.AcquisitionControl.Board = SelectBoard(boardName)
-      uniqueId = DeviceUniqueId(subsystem)
-    End If
-    subsystem.Dispose()
+    Try
+      If HardwareExists(subsystem) Then
+        subsystem.AcquisitionControl.Board = SelectBoard(boardName)
+        uniqueId = DeviceUniqueId(subsystem)
+      End If
+    Finally
+      subsystem.Dispose()
+    End Try
     subsystem = Nothing
     Return uniqueId
   End Function
@@ -1695,11 +1706,14 @@ Public NotInheritable Class Manager
     ' overload throws rather than returning False on a driver error.
     Dim value As Boolean
     Dim subsystem As New Subsystem
-    If HardwareExists(subsystem) Then
-      subsystem.AcquisitionControl.Board = SelectBoard(boardName)
-      value = Manager.IsConnected(subsystem.AcquisitionControl.hDev)
-    End If
-    subsystem.Dispose()
+    Try
+      If HardwareExists(subsystem) Then
+        subsystem.AcquisitionControl.Board = SelectBoard(boardName)
+        value = Manager.IsConnected(subsystem.AcquisitionControl.hDev)
+      End If
+    Finally
+      subsystem.Dispose()
+    End Try
     subsystem = Nothing
     Return value
 
@@ -1896,14 +1910,24 @@ Public NotInheritable Class Manager
   Public Overloads Shared Function SelectBoard() As String
     ' A fresh Subsystem supplies the enumeration; the name-based Manager methods assign the
     ' returned name to a control's Board property.
-    Return Manager.SelectBoard(New Subsystem)
+    Dim subsystem As New Subsystem
+    Try
+      Return Manager.SelectBoard(subsystem)
+    Finally
+      subsystem.Dispose()
+    End Try
   End Function
 
   ''' <summary>Returns the board name of an existing hardware</summary>
   Public Overloads Shared Function SelectBoard(ByVal boardName As String) As String
     ' Returns boardName when it is among the enumerated boards; otherwise the sole board's name,
     ' the dialog's choice, or an empty string.
-    Return Manager.SelectBoard(New Subsystem, boardName)
+    Dim subsystem As New Subsystem
+    Try
+      Return Manager.SelectBoard(subsystem, boardName)
+    Finally
+      subsystem.Dispose()
+    End Try
   End Function
 
   ''' <summary>Returns true if the subsystem support programmable gain.</summary>
