@@ -40,7 +40,7 @@ Public NotInheritable Class SafeNativeMethods
     ''' follows the same presized-string rule as olDaGetErrorString. Unlike
     ''' olDaGetDriverVersion, it needs no device handle.
     ''' </summary>
-    <DllImport("OLDAAPI32.DLL", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True, PreserveSig:=False)> _
+    <DllImport("OLDAAPI32.DLL", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True, PreserveSig:=True)> _
     Friend Shared Function olDaGetVersion(<MarshalAs(UnmanagedType.VBByRefStr)> ByRef version As String, ByVal maxLength As Short) As Integer
     End Function
 
@@ -49,7 +49,7 @@ Public NotInheritable Class SafeNativeMethods
     ''' valid device handle. version must be presized to at least maxLength characters.
     ''' SetLastError lets Marshal.GetLastWin32Error read the native error right after the call.
     ''' </summary>
-    <DllImport("OLDAAPI32.DLL", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True, PreserveSig:=False)> _
+    <DllImport("OLDAAPI32.DLL", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True, PreserveSig:=True)> _
     Friend Shared Function olDaGetDriverVersion(ByVal deviceHandle As Integer, <MarshalAs(UnmanagedType.VBByRefStr)> ByRef version As String, ByVal maxLength As Short) As Integer
     End Function
 
@@ -95,7 +95,7 @@ Public NotInheritable Class SafeNativeMethods
     ''' through presized strings that share the single maxLength, so both must hold at least
     ''' that many characters. instanceNumber is written back through its reference.
     ''' </summary>
-    <DllImport("OLDAAPI32.DLL", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True, PreserveSig:=False)> _
+    <DllImport("OLDAAPI32.DLL", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True, PreserveSig:=True)> _
     Friend Shared Function olDaGetBoardInfo _
     (ByVal board As String, <MarshalAs(UnmanagedType.VBByRefStr)> ByRef driver As String, <MarshalAs(UnmanagedType.VBByRefStr)> ByRef model As String, ByVal maxLength As Short, ByRef instanceNumber As Integer) As Integer
     End Function
@@ -104,7 +104,7 @@ Public NotInheritable Class SafeNativeMethods
     ''' Returns the name of the device behind deviceHandle into deviceName, up to maxLength
     ''' characters. It uses the same presizing rule as the other string calls here.
     ''' </summary>
-    <DllImport("OLDAAPI32.DLL", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True, PreserveSig:=False)> _
+    <DllImport("OLDAAPI32.DLL", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True, PreserveSig:=True)> _
     Friend Shared Function olDaGetDeviceName(ByVal deviceHandle As Integer, <MarshalAs(UnmanagedType.VBByRefStr)> ByRef deviceName As String, ByVal maxLength As Short) As Integer
     End Function
 
