@@ -90,7 +90,7 @@ namespace DTPlot32Lib
 			{
 				// Count is read before any removal, so the value 1 below means the removed helper
 				// was the only one of any kind.
-				int count = m_aEventSinkHelpers.Count;
+				int count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
 				for (int index = 0; index < count; ++index)
 				{
 					_DDTPlot32Events_SinkHelper sinkHelper
@@ -161,7 +161,7 @@ namespace DTPlot32Lib
 			Monitor.Enter(this);
 			try
 			{
-				int count = m_aEventSinkHelpers.Count;
+				int count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
 				for (int index = 0; index < count; ++index)
 				{
 					_DDTPlot32Events_SinkHelper sinkHelper
@@ -222,7 +222,7 @@ namespace DTPlot32Lib
 			Monitor.Enter(this);
 			try
 			{
-				int count = m_aEventSinkHelpers.Count;
+				int count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
 				for (int index = 0; index < count; ++index)
 				{
 					_DDTPlot32Events_SinkHelper sinkHelper
@@ -283,7 +283,7 @@ namespace DTPlot32Lib
 			Monitor.Enter(this);
 			try
 			{
-				int count = m_aEventSinkHelpers.Count;
+				int count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
 				for (int index = 0; index < count; ++index)
 				{
 					_DDTPlot32Events_SinkHelper sinkHelper
@@ -344,7 +344,7 @@ namespace DTPlot32Lib
 			Monitor.Enter(this);
 			try
 			{
-				int count = m_aEventSinkHelpers.Count;
+				int count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
 				for (int index = 0; index < count; ++index)
 				{
 					_DDTPlot32Events_SinkHelper sinkHelper
@@ -405,7 +405,7 @@ namespace DTPlot32Lib
 			Monitor.Enter(this);
 			try
 			{
-				int count = m_aEventSinkHelpers.Count;
+				int count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
 				for (int index = 0; index < count; ++index)
 				{
 					_DDTPlot32Events_SinkHelper sinkHelper
@@ -466,7 +466,7 @@ namespace DTPlot32Lib
 			Monitor.Enter(this);
 			try
 			{
-				int count = m_aEventSinkHelpers.Count;
+				int count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
 				for (int index = 0; index < count; ++index)
 				{
 					_DDTPlot32Events_SinkHelper sinkHelper
@@ -527,7 +527,7 @@ namespace DTPlot32Lib
 			Monitor.Enter(this);
 			try
 			{
-				int count = m_aEventSinkHelpers.Count;
+				int count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
 				for (int index = 0; index < count; ++index)
 				{
 					_DDTPlot32Events_SinkHelper sinkHelper
