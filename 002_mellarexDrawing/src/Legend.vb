@@ -816,7 +816,7 @@ Public Structure Margins
   ''' Get the hash code associated with this Margins struct
   ''' </summary>
   ''' <returns>An integer hash code</returns>
-  Public Function GetHashCode() As Integer
+  Public Overrides Function GetHashCode() As Integer
     ' Integer hash codes are the values themselves, so this is the XOR of the four sizes. Equal
     ' margins always hash the same. Swapped values also collide, such as (1, 2, 3, 4) and (2, 1,
     ' 4, 3).
@@ -1012,7 +1012,7 @@ Public Structure MarginsF
   ''' Get the hash code associated with this Margins struct
   ''' </summary>
   ''' <returns>An integer hash code</returns>
-  Public Function GetHashCode() As Integer
+  Public Overrides Function GetHashCode() As Integer
     ' Combines the Single hash codes with XOR, so equal margins always produce equal hashes.
     Return _left.GetHashCode() Xor _top.GetHashCode() Xor _right.GetHashCode() Xor _bottom.GetHashCode()
   End Function

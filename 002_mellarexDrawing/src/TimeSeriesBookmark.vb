@@ -105,7 +105,7 @@ Public Structure TimeSeriesBookmark
   ''' <summary>
   ''' Returns the hash code for the object.
   ''' </summary>
-  Public Shadows Function GetHashCode() As Integer
+  Public Overrides Function GetHashCode() As Integer
     ' XOR of the hashes of all six fields. It expects the caption and the tag to be set, as the
     ' main constructor requires; calling GetHashCode on a Nothing string throws
     ' NullReferenceException.
