@@ -423,7 +423,7 @@ Public Class Subsystem
     Public Overrides Function ToString() As String
         ' _instanceName starts as "Subsystem", so this branch is taken unless a caller assigns
         ' an empty string.
-        If _instanceName.Length > 0 Then
+        If Not _instanceName Is Nothing AndAlso _instanceName.Length > 0 Then
             Return _instanceName
         Else
             Return MyBase.ToString()
@@ -901,7 +901,7 @@ Public Property ChannelGain(ByVal index As Int16) As Double
         Get
             ' An empty name falls back to ToString, which in turn falls back to the base type
             ' name. The fallback never recurses.
-            If _instanceName.Length > 0 Then
+            If Not _instanceName Is Nothing AndAlso _instanceName.Length > 0 Then
                 Return _instanceName
             Else
                 Return Me.ToString()

@@ -146,7 +146,7 @@ Namespace IniSettings
             Get
                 ' An empty name makes the getter report the base representation, which is the
                 ' type's full name.
-                If _instanceName.Length > 0 Then
+                If Not _instanceName Is Nothing AndAlso _instanceName.Length > 0 Then
                     Return _instanceName
                 Else
                     Return MyBase.ToString()
