@@ -24,9 +24,8 @@ namespace DTAcq32Lib
         private UCOMIConnectionPointContainer m_ConnectionPointContainer;
         /// <summary>
         /// Holds one sink per live subscription, for all event kinds together, in the order they
-        /// were added. It is null before the first add_ and again after the last sink is removed.
-        /// The remove_ methods therefore rely on at least one subscription being live when they are
-        /// called.
+        /// were added. It is null before the first add_ and again after the last sink is removed;
+        /// a remove_ call then finds nothing and does nothing.
         /// </summary>
         private ArrayList m_aEventSinkHelpers;
         /// <summary>
@@ -543,7 +542,7 @@ namespace DTAcq32Lib
                 // Count is read once, before the loop. Using this snapshot works because the loop
                 // returns immediately after its single RemoveAt, and the same value tells whether
                 // the removed sink was the last one.
-                int count = this.m_aEventSinkHelpers.Count;
+                int count = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     _DDTAcq32Events_SinkHelper sink = (_DDTAcq32Events_SinkHelper) this.m_aEventSinkHelpers[index];
@@ -588,7 +587,7 @@ namespace DTAcq32Lib
                 // When no sink matches, the loop simply ends and the method returns with the list
                 // and connection point unchanged. A null handler never matches, because
                 // Equals(null) is false for a non-null delegate.
-                int count = this.m_aEventSinkHelpers.Count;
+                int count = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     _DDTAcq32Events_SinkHelper sink = (_DDTAcq32Events_SinkHelper) this.m_aEventSinkHelpers[index];
@@ -617,7 +616,7 @@ namespace DTAcq32Lib
             Monitor.Enter(this);
             try
             {
-                int count = this.m_aEventSinkHelpers.Count;
+                int count = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     _DDTAcq32Events_SinkHelper sink = (_DDTAcq32Events_SinkHelper) this.m_aEventSinkHelpers[index];
@@ -649,7 +648,7 @@ namespace DTAcq32Lib
             Monitor.Enter(this);
             try
             {
-                int count = this.m_aEventSinkHelpers.Count;
+                int count = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     _DDTAcq32Events_SinkHelper sink = (_DDTAcq32Events_SinkHelper) this.m_aEventSinkHelpers[index];
@@ -681,7 +680,7 @@ namespace DTAcq32Lib
             Monitor.Enter(this);
             try
             {
-                int count = this.m_aEventSinkHelpers.Count;
+                int count = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     _DDTAcq32Events_SinkHelper sink = (_DDTAcq32Events_SinkHelper) this.m_aEventSinkHelpers[index];
@@ -712,7 +711,7 @@ namespace DTAcq32Lib
             Monitor.Enter(this);
             try
             {
-                int count = this.m_aEventSinkHelpers.Count;
+                int count = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     _DDTAcq32Events_SinkHelper sink = (_DDTAcq32Events_SinkHelper) this.m_aEventSinkHelpers[index];
@@ -741,7 +740,7 @@ namespace DTAcq32Lib
             Monitor.Enter(this);
             try
             {
-                int count = this.m_aEventSinkHelpers.Count;
+                int count = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     _DDTAcq32Events_SinkHelper sink = (_DDTAcq32Events_SinkHelper) this.m_aEventSinkHelpers[index];
@@ -773,7 +772,7 @@ namespace DTAcq32Lib
             Monitor.Enter(this);
             try
             {
-                int count = this.m_aEventSinkHelpers.Count;
+                int count = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     _DDTAcq32Events_SinkHelper sink = (_DDTAcq32Events_SinkHelper) this.m_aEventSinkHelpers[index];
@@ -802,7 +801,7 @@ namespace DTAcq32Lib
             Monitor.Enter(this);
             try
             {
-                int count = this.m_aEventSinkHelpers.Count;
+                int count = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     // The cast expects every list entry to be a sink helper. This holds because
@@ -833,7 +832,7 @@ namespace DTAcq32Lib
             Monitor.Enter(this);
             try
             {
-                int count = this.m_aEventSinkHelpers.Count;
+                int count = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     _DDTAcq32Events_SinkHelper sink = (_DDTAcq32Events_SinkHelper) this.m_aEventSinkHelpers[index];
@@ -862,7 +861,7 @@ namespace DTAcq32Lib
             Monitor.Enter(this);
             try
             {
-                int count = this.m_aEventSinkHelpers.Count;
+                int count = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     _DDTAcq32Events_SinkHelper sink = (_DDTAcq32Events_SinkHelper) this.m_aEventSinkHelpers[index];
@@ -894,7 +893,7 @@ namespace DTAcq32Lib
             Monitor.Enter(this);
             try
             {
-                int count = this.m_aEventSinkHelpers.Count;
+                int count = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     _DDTAcq32Events_SinkHelper sink = (_DDTAcq32Events_SinkHelper) this.m_aEventSinkHelpers[index];
@@ -925,7 +924,7 @@ namespace DTAcq32Lib
             Monitor.Enter(this);
             try
             {
-                int count = this.m_aEventSinkHelpers.Count;
+                int count = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     _DDTAcq32Events_SinkHelper sink = (_DDTAcq32Events_SinkHelper) this.m_aEventSinkHelpers[index];
@@ -957,7 +956,7 @@ namespace DTAcq32Lib
             Monitor.Enter(this);
             try
             {
-                int count = this.m_aEventSinkHelpers.Count;
+                int count = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
                 // The search is linear in the number of live subscriptions of all kinds. Sinks for
                 // other events are visited and skipped by the null test on this field.
                 for (int index = 0; index < count; index++)
@@ -988,7 +987,7 @@ namespace DTAcq32Lib
             Monitor.Enter(this);
             try
             {
-                int count = this.m_aEventSinkHelpers.Count;
+                int count = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     _DDTAcq32Events_SinkHelper sink = (_DDTAcq32Events_SinkHelper) this.m_aEventSinkHelpers[index];
@@ -1017,7 +1016,7 @@ namespace DTAcq32Lib
             Monitor.Enter(this);
             try
             {
-                int count = this.m_aEventSinkHelpers.Count;
+                int count = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     _DDTAcq32Events_SinkHelper sink = (_DDTAcq32Events_SinkHelper) this.m_aEventSinkHelpers[index];
@@ -1049,7 +1048,7 @@ namespace DTAcq32Lib
             Monitor.Enter(this);
             try
             {
-                int count = this.m_aEventSinkHelpers.Count;
+                int count = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     _DDTAcq32Events_SinkHelper sink = (_DDTAcq32Events_SinkHelper) this.m_aEventSinkHelpers[index];
@@ -1078,7 +1077,7 @@ namespace DTAcq32Lib
             Monitor.Enter(this);
             try
             {
-                int count = this.m_aEventSinkHelpers.Count;
+                int count = this.m_aEventSinkHelpers == null ? 0 : this.m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     _DDTAcq32Events_SinkHelper sink = (_DDTAcq32Events_SinkHelper) this.m_aEventSinkHelpers[index];
