@@ -21,7 +21,7 @@ Public Class NoviceMessagePanel
       If _initializingDefInstance Then
         _instance = Me
       Else
-        If Reflection.Assembly.GetExecutingAssembly.EntryPoint.DeclaringType Is Me.GetType Then
+        If Reflection.Assembly.GetExecutingAssembly.EntryPoint IsNot Nothing AndAlso Reflection.Assembly.GetExecutingAssembly.EntryPoint.DeclaringType Is Me.GetType Then
           _instance = Me
         End If
       End If

@@ -37,7 +37,7 @@ Public Class TestDescriptionPanel
             If _initializingDefInstance Then
                 _instance = Me
             Else
-                If System.Reflection.Assembly.GetExecutingAssembly.EntryPoint.DeclaringType Is Me.GetType Then
+                If System.Reflection.Assembly.GetExecutingAssembly.EntryPoint IsNot Nothing AndAlso System.Reflection.Assembly.GetExecutingAssembly.EntryPoint.DeclaringType Is Me.GetType Then
                     _instance = Me
                 End If
             End If
