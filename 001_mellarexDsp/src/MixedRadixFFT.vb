@@ -2318,7 +2318,7 @@ Partial Public Class MixedRadixFft
     Public Function lFFTsng(ByVal reals() As Single, ByVal imaginaries() As Single) As Boolean
         ' Binds the caller's arrays to grRe/grIm by reference and caches the size and its bounds,
         ' then factors and transforms in place. Lengths below 2 are left untouched. The return
-        ' value is False on every path.
+        ' value is True on every path, as in the Double Forward.
         If reals Is Nothing Then
             Throw New ArgumentNullException("reals")
         ElseIf imaginaries Is Nothing Then
@@ -2341,7 +2341,7 @@ Partial Public Class MixedRadixFft
             mlFFTsng()
 
         End If
-        Return False
+        Return True
 
     End Function
 
