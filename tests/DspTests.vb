@@ -31,7 +31,7 @@ Public Class DspTests
         Dim imaginaries(44) As Single
         Dim fft As New MixedRadixFft
         fft.Forward(reals, imaginaries)
-        fft.Inverse(reals, imaginaries)
+        Assert.True(fft.Inverse(reals, imaginaries))
         For i As Integer = 0 To wave.Length - 1
             Assert.Equal(wave(i), reals(i) / 45, 3)
         Next
@@ -86,6 +86,26 @@ Public Class DspTests
         End Using
         Assert.Equal(0.5, magnitude(reals, imaginaries, 5), 3)
         Assert.Equal(0.0, magnitude(reals, imaginaries, 40), 6)
+    End Sub
+
+    <Fact>
+    Public Sub HighPassTaperFilterClearsTheLowBinsAndRisesToThePassBand()
+        ' A flat spectrum of 64 bins at 64 samples a second: the taper at 20 Hz over 4 Hz covers
+        ' bins 18 to 21.
+        Dim reals(63) As Double, imaginaries(63) As Double
+        For i As Integer = 0 To 63
+            reals(i) = 1
+        Next
+        Dim filter As New TaperFilter(TaperFilterType.HighPass)
+        filter.HighFrequency = 20
+        filter.TransitionBand = 4
+        Assert.True(filter.Taper(64, reals, imaginaries))
+        Assert.Equal(0.0, reals(17))
+        For i As Integer = 18 To 22
+            Assert.True(reals(i) > reals(i - 1), "bin " & i)
+        Next
+        Assert.Equal(1.0, reals(22))
+        Assert.Equal(reals(20), reals(64 - 20))
     End Sub
 
     <Fact>

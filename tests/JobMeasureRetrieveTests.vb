@@ -103,6 +103,18 @@ Public Class JobMeasureRetrieveTests
     End Sub
 
     <Fact>
+    Public Sub AWildcardTypedInTheOpenDialogFiltersItsFileList()
+        onWindowThread(Sub()
+                           Dim dialogType As Type = GetType(Test).Assembly.GetType("mellarex.Sre.DataFileDialog")
+                           Dim dialog As Object = dialogType.GetProperty("DefInstance", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
+                           Dim field = Function(name As String) dialogType.GetProperty(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dialog)
+                           CType(field("filePathNameTextBox"), TextBox).Text = "*.sre"
+                           Assert.Equal("*.sre", CType(field("dataFileListBox"), Microsoft.VisualBasic.Compatibility.VB6.FileListBox).Pattern)
+                           dialog.Dispose()
+                       End Sub)
+    End Sub
+
+    <Fact>
     Public Sub WithDevicesOnAndABoardFoundTheUnlicensedProgramGoesOnInSimulation()
         Dim board As String = Environment.GetEnvironmentVariable("SRE_SIMULATED_BOARD")
         Environment.SetEnvironmentVariable("SRE_SIMULATED_BOARD", "boards=1;ch0=2.5,0.5,60,0.01")
