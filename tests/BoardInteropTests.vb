@@ -2,8 +2,8 @@ Imports System.Threading
 Imports mellarex.Drivers.OpenLayers.Easy
 
 ''' <summary>
-''' The board control's interop path: the AxDTAcq32 wrapper (004) on the simulated board, with
-''' the buffers of the driver library as 010 allocates and reads them. The simulated board reads
+''' The board control's interop path: the AxDTAcq32 wrapper (AxDTAcq32Lib) on the simulated board, with
+''' the buffers of the driver library as mellarex.Drivers.OpenLayers.Easy allocates and reads them. The simulated board reads
 ''' SRE_SIMULATED_BOARD, so the tests that set it share one collection and run one at a time.
 ''' </summary>
 <Collection("Simulated board")>

@@ -1,7 +1,7 @@
 Imports System.Threading
 Imports mellarex.Drivers.OpenLayers.Easy
 
-''' <summary>010 Drivers.OpenLayers.Easy on the simulated board (setting: SRE_SIMULATED_BOARD).</summary>
+''' <summary>mellarex.Drivers.OpenLayers.Easy on the simulated board (setting: SRE_SIMULATED_BOARD).</summary>
 <Collection("Simulated board")>
 Public Class DriversTests
     Implements IDisposable
