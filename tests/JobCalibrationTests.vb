@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports mellarex.Sre
 Imports mellarex.Sre.Assemblies
 
-''' <summary> Issue 7 jobs 2 and 7: the CALIBRATION tab in simulation, the chart and spectrum properties. </summary>
+''' <summary> The CALIBRATION tab in simulation, the chart and spectrum properties. </summary>
 <Collection("Main window")>
 Public Class JobCalibrationTests
 

@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports mellarex.Sre
 Imports mellarex.Sre.Assemblies
 
-''' <summary> Issue 7 jobs 3 and 4: measuring a simulated SRE test from the toolbar, retrieving its file. </summary>
+''' <summary> Measuring a simulated SRE test from the toolbar, retrieving its file. </summary>
 <Collection("Main window")>
 Public Class JobMeasureRetrieveTests
 

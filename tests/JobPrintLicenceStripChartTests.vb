@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports mellarex.Sre
 Imports MainPanel = mellarex.Sre.Assemblies.MainPanel
 
-''' <summary> Issue 7, jobs 5 (printing) and 9 (licence). </summary>
+''' <summary> Printing and the licence. </summary>
 <Collection("Simulated board")>
 Public Class JobPrintLicenceTests
 
@@ -67,7 +67,7 @@ Public Class JobPrintLicenceTests
 
 End Class
 
-''' <summary> Issue 7, job 6 (strip chart), unlicensed with Use Devices on and the simulated board. </summary>
+''' <summary> The strip chart, unlicensed with Use Devices on and the simulated board. </summary>
 <Collection("Main window")>
 Public Class JobStripChartTests
 

@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports mellarex.Sre
 Imports mellarex.Sre.Assemblies
 
-''' <summary> Issue 7 jobs 1, 8 and 10: the SETTINGS tab, the messages and log, closing the window. </summary>
+''' <summary> The SETTINGS tab, the messages and log, closing the window. </summary>
 <Collection("Main window")>
 Public Class JobSettingsTests
 
