@@ -202,20 +202,20 @@ Public Class Grid
         pattern(0) = Me._dashOn
         pattern(1) = Me._dashOff
         pen.DashPattern = pattern
-        ' index holds the x coordinate of the current tick, and each line runs vertically from y =
+        ' x holds the x coordinate of the current tick, and each line runs vertically from y =
         ' 0 to y = topPix.
-        Dim index As Single, itick As Integer
+        Dim x As Single, tickIndex As Integer
         ' Starts at tick 1, so tick 0 is skipped, and a ValidTickCount of 0 or 1 draws no lines.
-        For itick = 1 To tick.ValidTickCount - 1
+        For tickIndex = 1 To tick.ValidTickCount - 1
             ' Visibility is tested on every pass, so when the grid is hidden the loop still runs
             ' but draws nothing.
             If Me._visible Then
                 ' calculates the location of the tick 
                 ' along the X (or Y2) axis.
                 ' must re-calculate each time scaling is changed.
-                index = tick.getLocation(itick)
+                x = tick.getLocation(tickIndex)
                 ' Draw the grid
-                graphicsDevice.DrawLine(pen, index, 0, index, topPix)
+                graphicsDevice.DrawLine(pen, x, 0, x, topPix)
             End If
         Next
         pen.Dispose()

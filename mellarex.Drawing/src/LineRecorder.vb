@@ -366,13 +366,13 @@ Imports System.Threading
   Protected Overloads Overrides Sub OnPaintBackground(ByVal pevent As System.Windows.Forms.PaintEventArgs)
     MyBase.OnPaintBackground(pevent)
     If _useLimits AndAlso _maximum > _upperLimit AndAlso _minimum < _lowerLimit Then
-      Dim overcolor As Color = Color.FromArgb(64, Color.White)
-      Dim overbrush As SolidBrush = New SolidBrush(overcolor)
+      Dim zoneColor As Color = Color.FromArgb(64, Color.White)
+      Dim zoneBrush As SolidBrush = New SolidBrush(zoneColor)
       Dim amplitudeScale As Double = Height / (Maximum - Minimum)
       Dim zone As Rectangle = New Rectangle(0, Convert.ToInt32(amplitudeScale * (Maximum - UpperLimit)), Width, Convert.ToInt32(amplitudeScale * (UpperLimit - LowerLimit)))
       Dim g As Graphics = pevent.Graphics
-      g.FillRectangle(overbrush, zone)
-      overbrush.Dispose()
+      g.FillRectangle(zoneBrush, zone)
+      zoneBrush.Dispose()
     End If
   End Sub
 

@@ -943,11 +943,11 @@ Imports DTAcq32Lib
         If _analogInput.IsBipolarRange Then
             ' Bipolar boards, and unipolar boards with at most one range, get the MinMax entry;
             ' other unipolar boards get the OneToOne entry.
-            _analogInput.AcquisitionControl.Range = CType(AioSingleAOut.eGain.MinMax, Short)
+            _analogInput.AcquisitionControl.Range = AioSingleAOut.eGain.MinMax
         ElseIf Not _analogInput.IsBipolarRange AndAlso _analogInput.AcquisitionControl.numRanges <= 1 Then
-            _analogInput.AcquisitionControl.Range = CType(AioSingleAOut.eGain.MinMax, Short)
+            _analogInput.AcquisitionControl.Range = AioSingleAOut.eGain.MinMax
         Else
-            _analogInput.AcquisitionControl.Range = CType(AioSingleAOut.eGain.OneToOne, Short)
+            _analogInput.AcquisitionControl.Range = AioSingleAOut.eGain.OneToOne
         End If
 
         ' now get the minimum and maximum ranges out of status
@@ -1166,7 +1166,7 @@ Imports DTAcq32Lib
         _analogInput.WrapMode = WrapMode.None
 
         ' no trigger
-        _analogInput.AcquisitionControl.Trigger = CType(Trigger.Soft, Short)
+        _analogInput.AcquisitionControl.Trigger = Trigger.Soft
 
         'attempt to configure the subsystem
         _analogInput.Config()
@@ -1233,7 +1233,7 @@ Imports DTAcq32Lib
     ''' <param name="channelIndex">
     ''' Holds the zero-based channel index.
     ''' </param>
-    Private ReadOnly Property PalletColor(ByVal channelIndex As Integer) As UInteger
+    Private ReadOnly Property PaletteColor(ByVal channelIndex As Integer) As UInteger
         Get
             ' ToOle yields a Windows COLORREF with red in the low byte, e.g. Red gives 255, which
             ' is then widened to UInteger for the chart palette.
@@ -1412,7 +1412,7 @@ Imports DTAcq32Lib
                 voltage = _analogInput.SingleVoltage
 
                 ' assign Palette color first. 
-                easyChart.set_Palette(Convert.ToInt16(selectedChannelPointer), Me.PalletColor(selectedChannelPointer))
+                easyChart.set_Palette(Convert.ToInt16(selectedChannelPointer), Me.PaletteColor(selectedChannelPointer))
                 ' Operation:
                 ' since we start the chart with an X start of 0, we are plotting in 
                 ' the oscillating sense so we do not need array indexes to plot the bit.

@@ -320,7 +320,7 @@ Public MustInherit Class FourierTransform
             Me._dftTablesSize = elementCount
 
             Dim angle As Double
-            Dim cosinStep, cosine, cosine2 As Double
+            Dim cosineStep, cosine, cosine2 As Double
             Dim sine, sine2, sineStep As Double
             Dim lowerIndex, middleIndex As Integer
 
@@ -335,7 +335,7 @@ Public MustInherit Class FourierTransform
             ' angle instead of calling Cos and Sin for every entry.
             angle = -(2 * Math.PI) / Convert.ToDouble(elementCount) ' calculate the phase angle
 
-            cosinStep = Math.Cos(angle)
+            cosineStep = Math.Cos(angle)
             sineStep = Math.Sin(angle)
 
             middleIndex = elementCount - 1
@@ -353,8 +353,8 @@ Public MustInherit Class FourierTransform
                 ' and sin(-a) = -sin a. For N = 4 the result is cosine [0, -1, 0, 1] and sine [-1,
                 ' 0, 1, 0], so index j holds angle -(j + 1) * 2*pi/N, one step ahead of
                 ' BuildDftTables and negated.
-                cosine = cosine2 * cosinStep + sine2 * sineStep
-                sine = cosine2 * sineStep - sine2 * cosinStep
+                cosine = cosine2 * cosineStep + sine2 * sineStep
+                sine = cosine2 * sineStep - sine2 * cosineStep
 
                 cosine2 = cosine
                 sine2 = -sine
@@ -402,7 +402,7 @@ Public MustInherit Class FourierTransform
             Me._dftTablesSize = elementCount
 
             Dim angle As Double
-            Dim cosinStep, sinStep, cosine, sine As Double
+            Dim cosineStep, sineStep, cosine, sine As Double
             Dim cosine2 As Double
             Dim sine2 As Double
             Dim lowerIndex, middleIndex As Integer
@@ -413,8 +413,8 @@ Public MustInherit Class FourierTransform
             ' The step angle 2*pi/N; entry k ends up holding the cos and sin of k times this
             ' angle.
             angle = (2 * Math.PI) / Convert.ToDouble(elementCount)
-            cosinStep = Math.Cos(angle)
-            sinStep = Math.Sin(angle)
+            cosineStep = Math.Cos(angle)
+            sineStep = Math.Sin(angle)
 
             lowerIndex = 0
             middleIndex = elementCount
@@ -427,10 +427,10 @@ Public MustInherit Class FourierTransform
             Do
 
                 ' complex rotation
-                cosine = (cosine2 * cosinStep) - (sine2 * sinStep)
+                cosine = (cosine2 * cosineStep) - (sine2 * sineStep)
                 ' Each pass rotates the last angle forward by one step, using the angle-addition
                 ' formulas for cos(a + step) and sin(a + step).
-                sine = (cosine2 * sinStep) + (sine2 * cosinStep)
+                sine = (cosine2 * sineStep) + (sine2 * cosineStep)
 
 
                 cosine2 = cosine

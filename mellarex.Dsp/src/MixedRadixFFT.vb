@@ -1339,7 +1339,7 @@ Partial Public Class MixedRadixFft
 
         Dim ilRadix As Integer
         Dim ilRadixSq As Integer
-        Dim lwNmber As Integer
+        Dim lwNumber As Integer
         Dim ilMaxIndex As Integer
         Dim ilBaseIndex As Integer = 0
         Dim ilN2 As Integer
@@ -1351,14 +1351,14 @@ Partial Public Class MixedRadixFft
 
         ilFactorIndex = 0
 
-        ' check for special cases and set lwNmber = vlFFTsize for regular cases
+        ' check for special cases and set lwNumber = vlFFTsize for regular cases
         If vlFFTsize >= 0 Then
             If vlFFTsize = 1 Then
                 Return False
             End If
-            lwNmber = vlFFTsize
+            lwNumber = vlFFTsize
         Else
-            lwNmber = -vlFFTsize
+            lwNumber = -vlFFTsize
         End If
 
         ' Every slot starts at 1, so unused slots never exceed a real factor in the maximum search
@@ -1372,10 +1372,10 @@ Partial Public Class MixedRadixFft
         ' Same factoring steps as CalculateFactors: each 16 dividing the size yields one 4 at the
         ' front, mirrored later.
         ilRadixSq = ilRadix * ilRadix
-        Do While lwNmber Mod ilRadixSq = 0
+        Do While lwNumber Mod ilRadixSq = 0
             glFactors(ilFactorIndex) = ilRadix
             incr(ilFactorIndex)
-            lwNmber \= ilRadixSq
+            lwNumber \= ilRadixSq
         Loop
 
         ' find squared odd factors starting with 3
@@ -1384,24 +1384,24 @@ Partial Public Class MixedRadixFft
         ' Odd squares j*j are removed for j = 3, 5, 7, ..., leaving an odd part with no square
         ' factor.
         Do
-            Do While lwNmber Mod ilRadixSq = 0
+            Do While lwNumber Mod ilRadixSq = 0
                 glFactors(ilFactorIndex) = ilRadix
                 incr(ilFactorIndex)
-                lwNmber \= ilRadixSq
+                lwNumber \= ilRadixSq
             Loop
             ilRadix += 2
             ilRadixSq = ilRadix * ilRadix
-        Loop While ilRadixSq <= lwNmber
+        Loop While ilRadixSq <= lwNumber
 
         ' Treat case where unfinished odd factor or product of 4 is remaining:
-        If lwNmber <= 4 Then
-            ' Here lwNmber is a prime number or it equals 4
+        If lwNumber <= 4 Then
+            ' Here lwNumber is a prime number or it equals 4
 
             ilMaxIndex = ilFactorIndex
             ' A remainder of 1 to 4 is the single middle factor; ilMaxIndex marks where the square
             ' factors end. A remainder of 1 is not counted.
-            glFactors(ilFactorIndex) = lwNmber
-            If lwNmber <> 1 Then
+            glFactors(ilFactorIndex) = lwNumber
+            If lwNumber <> 1 Then
                 incr(ilFactorIndex)
             End If
         Else
@@ -1409,25 +1409,25 @@ Partial Public Class MixedRadixFft
             ilRadixSq = ilRadix * ilRadix
 
             ' first factor a two squared
-            If lwNmber Mod ilRadixSq = 0 Then
+            If lwNumber Mod ilRadixSq = 0 Then
                 glFactors(ilFactorIndex) = ilRadix
                 incr(ilFactorIndex)
-                lwNmber \= ilRadixSq
+                lwNumber \= ilRadixSq
             End If
 
             ' pick up rest of factors
             ilMaxIndex = ilFactorIndex
             ilRadix = 2
             Do
-                If lwNmber Mod ilRadix = 0 Then
+                If lwNumber Mod ilRadix = 0 Then
                     glFactors(ilFactorIndex) = ilRadix
                     incr(ilFactorIndex)
-                    lwNmber \= ilRadix
+                    lwNumber \= ilRadix
                 End If
                 ' Trial radices 2, 3, 5, 7, 9, ..., each tested once since no square remains.
                 ' Example 30: yields 2, 3, 5.
                 ilRadix = ((ilRadix + 1) \ 2) * 2 + 1
-            Loop While ilRadix <= lwNmber
+            Loop While ilRadix <= lwNumber
         End If
 
         ' Store reversed factors in second half of array factor().

@@ -165,14 +165,14 @@ Public NotInheritable Class TaperFilter
   ''' should not exceed N/2 and should be larger than the minimum fundamental frequency
   ''' of hf = Sampling rate/(2N-2) and should include the filter transition band 
   ''' around the filter frequency:
-  ''' <c>(frequency * transitionBankCount) greater or equal to transitionBankCount</c>.</param>
-  ''' <param name="transitionBankCount">Specifies the number of points over which the filter
+  ''' <c>(frequency * transitionBandCount) greater or equal to transitionBandCount</c>.</param>
+  ''' <param name="transitionBandCount">Specifies the number of points over which the filter
   ''' transitions. Larger values provide greater filter tapering and
   ''' thus better attenuation.</param>
   ''' <param name="toIndex">Specifies the ramp ending index.</param>
   ''' <param name="reals">Specifies an array containing the frequencies.</param>
   ''' <param name="imaginaries">Specifies an array containing also the frequencies.</param>
-  Public Shared Function LowPassTaper(ByVal frequency As Int32, ByVal transitionBankCount As Int32, ByVal toIndex As Int32, ByVal reals As Double(), ByVal imaginaries As Double()) As Boolean
+  Public Shared Function LowPassTaper(ByVal frequency As Int32, ByVal transitionBandCount As Int32, ByVal toIndex As Int32, ByVal reals As Double(), ByVal imaginaries As Double()) As Boolean
 
     If reals Is Nothing Then
       Throw New ArgumentNullException("reals")
@@ -188,14 +188,14 @@ Public NotInheritable Class TaperFilter
 
     ' The taper starts half a transition band below the cut-off bin. Integer division drops an odd
     ' half, so a band of 5 starts 2 bins below the cut-off and ends 3 bins above it.
-    Dim lowCutoff As Int32 = frequency - transitionBankCount \ 2
+    Dim lowCutoff As Int32 = frequency - transitionBandCount \ 2
     ' A lowCutoff of at least 1 keeps the DC bin out of the taper. It also keeps the mirror index
     ' N - lowCutoff inside the array.
     If lowCutoff <= 0 Then
       Throw New ArgumentOutOfRangeException("frequency", frequency, "Filter frequency minus half the transition band must exceed zero.")
     End If
 
-    Dim highCutoff As Int32 = lowCutoff + transitionBankCount
+    Dim highCutoff As Int32 = lowCutoff + transitionBandCount
     ' The taper must end at or before toIndex, so the clearing loop below never runs backwards.
     If highCutoff > toIndex Then
       Throw New ArgumentOutOfRangeException("toIndex", toIndex, "Maximum frequency must exceed the filter frequency plus half the transition band.")
@@ -210,7 +210,7 @@ Public NotInheritable Class TaperFilter
     ' theta advances by pi / 2 divided by the band width for each bin. Over the band it runs from
     ' 0 to just under pi / 2, so the weight 0.5 * (1 + cos(theta)) falls from 1 toward 0.5.
     ' Example: a band of 4 gives weights 1, 0.962, 0.854 and 0.691.
-    Dim increment As Double = Math.PI / 2 / Convert.ToSingle(transitionBankCount)
+    Dim increment As Double = Math.PI / 2 / Convert.ToSingle(transitionBandCount)
     Dim hamming As Double
     Dim theta As Double = 0
     Dim index As Int32 = lowCutoff
@@ -273,13 +273,13 @@ Public NotInheritable Class TaperFilter
   ''' should not exceed N/2 and should be larger than the minimum fundamental frequency
   ''' of hf = Sampling rate/(2N-2) and should include the filter transition band 
   ''' around the filter frequency:
-  ''' <c>(frequency * transitionBankCount) greater or equal to transitionBankCount</c>.</param>
-  ''' <param name="transitionBankCount">Specifies the number of points over which the filter
+  ''' <c>(frequency * transitionBandCount) greater or equal to transitionBandCount</c>.</param>
+  ''' <param name="transitionBandCount">Specifies the number of points over which the filter
   ''' transitions. Larger values provide greater filter tapering and
   ''' thus better attenuation.</param>
   ''' <param name="reals">Specifies an array containing the frequencies.</param>
   ''' <param name="imaginaries">Specifies an array containing also the frequencies.</param>
-  Public Shared Function LowPassTaper(ByVal frequency As Int32, ByVal transitionBankCount As Int32, ByVal reals As Double(), ByVal imaginaries As Double()) As Boolean
+  Public Shared Function LowPassTaper(ByVal frequency As Int32, ByVal transitionBandCount As Int32, ByVal reals As Double(), ByVal imaginaries As Double()) As Boolean
 
     ' The arrays are checked here as well, because reals.Length is read before delegating.
     If reals Is Nothing Then
@@ -292,7 +292,7 @@ Public NotInheritable Class TaperFilter
 
     ' toIndex defaults to N \ 2, so every bin above the taper is cleared up to, but not including,
     ' the middle bin.
-    Return LowPassTaper(frequency, transitionBankCount, reals.Length \ 2, reals, imaginaries)
+    Return LowPassTaper(frequency, transitionBandCount, reals.Length \ 2, reals, imaginaries)
 
   End Function
 
@@ -311,14 +311,14 @@ Public NotInheritable Class TaperFilter
   ''' should not exceed N/2 and should be larger than the minimum fundamental frequency
   ''' of hf = Sampling rate/(2N-2) and should include the filter transition band 
   ''' around the filter frequency:
-  ''' <c>(frequency * transitionBankCount) greater or equal to transitionBankCount</c>.</param>
-  ''' <param name="transitionBankCount">Specifies the number of points over which the filter
+  ''' <c>(frequency * transitionBandCount) greater or equal to transitionBandCount</c>.</param>
+  ''' <param name="transitionBandCount">Specifies the number of points over which the filter
   ''' transitions. Larger values provide greater filter tapering and
   ''' thus better attenuation.</param>
   ''' <param name="fromIndex">Specifies the low pass point starting index.</param>
   ''' <param name="reals">Specifies an array containing amplitudes to filter.</param>
   ''' <param name="imaginaries">Specifies an array containing amplitudes to filter.</param>
-  Private Shared Function HighPassTaper(ByVal frequency As Int32, ByVal transitionBankCount As Int32, ByVal fromIndex As Int32, ByVal reals As Double(), ByVal imaginaries As Double()) As Boolean
+  Private Shared Function HighPassTaper(ByVal frequency As Int32, ByVal transitionBandCount As Int32, ByVal fromIndex As Int32, ByVal reals As Double(), ByVal imaginaries As Double()) As Boolean
 
     If reals Is Nothing Then
       Throw New ArgumentNullException("reals")
@@ -330,14 +330,14 @@ Public NotInheritable Class TaperFilter
 
     ' The taper occupies bins lowCutoff to highCutoff - 1, placed around the cut-off exactly as in
     ' LowPassTaper, including the odd-band rounding.
-    Dim lowCutoff As Int32 = frequency - transitionBankCount \ 2
+    Dim lowCutoff As Int32 = frequency - transitionBandCount \ 2
 
-    Dim highCutoff As Int32 = lowCutoff + transitionBankCount
+    Dim highCutoff As Int32 = lowCutoff + transitionBandCount
 
     ' This is equivalent to requiring fromIndex <= lowCutoff, so the clearing range is never
     ' negative and lowCutoff is never below zero. Example: frequency 205, band 10 and fromIndex
     ' 154 pass because 154 + 5 <= 205.
-    If fromIndex + transitionBankCount \ 2 > frequency Then
+    If fromIndex + transitionBandCount \ 2 > frequency Then
       Throw New ArgumentOutOfRangeException("fromIndex", fromIndex, "Frequency must exceed the minimum frequency plus half the transition band.")
     End If
 
@@ -378,7 +378,7 @@ Public NotInheritable Class TaperFilter
     Dim hamming As Double
     Dim theta As Double = Math.PI / 2
     ' more efficient method, assumes that the frequency + half the transition band  < maximumIndex
-    Dim increment As Double = Math.PI / 2 / Convert.ToSingle(transitionBankCount)
+    Dim increment As Double = Math.PI / 2 / Convert.ToSingle(transitionBandCount)
     Do Until fromIndex >= highCutoff
       hamming = 0.5 * (1 + Math.Cos(theta))
       ' Bins at highCutoff and above are not visited, so they pass through unchanged.
@@ -416,13 +416,13 @@ Public NotInheritable Class TaperFilter
   ''' should not exceed N/2 and should be larger than the minimum fundamental frequency
   ''' of hf = Sampling rate/(2N-2) and should include the filter transition band 
   ''' around the filter frequency:
-  ''' <c>(frequency * transitionBankCount) greater or equal to transitionBankCount</c>.</param>
-  ''' <param name="transitionBankCount">Specifies the number of points over which the filter
+  ''' <c>(frequency * transitionBandCount) greater or equal to transitionBandCount</c>.</param>
+  ''' <param name="transitionBandCount">Specifies the number of points over which the filter
   ''' transitions. Larger values provide greater filter tapering and
   ''' thus better attenuation.</param>
   ''' <param name="reals">Specifies an array containing the frequencies.</param>
   ''' <param name="imaginaries">Specifies an array containing also the frequencies.</param>
-  Private Shared Function HighPassTaper(ByVal frequency As Int32, ByVal transitionBankCount As Int32, ByVal reals As Double(), ByVal imaginaries As Double()) As Boolean
+  Private Shared Function HighPassTaper(ByVal frequency As Int32, ByVal transitionBandCount As Int32, ByVal reals As Double(), ByVal imaginaries As Double()) As Boolean
 
     If reals Is Nothing Then
       Throw New ArgumentNullException("reals")
@@ -433,7 +433,7 @@ Public NotInheritable Class TaperFilter
     End If
 
     ' A fromIndex of 0 starts the clearing at DC, so every bin below the taper is removed.
-    Return HighPassTaper(frequency, transitionBankCount, 0, reals, imaginaries)
+    Return HighPassTaper(frequency, transitionBandCount, 0, reals, imaginaries)
 
   End Function
 
@@ -451,13 +451,13 @@ Public NotInheritable Class TaperFilter
   ''' should not exceed N/2 and should be larger than the minimum fundamental frequency
   ''' of hf = Sampling rate/(2N-2) and should include the filter transition band 
   ''' around the filter frequency:
-  ''' <c>(frequency * transitionBankCount) greater or equal to transitionBankCount</c>.</param>
-  ''' <param name="transitionBankCount">Specifies the number of points over which the filter
+  ''' <c>(frequency * transitionBandCount) greater or equal to transitionBandCount</c>.</param>
+  ''' <param name="transitionBandCount">Specifies the number of points over which the filter
   ''' transitions. Larger values provide greater filter tapering and
   ''' thus better attenuation.</param>
   ''' <param name="reals">Specifies an array containing the frequencies.</param>
   ''' <param name="imaginaries">Specifies an array containing also the frequencies.</param>
-  Public Shared Function LowPassTaper(ByVal frequency As Int32, ByVal transitionBankCount As Int32, ByVal reals As Single(), ByVal imaginaries As Single()) As Boolean
+  Public Shared Function LowPassTaper(ByVal frequency As Int32, ByVal transitionBandCount As Int32, ByVal reals As Single(), ByVal imaginaries As Single()) As Boolean
 
     If reals Is Nothing Then
       Throw New ArgumentNullException("reals")
@@ -468,7 +468,7 @@ Public NotInheritable Class TaperFilter
     End If
 
     ' This Single-precision overload has the same default toIndex of N \ 2 as the Double one.
-    Return LowPassTaper(frequency, transitionBankCount, reals.Length \ 2, reals, imaginaries)
+    Return LowPassTaper(frequency, transitionBandCount, reals.Length \ 2, reals, imaginaries)
 
   End Function
 
@@ -486,14 +486,14 @@ Public NotInheritable Class TaperFilter
   ''' should not exceed N/2 and should be larger than the minimum fundamental frequency
   ''' of hf = Sampling rate/(2N-2) and should include the filter transition band 
   ''' around the filter frequency:
-  ''' <c>(frequency * transitionBankCount) greater or equal to transitionBankCount</c>.</param>
-  ''' <param name="transitionBankCount">Specifies the number of points over which the filter
+  ''' <c>(frequency * transitionBandCount) greater or equal to transitionBandCount</c>.</param>
+  ''' <param name="transitionBandCount">Specifies the number of points over which the filter
   ''' transitions. Larger values provide greater filter tapering and
   ''' thus better attenuation.</param>
   ''' <param name="toIndex">Specifies the ramp ending index.</param>
   ''' <param name="reals">Specifies an array containing the frequencies.</param>
   ''' <param name="imaginaries">Specifies an array containing also the frequencies.</param>
-  Public Shared Function LowPassTaper(ByVal frequency As Int32, ByVal transitionBankCount As Int32, ByVal toIndex As Int32, ByVal reals As Single(), ByVal imaginaries As Single()) As Boolean
+  Public Shared Function LowPassTaper(ByVal frequency As Int32, ByVal transitionBandCount As Int32, ByVal toIndex As Int32, ByVal reals As Single(), ByVal imaginaries As Single()) As Boolean
 
     If reals Is Nothing Then
       Throw New ArgumentNullException("reals")
@@ -505,12 +505,12 @@ Public NotInheritable Class TaperFilter
 
     ' The steps and limits match the Double overload with toIndex. Each product with the Double
     ' weight is narrowed back to Single when it is assigned.
-    Dim lowCutoff As Int32 = frequency - transitionBankCount \ 2
+    Dim lowCutoff As Int32 = frequency - transitionBandCount \ 2
     If lowCutoff <= 0 Then
       Throw New ArgumentOutOfRangeException("frequency", frequency, "Filter frequency minus half the transition band must exceed zero.")
     End If
 
-    Dim highCutoff As Int32 = lowCutoff + transitionBankCount
+    Dim highCutoff As Int32 = lowCutoff + transitionBandCount
     If highCutoff > toIndex Then
       Throw New ArgumentOutOfRangeException("toIndex", toIndex, "Maximum frequency must exceed the filter frequency plus half the transition band.")
     End If
@@ -520,7 +520,7 @@ Public NotInheritable Class TaperFilter
       Throw New ArgumentOutOfRangeException("toIndex", toIndex, "Maximum frequency must be lower than half the spectrum.")
     End If
 
-    Dim increment As Double = Math.PI / 2 / Convert.ToSingle(transitionBankCount)
+    Dim increment As Double = Math.PI / 2 / Convert.ToSingle(transitionBandCount)
     Dim hamming As Double
     Dim theta As Double = 0
     Dim index As Int32 = lowCutoff
@@ -569,14 +569,14 @@ Public NotInheritable Class TaperFilter
   ''' should not exceed N/2 and should be larger than the minimum fundamental frequency
   ''' of hf = Sampling rate/(2N-2) and should include the filter transition band 
   ''' around the filter frequency:
-  ''' <c>(frequency * transitionBankCount) greater or equal to transitionBankCount</c>.</param>
-  ''' <param name="transitionBankCount">Specifies the number of points over which the filter
+  ''' <c>(frequency * transitionBandCount) greater or equal to transitionBandCount</c>.</param>
+  ''' <param name="transitionBandCount">Specifies the number of points over which the filter
   ''' transitions. Larger values provide greater filter tapering and
   ''' thus better attenuation.</param>
   ''' <param name="fromIndex">Specifies the low pass point starting index.</param>
   ''' <param name="reals">Specifies an array containing amplitudes to filter.</param>
   ''' <param name="imaginaries">Specifies an array containing amplitudes to filter.</param>
-  Private Shared Function HighPassTaper(ByVal frequency As Int32, ByVal transitionBankCount As Int32, ByVal fromIndex As Int32, ByVal reals As Single(), ByVal imaginaries As Single()) As Boolean
+  Private Shared Function HighPassTaper(ByVal frequency As Int32, ByVal transitionBandCount As Int32, ByVal fromIndex As Int32, ByVal reals As Single(), ByVal imaginaries As Single()) As Boolean
 
     If reals Is Nothing Then
       Throw New ArgumentNullException("reals")
@@ -588,11 +588,11 @@ Public NotInheritable Class TaperFilter
 
     ' This is the Single-precision twin of the Double HighPassTaper, with the same checks and bin
     ' ranges.
-    Dim lowCutoff As Int32 = frequency - transitionBankCount \ 2
+    Dim lowCutoff As Int32 = frequency - transitionBandCount \ 2
 
-    Dim highCutoff As Int32 = lowCutoff + transitionBankCount
+    Dim highCutoff As Int32 = lowCutoff + transitionBandCount
 
-    If fromIndex + transitionBankCount \ 2 > frequency Then
+    If fromIndex + transitionBandCount \ 2 > frequency Then
       Throw New ArgumentOutOfRangeException("fromIndex", fromIndex, "Frequency must exceed the minimum frequency plus half the transition band.")
     End If
 
@@ -626,7 +626,7 @@ Public NotInheritable Class TaperFilter
     Dim hamming As Double
     Dim theta As Double = Math.PI / 2
     ' more efficient method, assumes that the frequency + half the transition band  < maximumIndex
-    Dim increment As Double = Math.PI / 2 / Convert.ToSingle(transitionBankCount)
+    Dim increment As Double = Math.PI / 2 / Convert.ToSingle(transitionBandCount)
     Do Until fromIndex >= highCutoff
       hamming = 0.5 * (1 + Math.Cos(theta))
       reals(fromIndex) *= hamming      ' taper a data point 
@@ -647,11 +647,11 @@ Public NotInheritable Class TaperFilter
   ''' Negative frequencies i.e.; from N/2+1 to N-1 are assumed to be negative, thus showing
   ''' conjugate symmetry.</remarks>
   ''' <param name="frequency">Specifies the frequency to which to filter the signal.</param>
-  ''' <param name="transitionBankCount">Specifies the number of points over which the filter
+  ''' <param name="transitionBandCount">Specifies the number of points over which the filter
   ''' transitions.</param>
   ''' <param name="reals">Specifies an array containing amplitudes to filter.</param>
   ''' <param name="imaginaries">Specifies an array containing amplitudes to filter.</param>
-  Private Shared Function HighPassTaper(ByVal frequency As Int32, ByVal transitionBankCount As Int32, ByVal reals As Single(), ByVal imaginaries As Single()) As Boolean
+  Private Shared Function HighPassTaper(ByVal frequency As Int32, ByVal transitionBandCount As Int32, ByVal reals As Single(), ByVal imaginaries As Single()) As Boolean
 
     If reals Is Nothing Then
       Throw New ArgumentNullException("reals")
@@ -662,7 +662,7 @@ Public NotInheritable Class TaperFilter
     End If
 
     ' As in the Double overload, fromIndex 0 makes the clearing start at DC.
-    Return HighPassTaper(frequency, transitionBankCount, 0, reals, imaginaries)
+    Return HighPassTaper(frequency, transitionBandCount, 0, reals, imaginaries)
 
   End Function
 

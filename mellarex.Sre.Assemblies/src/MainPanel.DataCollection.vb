@@ -31,20 +31,20 @@ Partial Class MainPanel
         Me.statusStatusBarPanel.Text = "Configuring..."
 
         Dim samplingComplete As Int32
-        Dim lowChannel As Int16
-        Dim highChannel As Int16
+        Dim firstChannel As Int16
+        Dim channelCount As Int16
         Dim samplingSize As Int32
         Dim samplingStopwatchInterval As Int32
-        Dim samplingStartstopFrequency As Single
+        Dim samplingRate As Single
 
         ' Where do we take this from.
-        samplingStartstopFrequency = gopher.Test.SamplingRate
+        samplingRate = gopher.Test.SamplingRate
 
         ' This sets the Maximum input voltage.
         Dim voltageLimit As Single = gopher.Test.DirectMountSensor.CalibrationLine.ConversionLine.Insertion.X
 
-        ' The channel range runs from this configured channel up to highChannel.
-        lowChannel = CShort(gopher.Test.DirectMountSensor.ConfigurationAnalogInputChannel)
+        ' Scanning starts at this configured channel and covers channelCount channels.
+        firstChannel = CShort(gopher.Test.DirectMountSensor.ConfigurationAnalogInputChannel)
 
         ' When GLE is measured, a second sensor is sampled, so the voltage limit must cover the
         ' larger of the two sensors' insertion values. For example, 4.5 and 5.0 give a limit of
@@ -53,11 +53,11 @@ Partial Class MainPanel
 
             ' This is the maximum value. 
             voltageLimit = Math.Max(voltageLimit, gopher.Test.RemoteMountSensor.CalibrationLine.ConversionLine.Insertion.X)
-            highChannel = 2
+            channelCount = 2
 
         Else
 
-            highChannel = 1
+            channelCount = 1
         End If
 
         ' This is the upper bound on the monitor interval passed to Configure.
@@ -72,14 +72,14 @@ Partial Class MainPanel
         ' For example, a test duration of 45.3 gives Ceiling 46, so an interval of 46, while a
         ' duration of 600 is clipped to 200. samplingSize is the number of samples in one epoch.
         _analogInput.Configure(samplingStopwatchInterval, samplingSize, _
-          lowChannel, highChannel, samplingStartstopFrequency, voltageLimit)
+          firstChannel, channelCount, samplingRate, voltageLimit)
 
         ' The board may round the requested rate. A difference of up to 1 is accepted: a request
         ' of 1000 read back as 999.2 passes, but 998.5 throws and leaves the board open and
         ' unconfigured for voltages.
-        If Math.Abs(samplingStartstopFrequency - _analogInput.Frequency) > 1 Then
+        If Math.Abs(samplingRate - _analogInput.Frequency) > 1 Then
             Me._statusMessage = "Failed setting sampling rate to {0}.  The board sampling rate was set at {1} instead."
-            Me._statusMessage = String.Format(gopher.CultureInfo, Me._statusMessage, samplingStartstopFrequency, _analogInput.Frequency)
+            Me._statusMessage = String.Format(gopher.CultureInfo, Me._statusMessage, samplingRate, _analogInput.Frequency)
             Throw New BaseException(Me._statusMessage)
         End If
 
@@ -974,7 +974,7 @@ Partial Class MainPanel
             ' deactivate the strip chart form
             voltageStripChart.Enabled = False
 
-            ' in simulation the timer makes the calibration voltages (analogInputTimerEvent)
+            ' in simulation the timer makes the calibration voltages (simulationTimer_Tick)
             If gopher.UsingSimulation Then Me.simulationTimer.Interval = 500 : Me.simulationTimer.Start()
 
             ' The remote-mount group is enabled even when no remote sensor is used; only its

@@ -626,7 +626,7 @@ Partial Friend Class MainPanel
     ''' simulated data and processes it as the next epoch. processAcquisitionSignal runs after every
     ''' tick, whatever the state.
     ''' </summary>
-    Private Sub analogInputTimerEvent(ByVal sender As Object, ByVal e As System.EventArgs) Handles simulationTimer.Tick
+    Private Sub simulationTimer_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles simulationTimer.Tick
 
 
         If Test.InCalibratingState Then

@@ -30,7 +30,7 @@ Class Startup
         ' When the call returns True, this process exits with code 0 before the error handler,
         ' trace listeners, log writer or gopher exist, so nothing is traced or logged for the
         ' duplicate start.
-        If Support.Processes.Manager.ActivatedPerviousInstance(Process.GetCurrentProcess.ProcessName) Then
+        If Support.Processes.Manager.ActivatedPreviousInstance(Process.GetCurrentProcess.ProcessName) Then
             Environment.Exit(0)
             Application.Exit()
         End If
@@ -77,7 +77,7 @@ Class Startup
 
                 ' Application.Run returns only when the main window's message loop ends, and the
                 ' process then ends with exit code 0.
-                exitCode = 0 : Return
+                Return
 
             Catch ex As BaseException
                 ' If showing the ExceptionDisplay itself throws, a plain message box is shown

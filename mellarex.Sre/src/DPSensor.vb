@@ -864,23 +864,23 @@ Partial Public Class DPSensor
 
     ' find the segment nearest time value
     Dim sreSegmentNumber As Integer = -1
-    Dim sreEpochIndex As Integer = 0
+    Dim segmentStartEpochIndex As Integer = 0
     ' This is the number of epochs between segment values used to scale the slope; 540 epochs
     ' over 10 segments (9 intervals) gives 60.0.
-    Dim sreSegmentEndEpochIndex As Single = Convert.ToSingle(_sreEpochCount / (_sreSegmentCount - 1))
+    Dim epochsPerSegmentInterval As Single = Convert.ToSingle(_sreEpochCount / (_sreSegmentCount - 1))
     Dim sreSegmentAverageSlope As Single
     For epochIndex As Integer = 0 To Me._epochSreAverages.GetUpperBound(0)
       ' start a new segment when we reach the segment end point
       If (epochIndex) * (_sreSegmentCount - 1) \ _sreEpochCount > sreSegmentNumber Then
-        sreEpochIndex = epochIndex
+        segmentStartEpochIndex = epochIndex
         sreSegmentNumber = sreSegmentNumber + 1
         ' The slope is the difference to the next segment's SRE over the per-segment epoch span;
         ' for example (0.05 − 0.02) / 60 = 0.0005.
-        sreSegmentAverageSlope = (Me._sreSegmentAverages(sreSegmentNumber + 1) - Me._sreSegmentAverages(sreSegmentNumber)) / sreSegmentEndEpochIndex
+        sreSegmentAverageSlope = (Me._sreSegmentAverages(sreSegmentNumber + 1) - Me._sreSegmentAverages(sreSegmentNumber)) / epochsPerSegmentInterval
       End If
       ' The epoch SRE is the segment value plus slope times epochs into the interval; continuing
       ' the example, epoch 30 gives 0.02 + 0.015 = 0.035.
-      Me._epochSreAverages(epochIndex) = sreSegmentAverageSlope * (epochIndex - sreEpochIndex) + Me._sreSegmentAverages(sreSegmentNumber)
+      Me._epochSreAverages(epochIndex) = sreSegmentAverageSlope * (epochIndex - segmentStartEpochIndex) + Me._sreSegmentAverages(sreSegmentNumber)
     Next epochIndex
 
   End Sub
@@ -1424,7 +1424,7 @@ Partial Public Class DPSensor
   ''' <summary>Format for the annualized flow</summary>
   Private Const annualFlowFormat As String = "0.000;<0.000>"
   ''' <summary>Format for the percent SRE</summary>
-  Private Const precentSreCaptionFormat As String = "0.000%"
+  Private Const percentSreCaptionFormat As String = "0.000%"
 
 #Region " CAPTIONS "
 
@@ -1514,7 +1514,7 @@ Partial Public Class DPSensor
   Public ReadOnly Property PercentSreCaption() As String
     Get
       ' The percent format multiplies by 100 and keeps three decimals: 0.0123 becomes "1.230%".
-      Return Me._averageSre.ToString(precentSreCaptionFormat, Gopher.CultureInfo)
+      Return Me._averageSre.ToString(percentSreCaptionFormat, Gopher.CultureInfo)
     End Get
   End Property
 
@@ -1575,16 +1575,16 @@ Partial Public Class DPSensor
 
   Public Shared Function SegmentSreCaption(ByVal sreValue As Double) As String
     ' The SRE fraction is scaled to percent before the format is chosen.
-    Dim sreDouble As Double = 100 * sreValue
+    Dim srePercent As Double = 100 * sreValue
     ' Precision falls as the magnitude grows: 1.234 gives "123", 0.156 gives "15.6", and 0.0234
     ' gives "2.34". NaN and negative infinity fail every case and return an empty string.
-    Select Case sreDouble
+    Select Case srePercent
       Case Is >= 100.0#
-        Return sreDouble.ToString("0", Gopher.CultureInfo)
+        Return srePercent.ToString("0", Gopher.CultureInfo)
       Case Is >= 10.0#
-        Return sreDouble.ToString(dpFormat, Gopher.CultureInfo)
+        Return srePercent.ToString(dpFormat, Gopher.CultureInfo)
       Case Is > Double.NegativeInfinity
-        Return sreDouble.ToString(userFlowFormat, Gopher.CultureInfo)
+        Return srePercent.ToString(userFlowFormat, Gopher.CultureInfo)
       Case Else
         Return String.Empty
     End Select
@@ -1661,7 +1661,7 @@ Partial Public Class DPSensor
   Public ReadOnly Property PercentEpochSreCaption() As String
     Get
       ' The current epoch's SRE shown as a percent with three decimals.
-      Return Me._epochSre.ToString(precentSreCaptionFormat, Gopher.CultureInfo)
+      Return Me._epochSre.ToString(percentSreCaptionFormat, Gopher.CultureInfo)
     End Get
   End Property
 

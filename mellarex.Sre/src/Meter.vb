@@ -361,10 +361,10 @@ Public Class Meter
     Public Shared Function CalculateOrificeCoefficient(ByVal pressure As Single, ByVal dp As Single, ByVal flow As Single) As Double
         ' The Single product is widened to Double. A product of zero or less returns 0 instead of
         ' a square root, for example when either pressure or dp is zero.
-        Dim denomin As Double = pressure * dp
-        If denomin > 0 Then
+        Dim denominator As Double = pressure * dp
+        If denominator > 0 Then
             ' For pressure 100, dp 4 and flow 40: 100 * 4 = 400, sqrt(400) = 20, and 40 / 20 = 2.
-            Return flow / Math.Sqrt(denomin)
+            Return flow / Math.Sqrt(denominator)
         Else
             Return 0
         End If

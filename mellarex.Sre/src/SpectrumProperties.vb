@@ -101,13 +101,13 @@ Public Class SpectrumProperties
         Dim filterType As mellarex.Dsp.TaperFilterType = CType(Me.FilterTypeComboBox.SelectedIndex, mellarex.Dsp.TaperFilterType)
         Dim lowFrequency As Double = Double.Parse(Me.lowFrequencyTextBox.Text, Gopher.CultureInfo)
         Dim highFrequency As Double = Double.Parse(Me.highFrequencyTextBox.Text, Gopher.CultureInfo)
-        Dim tansitionBand As Double
-        If Not Double.TryParse(Me.transitionBandTextBox.Text, System.Globalization.NumberStyles.Float Or System.Globalization.NumberStyles.AllowThousands, Gopher.CultureInfo, tansitionBand) Then
+        Dim transitionBand As Double
+        If Not Double.TryParse(Me.transitionBandTextBox.Text, System.Globalization.NumberStyles.Float Or System.Globalization.NumberStyles.AllowThousands, Gopher.CultureInfo, transitionBand) Then
             Me.validationErrorProvider.SetError(Me.FilterTypeComboBox, "Please enter numeric value")
             Me.okButton.Enabled = False
             Return
         End If
-        Dim outcome As mellarex.Dsp.ValidationOutcome = mellarex.Dsp.TaperFilter.ValidateFilterFrequencies(filterType, samplingRate, lowFrequency, highFrequency, tansitionBand)
+        Dim outcome As mellarex.Dsp.ValidationOutcome = mellarex.Dsp.TaperFilter.ValidateFilterFrequencies(filterType, samplingRate, lowFrequency, highFrequency, transitionBand)
         If outcome.Validated Then
             ' An empty string clears the error icon.
             Me.validationErrorProvider.SetError(Me.FilterTypeComboBox, String.Empty)

@@ -1339,11 +1339,11 @@ Partial Public Class Test
     End Get
   End Property
 
-  Private Const precentGleCaptionFormat As String = "0.000%"
+  Private Const percentGleCaptionFormat As String = "0.000%"
 
   Public ReadOnly Property PercentGleCaption() As String
     Get
-      Return Me.AverageGle.ToString(precentGleCaptionFormat, Gopher.CultureInfo)
+      Return Me.AverageGle.ToString(percentGleCaptionFormat, Gopher.CultureInfo)
     End Get
   End Property
 

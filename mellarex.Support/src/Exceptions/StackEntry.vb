@@ -64,7 +64,7 @@ Namespace Exceptions
             ' All text fields are reset first, so a reused entry keeps nothing from a previous
             ' line and every early return below leaves empty strings rather than Nothing.
             Me._method = String.Empty
-            Me._methodInt16 = String.Empty
+            Me._methodShort = String.Empty
             Me._fullFile = String.Empty
             Me._position = String.Empty
             Me._file = String.Empty
@@ -104,7 +104,7 @@ Namespace Exceptions
             Me._method = lineParts(0)
             ' The text before the last "(" is "Foo.Bar.Baz", and the text after its last "." is
             ' "Baz", the bare method name.
-            Me._methodInt16 = StackEntry.SubstringAfter(StackEntry.SubstringBefore(lineParts(0), "("), ".")
+            Me._methodShort = StackEntry.SubstringAfter(StackEntry.SubstringBefore(lineParts(0), "("), ".")
 
             If lineParts.GetLength(0) > 1 Then
                 line = lineParts(1).Trim()
@@ -163,16 +163,16 @@ Namespace Exceptions
             End Set
         End Property
 
-        Private _methodInt16 As String
+        Private _methodShort As String
         ''' <summary>
         ''' Gets or sets the int16 method name
         ''' </summary>
         Public Property MethodInt16() As String
             Get
-                Return Me._methodInt16
+                Return Me._methodShort
             End Get
             Set(ByVal value As String)
-                Me._methodInt16 = value
+                Me._methodShort = value
             End Set
         End Property
 

@@ -13,7 +13,7 @@ Namespace Processes
         '''   running. </summary>
         ''' <param name="myProcessName"> Specifies the name of the first instance of the process that
         '''   should be re-launched. </param>
-        Public Shared Function ActivatedPerviousInstance(ByVal myProcessName As String) As Boolean
+        Public Shared Function ActivatedPreviousInstance(ByVal myProcessName As String) As Boolean
 
             ' Retrieve the other processes
             Dim processes() As Process = Process.GetProcessesByName(myProcessName)

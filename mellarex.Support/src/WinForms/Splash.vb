@@ -50,7 +50,7 @@ Public Class Splash
   ''' Starts at construction time, but instantiateObjects resets it at the end of Load. Unload
   ''' therefore measures the display time from when the labels were filled.
   ''' </summary>
-  Private _spalshStartTime As DateTime = DateTime.Now
+  Private _splashStartTime As DateTime = DateTime.Now
   ''' <summary>
   ''' Validates every argument and stores the values before calling MyBase.Show. Show raises Load,
   ''' and form_Load reads these values, so the order cannot be swapped. Empty strings are accepted;
@@ -125,7 +125,7 @@ Public Class Splash
   ''' elapsed, skips the loop and hides the form at once.
   ''' </summary>
   Public Function Unload(ByVal unloadDelaySeconds As Integer) As Boolean
-    Do While DateTime.Now.Subtract(_spalshStartTime).TotalSeconds < unloadDelaySeconds
+    Do While DateTime.Now.Subtract(_splashStartTime).TotalSeconds < unloadDelaySeconds
       Windows.Forms.Application.DoEvents()
     Loop
     Me.Cursor = Windows.Forms.Cursors.Default
@@ -400,7 +400,7 @@ Public Class Splash
     ' other windows once it has loaded. The start time used by Unload is reset right after this.
     Me.TopMost = False
     ' set the start time
-    Me._spalshStartTime = DateTime.Now
+    Me._splashStartTime = DateTime.Now
 
   End Sub
 
