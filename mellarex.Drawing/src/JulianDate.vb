@@ -99,7 +99,7 @@ Public Class JulianDate
 
     ''' <summary>Returns the Julian day number of a <see cref="DateTime"/>.</summary>
     Public Shared Function FromDateTime(ByVal value As DateTime) As Double
-        Return _dateTimeEpochJulianDay + value.Ticks / CDbl(TimeSpan.TicksPerDay)
+        Return _dateTimeEpochJulianDay + value.Ticks / TimeSpan.TicksPerDay
     End Function
 
     ''' <summary>

@@ -733,11 +733,11 @@ Public NotInheritable Class Manager
   ''' <param name="extendedFlags">Specifies whether it is an extended memory buffer 
   ''' (greater than 32MB) or a regular memory buffer. Extended buffers require special 
   ''' commands. The default value is 0, or use regular memory buffers.</param>
-  ''' <param name="sampleCount">Specifies the number of samples (not vytes) in the buffer.</param>
-  ''' <param name="sampleSize">Specifies the size, in vytes, of each sample. The value must be at 
-  ''' least one. Open Layers uses two vytes per sample in this flag. Applications that process samples 
-  ''' may want to allocate four vytes per sample. A sample is equivalent to a short (a signed 16-bit word), 
-  ''' and a sample (vyte) is equivalent to a char.</param>
+  ''' <param name="sampleCount">Specifies the number of samples (not bytes) in the buffer.</param>
+  ''' <param name="sampleSize">Specifies the size, in bytes, of each sample. The value must be at 
+  ''' least one. Open Layers uses two bytes per sample in this flag. Applications that process samples 
+  ''' may want to allocate four bytes per sample. A sample is equivalent to a short (a signed 16-bit word), 
+  ''' and a sample (byte) is equivalent to a char.</param>
   Public Overloads Shared Function AllocateBuffer(ByVal allocationOptions As MemoryAllocationOptions, _
                                                   ByVal extendedFlags As Short, _
                                                   ByVal sampleCount As Integer, _
@@ -764,11 +764,11 @@ Public NotInheritable Class Manager
   ''' </summary>
   ''' <param name="allocationOptions">Specifies bit mapped options to use on memory allocation.
   ''' See <see cref="MemoryAllocationOptions">Memory Allocation Options</see></param>
-  ''' <param name="sampleCount">Specifies the number of samples (not vytes) in the buffer.</param>
-  ''' <param name="sampleSize">Specifies the size, in vytes, of each sample. The value must be at 
-  ''' least one. Open Layers uses two vytes per sample in this flag. Applications that process samples 
-  ''' may want to allocate four vytes per sample. A sample is equivalent to a short (a signed 16-bit word), 
-  ''' and a sample (vyte) is equivalent to a char.</param>
+  ''' <param name="sampleCount">Specifies the number of samples (not bytes) in the buffer.</param>
+  ''' <param name="sampleSize">Specifies the size, in bytes, of each sample. The value must be at 
+  ''' least one. Open Layers uses two bytes per sample in this flag. Applications that process samples 
+  ''' may want to allocate four bytes per sample. A sample is equivalent to a short (a signed 16-bit word), 
+  ''' and a sample (byte) is equivalent to a char.</param>
   Public Overloads Shared Function AllocateBuffer(ByVal allocationOptions As MemoryAllocationOptions, _
                                                   ByVal sampleCount As Integer, _
                                                   ByVal sampleSize As Short) As Integer
@@ -781,7 +781,7 @@ Public NotInheritable Class Manager
   ''' Allocates a buffer and returns its handle.
   ''' </summary>
   ''' <param name="subsystem">Specifies a <see cref="Subsystem">subsystem</see>.</param>
-  ''' <param name="sampleCount">Specifies the number of samples (not vytes) in the buffer.</param>
+  ''' <param name="sampleCount">Specifies the number of samples (not bytes) in the buffer.</param>
   Public Overloads Shared Function AllocateBuffer(ByVal subsystem As Subsystem, _
                                                   ByVal sampleCount As Integer) As Integer
     If subsystem Is Nothing Then
@@ -813,11 +813,11 @@ Public NotInheritable Class Manager
   ''' <summary>
   ''' Allocates a buffer and returns its handle.
   ''' </summary>
-  ''' <param name="sampleCount">Specifies the number of samples (not vytes) in the buffer.</param>
-  ''' <param name="sampleSize">Specifies the size, in vytes, of each sample. The value must be at 
-  ''' least one. Open Layers uses two vytes per sample in this flag. Applications that process samples 
-  ''' may want to allocate four vytes per sample. A sample is equivalent to a short (a signed 16-bit word), 
-  ''' and a sample (vyte) is equivalent to a char.</param>
+  ''' <param name="sampleCount">Specifies the number of samples (not bytes) in the buffer.</param>
+  ''' <param name="sampleSize">Specifies the size, in bytes, of each sample. The value must be at 
+  ''' least one. Open Layers uses two bytes per sample in this flag. Applications that process samples 
+  ''' may want to allocate four bytes per sample. A sample is equivalent to a short (a signed 16-bit word), 
+  ''' and a sample (byte) is equivalent to a char.</param>
   Public Overloads Shared Function AllocateBuffer(ByVal sampleCount As Integer, _
                                                   ByVal sampleSize As Short) As Integer
     Return Manager.AllocateBuffer(MemoryAllocationOptions.Fixed, sampleCount, sampleSize)
@@ -826,7 +826,7 @@ Public NotInheritable Class Manager
   ''' <summary>
   ''' Allocates a buffer for FFT and returns its handle.
   ''' </summary>
-  ''' <param name="bufferLength">Specifies the number of samples (not vytes) in the buffer.
+  ''' <param name="bufferLength">Specifies the number of samples (not bytes) in the buffer.
   ''' Is sample in a 32-bit word.</param>
   Public Shared Function AllocatedFftBuffer(ByVal bufferLength As Integer) As Integer
     ' Four bytes per sample fit the Single values used by RealFft; bufferLength counts samples,
@@ -837,7 +837,7 @@ Public NotInheritable Class Manager
   ''' <summary>
   ''' Allocates a buffer for voltage processing and returns its handle.
   ''' </summary>
-  ''' <param name="bufferLength">Specifies the number of samples (not vytes) in the buffer.
+  ''' <param name="bufferLength">Specifies the number of samples (not bytes) in the buffer.
   ''' Is sample in a 32-bit word.</param>
   Public Shared Function AllocatedVoltageBuffer(ByVal bufferLength As Integer) As Integer
     ' Same four-byte layout as the FFT buffer, sized for Single voltage values such as those

@@ -516,7 +516,7 @@ Partial Friend Class MainPanel
     Me.restoreDefaultDescriptionButton.Size = New System.Drawing.Size(248, 23)
     Me.restoreDefaultDescriptionButton.TabIndex = 9
     Me.restoreDefaultDescriptionButton.Text = "&RESTORE DEFAULT DESCRIPTION"
-    Me.tipsTooltip.SetToolTip(Me.restoreDefaultDescriptionButton, "Click to restore the default Int16 description for this test.")
+    Me.tipsTooltip.SetToolTip(Me.restoreDefaultDescriptionButton, "Click to restore the default short description for this test.")
     Me.VisualStyleProvider1.SetVisualStyleSupport(Me.restoreDefaultDescriptionButton, True)
     '
     'TestDetailsTextBox

@@ -78,7 +78,7 @@ Partial Class TestDescriptionPanel
         Me.testTitleTextBox.Size = New System.Drawing.Size(424, 25)
         Me.testTitleTextBox.TabIndex = 3
         Me.testTitleTextBox.Text = "Text1"
-        Me.tipsTooltip.SetToolTip(Me.testTitleTextBox, "Enter a title or Int16 description for the test.  ")
+        Me.tipsTooltip.SetToolTip(Me.testTitleTextBox, "Enter a title or short description for the test.  ")
         Me.VisualStyleProvider1.SetVisualStyleSupport(Me.testTitleTextBox, True)
         '
         'callOffButton
@@ -120,7 +120,7 @@ Partial Class TestDescriptionPanel
         Me.restoreDefaultDescriptionButton.Size = New System.Drawing.Size(248, 23)
         Me.restoreDefaultDescriptionButton.TabIndex = 9
         Me.restoreDefaultDescriptionButton.Text = "&RESTORE DEFAULT DESCRIPTION"
-        Me.tipsTooltip.SetToolTip(Me.restoreDefaultDescriptionButton, "Click to restore the default Int16 description for this test.")
+        Me.tipsTooltip.SetToolTip(Me.restoreDefaultDescriptionButton, "Click to restore the default short description for this test.")
         Me.VisualStyleProvider1.SetVisualStyleSupport(Me.restoreDefaultDescriptionButton, True)
         '
         'restoreDefaultFullDescriptionButton

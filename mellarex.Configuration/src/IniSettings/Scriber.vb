@@ -303,7 +303,7 @@ Namespace IniSettings
         ''' at the requested section and key.
         ''' </summary>
         ''' <param name="filePathName">Name of the ini file from which to read or an empty string
-        ''' to read from the winint file.</param>
+        ''' to read from the win.ini file.</param>
         ''' <param name="sectionName">Name of the section from which to read.</param>
         ''' <param name="keyName">Name of the keyword for which to read the setting.</param>
         ''' <returns>Returns the character string equivalent for a setting. If the settings value
@@ -336,7 +336,7 @@ Namespace IniSettings
         ''' Section and the Setting key in the requested INI file or Win.ini file. 
         ''' </summary>
         ''' <param name="filePathName">Name of the ini file from which to read or an empty string
-        ''' to read from the winint file.</param>
+        ''' to read from the win.ini file.</param>
         ''' <param name="sectionName">Name of the section from which to read.</param>
         ''' <param name="keyName">Name of the keyword for which to read the setting.</param>
         ''' <param name="defaultValue">Default value assigned if the setting is not found.</param>
