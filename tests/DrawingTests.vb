@@ -181,7 +181,7 @@ Public Class DrawingTests
     End Sub
 
     ''' <summary>Prints a report of three pages and returns its page images.</summary>
-    Private Shared Function printReport(ByVal bodies As List(Of String)) As PreviewPageInfo()
+    Private Shared Function printReport(ByVal events As List(Of String)) As PreviewPageInfo()
         Using report As New ReportDocument
             report.PrintController = New PreviewPrintController
             report.DefaultPageSettings.Margins = New Printing.Margins(100, 100, 100, 100)
@@ -194,17 +194,17 @@ Public Class DrawingTests
             footer.IsPage = True
             footer.IsPageCount = True
             footer.Appearance.Justification = LineJustification.Right
-            AddHandler report.ReportBegin, Sub(sender, e) bodies.Add("begin " & e.PageNumber)
+            AddHandler report.ReportBegin, Sub(sender, e) events.Add("begin " & e.PageNumber)
             AddHandler report.PrintPageBodyStart, _
                 Sub(sender, e)
-                    bodies.Add(e.PageNumber & " of " & e.PageCount & If(e.HasMorePages, " more", ""))
+                    events.Add(e.PageNumber & " of " & e.PageCount & If(e.HasMorePages, " more", ""))
                     Dim box As New Reporting.TextBox(New RectangleF(e.MarginBounds.Left, e.MarginBounds.Top, e.MarginBounds.Width, 40))
                     box.Caption.Text = "Meter Number: "
                     box.BodyText.Text = "M-" & e.PageNumber
                     box.PageNumber = e.PageNumber
                     box.Write(e)
                 End Sub
-            AddHandler report.ReportEnd, Sub(sender, e) bodies.Add("end " & e.PageNumber)
+            AddHandler report.ReportEnd, Sub(sender, e) events.Add("end " & e.PageNumber)
             report.Print(False)
             Return CType(report.PrintController, PreviewPrintController).GetPreviewPageInfo
         End Using

@@ -107,9 +107,9 @@ Public Class JobMeasureRetrieveTests
         onWindowThread(Sub()
                            Dim dialogType As Type = GetType(Test).Assembly.GetType("mellarex.Sre.DataFileDialog")
                            Dim dialog As Object = dialogType.GetProperty("DefInstance", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
-                           Dim field = Function(name As String) dialogType.GetProperty(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dialog)
-                           CType(field("filePathNameTextBox"), TextBox).Text = "*.sre"
-                           Assert.Equal("*.sre", CType(field("dataFileListBox"), Microsoft.VisualBasic.Compatibility.VB6.FileListBox).Pattern)
+                           Dim control = Function(name As String) dialogType.GetProperty(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dialog)
+                           CType(control("filePathNameTextBox"), TextBox).Text = "*.sre"
+                           Assert.Equal("*.sre", CType(control("dataFileListBox"), Microsoft.VisualBasic.Compatibility.VB6.FileListBox).Pattern)
                            dialog.Dispose()
                        End Sub)
     End Sub
