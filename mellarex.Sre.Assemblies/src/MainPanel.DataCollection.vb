@@ -283,7 +283,7 @@ Partial Class MainPanel
                 ' turn on strip charting until next time the user pushes the start button.
                 If signal <> AcquisitionSignal.Exit Then
 
-                    ' A test ended as TerminatedInvalid leaves strip charting off, so the operator
+                    ' A test ended by the Exit signal leaves strip charting off, so the operator
                     ' sees the stopped state instead of live voltages.
                     enterStripCharting()
 

@@ -222,7 +222,7 @@ Partial Friend Class MainPanel
     Handles remoteMountSensorLowVoltageLabel.Click, directMountSensorLowVoltageLabel.Click
 
         ' The low-point counterpart of fullSpan_Click: either low-voltage label sets the shared
-        ' CalibrationSpan to LowPointCalibration.
+        ' CalibrationSpan to Span.Zero.
         Gopher.Test.CalibrationSpan = Span.Zero
 
     End Sub
@@ -474,8 +474,8 @@ Partial Friend Class MainPanel
 
                 ' Stop has three paths. With no analog input, the data are saved at once, the
                 ' state returns to Measure and settings are written. With input running, only
-                ' Gopher.AcquisitionSignal is set to StopAcquisition, and the state is not changed
-                ' here. With input present but stopped, StopAcquisition is processed straight
+                ' Gopher.AcquisitionSignal is set to AcquisitionSignal.Stop, and the state is not changed
+                ' here. With input present but stopped, AcquisitionSignal.Stop is processed straight
                 ' away.
                 If Me._analogInput Is Nothing Then
                     ' this is done sequentially...
