@@ -18,12 +18,9 @@ Public Class GraphicsDoubleBuffer
         ' The bitmap takes the given canvas size, so both dimensions must be positive or Bitmap
         ' throws.
         MyBase.New()
-        ' The canvas is a bitmap that is mapped to the control/form bitmap
-        Me._canvas = New Bitmap(canvasWidth, canvasHeight)
-        ' Create a graphics on the canvas
-        Me._graphics = Graphics.FromImage(Me._canvas)
-        ' Smoothing is off here and in Render, so lines are drawn without antialiasing.
-        Me._graphics.SmoothingMode = SmoothingMode.None
+        ' The canvas is a bitmap that is mapped to the control/form bitmap; the Canvas setter
+        ' creates the graphics on it.
+        Me.Canvas = New Bitmap(canvasWidth, canvasHeight)
     End Sub
 
 #Region "IDisposable Support"
@@ -81,6 +78,7 @@ Public Class GraphicsDoubleBuffer
             Me._canvas = Value
             If Not Value Is Nothing Then
                 Me._graphics = Graphics.FromImage(Value)
+                ' Smoothing is off here and in Render, so lines are drawn without antialiasing.
                 Me._graphics.SmoothingMode = SmoothingMode.None
             End If
         End Set

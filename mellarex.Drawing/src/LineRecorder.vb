@@ -75,12 +75,7 @@ Imports System.Threading
   End Sub
 
   Private Sub onDisposeManagedResources()
-    If Not _thread Is Nothing Then
-      If (_thread.ThreadState And ThreadState.Suspended) = ThreadState.Suspended Then
-        _thread.Resume()
-      End If
-      _thread.Abort()
-    End If
+    Me.Stop()
   End Sub
 
   ''' <summary>Control's specific instantiation code.</summary>

@@ -89,7 +89,7 @@ Public Class RangeTimeSpan
     ''' <returns>  </returns>
     ''' <remarks> </remarks>
     Public Function Contains(ByVal point As DateTime) As Boolean
-      If TimeSpan.FromTicks(point.Ticks).CompareTo(Me._min) < 0 OrElse TimeSpan.FromTicks(point.Ticks).CompareTo(Me._max) > 0 Then
+      If point.Ticks < Me._min.Ticks OrElse point.Ticks > Me._max.Ticks Then
         Return False
       End If
       Return True
