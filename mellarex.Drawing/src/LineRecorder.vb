@@ -41,6 +41,9 @@ Imports System.Threading
         _thread.Resume()
       End If
       _thread.Abort()
+      ' Waiting for the thread to end keeps a second Stop, as Dispose makes, from aborting it again
+      ' while it is still unwinding.
+      _thread.Join()
     End If
   End Sub
 
