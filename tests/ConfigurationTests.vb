@@ -74,6 +74,11 @@ Public Class ConfigurationTests
             scriber.DefaultValue = 7
             Assert.Equal(7, scriber.Value)
         End Using
+        ' without a file name the preferences keep clear of the executable's XML .config
+        Using scriber As New PreferencesScriber()
+            Assert.True(IO.File.Exists(Application.ExecutablePath & ".config"))
+            Assert.True(scriber.ReadAll())
+        End Using
     End Sub
 
 End Class

@@ -108,6 +108,14 @@ Public Class DriversTests
             Assert.True(input.HasNewData)
             Assert.All(input.Voltages()(0), Sub(v) Assert.Equal(2.5, v, 3))
             Assert.All(input.Voltages()(1), Sub(v) Assert.Equal(-1.25, v, 3))
+            ' readings alone arrive as new data too
+            input.IsRetrieveVoltages = False
+            input.IsRetrieveReadings = True
+            buffers = 0
+            input.Start()
+            Assert.True(WaitFor(Function() buffers >= 1))
+            input.Stop()
+            Assert.True(input.HasNewData)
             input.Close()
             Assert.False(input.IsOpen)
         End Using
@@ -207,6 +215,7 @@ Public Class DriversTests
             Assert.True(chart.Open("SimBoard0"))
             chart.AddChannel(0, "a")
             chart.AddChannel(2, "b")
+            chart.AddChannel(2, "b")
             Dim cycles As Integer
             AddHandler chart.UpdateCycleDone, Sub() cycles += 1
             chart.UpdateCycleCount = 5
@@ -218,6 +227,10 @@ Public Class DriversTests
             Assert.Equal(1.5, chart.Average(0, 5), 3)
             Assert.Equal(-3.0, chart.Average(1, 5), 3)
             Assert.Equal(-3.0, chart.CurrentVoltage(1), 3)
+            Assert.Equal(2.0, chart.StandardDeviation(1, 1, -1.0), 3)
+            chart.RemoveChannel(0)
+            Assert.Equal(1, chart.AnalogInput.ChannelCount)
+            Assert.Equal(2, chart.AnalogInput.ChannelNumber(0))
             Assert.True(chart.Close())
         End Using
     End Sub

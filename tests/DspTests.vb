@@ -35,6 +35,11 @@ Public Class DspTests
         For i As Integer = 0 To wave.Length - 1
             Assert.Equal(wave(i), reals(i) / 45, 3)
         Next
+        ' the double transform of the same length, after the single one, builds its own factors
+        Dim doubleReals(44), doubleImaginaries(44) As Double
+        doubleReals(0) = 1
+        Assert.True(fft.Forward(doubleReals, doubleImaginaries))
+        Assert.All(doubleReals, Sub(v) Assert.Equal(1.0, v, 6))
     End Sub
 
     <Fact>

@@ -49,6 +49,7 @@ Public Class SreTests
         sensor.CurrentOutput = 3.17F
         sensor.CalibrationLine.ApplyHighCalibrationOutput()
         Assert.True(sensor.AcceptCalibrationLine())
+        sensor.CalibrationLine.Duration = 2
         sensor.CurrentOutput = 2.0F
         Assert.Equal(250 * (2.0 - 0.83) / (3.17 - 0.83), sensor.CurrentMeasurand, 2)
         Dim path As String = tempFile(".ini")
@@ -57,9 +58,15 @@ Public Class SreTests
                 ini.SectionName = "Direct Mount"
                 sensor.CalibrationLine.WriteSettings(ini)
                 Dim restored As New DPSensor("Direct Mount")
+                ' settings read again, as on leaving Retrieve Mode, replace those read before
+                ini.SectionName = "Unsaved"
+                restored.CalibrationLine.ReadSettings(ini)
+                ini.SectionName = "Direct Mount"
                 restored.CalibrationLine.ReadSettings(ini)
                 Assert.True(restored.CalibrationLine.HasValidCalibrationLine)
                 Assert.True(restored.CalibrationLine.ConversionLine.Equals(sensor.CalibrationLine.ConversionLine, 0.0001))
+                Assert.True(restored.CalibrationLine.Calibrated)
+                Assert.Equal(2.0F, restored.CalibrationLine.Duration)
             End Using
         Finally
             IO.File.Delete(path)
@@ -75,6 +82,26 @@ Public Class SreTests
         Assert.False(sensor.AcceptCalibrationLine())
         Assert.Equal(3.2F, sensor.CalibrationLine.ConversionLine.Insertion.X)
         Assert.False(sensor.CalibrationLine.Calibrated)
+        ' a line kept as slope and offset goes back to the one its settings gave
+        Dim voltage As New VoltageSensor("Voltage")
+        Dim path As String = tempFile(".ini")
+        Using ini As New IniScriber(path)
+            voltage.CalibrationLine.ReadSettings(ini)
+        End Using
+        voltage.CurrentOutput = 3.5F
+        voltage.CalibrationLine.ApplyHighCalibrationOutput()
+        Assert.False(voltage.AcceptCalibrationLine())
+        Assert.Equal(3.323F, voltage.CalibrationLine.ConversionLine.Insertion.X, 3)
+    End Sub
+
+    <Fact>
+    Public Sub AStateWhoseActivationIsCanceledIsNotActivated()
+        Dim state As New State("Measuring")
+        Dim activated As Boolean
+        AddHandler state.Activating, Sub(sender, e) e.Cancel = True
+        AddHandler state.Activated, Sub(sender, e) activated = True
+        state.DoEnter()
+        Assert.False(activated)
     End Sub
 
     <Fact>
@@ -242,18 +269,26 @@ Public Class SreTests
         Dim path As String = tempFile(FileManager.SreFileExtension)
         Dim folder As String = IO.Path.Combine("/var/spool/cups-pdf", Environment.UserName)
         Dim before As Integer = If(IO.Directory.Exists(folder), IO.Directory.GetFiles(folder).Length, 0)
+        ' the jobs done by Reports, the printer that .ci/printer adds beside the default one
+        Dim reportsJobs As Func(Of Integer) = Function()
+                                                  Using lpstat As Process = Process.Start(New ProcessStartInfo("lpstat", "-W completed -o Reports") With {.RedirectStandardOutput = True, .UseShellExecute = False})
+                                                      Return lpstat.StandardOutput.ReadToEnd().Split(ChrW(10)).Count(Function(line) line.StartsWith("Reports-"))
+                                                  End Using
+                                              End Function
+        Dim jobsBefore As Integer = reportsJobs()
         Try
             Gopher.SreFileManager.ActiveFilePathName = path
             Gopher.SreFileManager.Write(path, True, True)
             Dim report As New SreReport(path, True, False)
             report.AddTestReport(path, Gopher.Test.Protocol, True)
-            report.Print(False)
+            report.Print(False, "Reports")
             Dim waited As Integer = 0
-            Do While waited < 60000 AndAlso (Not IO.Directory.Exists(folder) OrElse IO.Directory.GetFiles(folder).Length <= before)
+            Do While waited < 60000 AndAlso (Not IO.Directory.Exists(folder) OrElse IO.Directory.GetFiles(folder).Length <= before OrElse reportsJobs() <= jobsBefore)
                 Threading.Thread.Sleep(500)
                 waited += 500
             Loop
             Assert.True(IO.Directory.GetFiles(folder).Length > before, "no printed page")
+            Assert.True(reportsJobs() > jobsBefore, "not printed on the printer named")
         Finally
             IO.File.Delete(path)
         End Try

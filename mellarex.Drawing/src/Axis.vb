@@ -125,16 +125,16 @@ Public Class Axis
         ' screen range, user range and transformed area, start at their defaults.
         If model Is Nothing Then Throw New ArgumentNullException("model")
 
-        ' Settings are copied by assignment, but _min, _max and _scaleExponent are class
-        ' instances, so the copy refers to the same AutoValueR and AutoValue objects, and
-        ' changing Min.Value on one axis changes it on the other.
+        ' Settings are copied by assignment; _min, _max and _scaleExponent are class instances,
+        ' so the copy gets its own AutoValueR and AutoValue objects, and changing Min.Value on one
+        ' axis leaves the other alone.
         _type = model._type
         _visible = model._visible
         _reversed = model._reversed
-        _min = model._min
-        _max = model._max
+        _min = New AutoValueR(model._min.Value, model._min.AutoScale)
+        _max = New AutoValueR(model._max.Value, model._max.AutoScale)
         _coordinateScale = model._coordinateScale
-        _scaleExponent = model._scaleExponent
+        _scaleExponent = New AutoValue(model._scaleExponent.Value, model._scaleExponent.AutoScale)
 
         ' Grid, ticks, labels and title are duplicated through their own Copy methods, so
         ' these parts of the two axes can be styled separately.

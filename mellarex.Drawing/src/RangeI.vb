@@ -338,7 +338,8 @@ Public Class RangeI
     ''' </summary>
     Public ReadOnly Property Range() As Int32
         Get
-            ' Max minus Min; negative when Max is below Min, as for Empty.
+            ' Max minus Min; negative when Max is below Min. For Empty the difference is beyond
+            ' what Int32 can hold, and the checked subtraction throws OverflowException.
             Return (Me._max - Me._min)
         End Get
     End Property

@@ -678,7 +678,7 @@ Public Class AnalogInput
 
                       ' Note: the intValue array is required here so that the 
                       '       extended array capability may be implemented in the future.
-                      Me._validSampleCount = Manager.FetchData(Me.DataBufferHandle, Convert.ToInt16(Me.ChannelCount), Me.SampleCount, Me._readings)
+                      Me._validSampleCount = Manager.FetchData(Me.BufferHandle, Convert.ToInt16(Me.ChannelCount), Me.SampleCount, Me._readings)
                       ' Asset that new data arrived
                       Me._hasNewData = (Me._validSampleCount > 0)
 
@@ -719,7 +719,7 @@ Public Class AnalogInput
                                       sum += value
                                       sqrd += value * value
                                   Next
-                                  Dim avg As Double = sum / Me.SampleCount
+                                  Dim avg As Double = sum / Me._validSampleCount
                                   Me._mean(channelIndex) = avg
                                   ' Math.Max turns small negative rounding results into 0, so a
                                   ' constant signal gives deviation 0 rather than a square root
@@ -748,7 +748,7 @@ Public Class AnalogInput
                                       sum += value
                                       sigma += value * value
                                   Next
-                                  Dim avg As Double = sum / Me.SampleCount
+                                  Dim avg As Double = sum / Me._validSampleCount
                                   Me._mean(channelIndex) = avg
                                   Me._standardDeviation(channelIndex) = Math.Sqrt(Math.Max(0.0, sigma / Me._validSampleCount - avg * avg))
                               Next channelIndex
@@ -767,8 +767,8 @@ Public Class AnalogInput
                       Me._hasNewData = (Me._validSampleCount > 0)
 
                   Else
-                      ' Assert that no new data arrived
-                      Me._hasNewData = False
+                      ' Without voltages, new data means readings arrived
+                      Me._hasNewData = Me.IsRetrieveReadings AndAlso Me._validSampleCount > 0
                   End If
               End If
 

@@ -181,7 +181,7 @@ Imports DTAcq32Lib
         listItem.ForeColor = itemColor
 
         If channelListView.Items.Count > 0 Then
-            If channelListView.Items.Contains(listItem) Then Return
+            If channelListView.Items.ContainsKey(listItem.Name) Then Return
             channelListView.Items.Add(listItem)
         Else
             channelListView.Items.Add(listItem)
@@ -388,11 +388,12 @@ Imports DTAcq32Lib
 
         'make a list view item
         Dim lvItem As ListViewItem = createChannelListViewItem(channelNumber)
-        ' Only the list view is changed here; the analog input's channel count and channel slots
-        ' keep their current values.
+        ' Items are found by their key, the channel number; the analog input's channel slots then
+        ' follow the list, as after the Remove button.
         If channelListView.Items.Count > 0 Then
-            If channelListView.Items.Contains(lvItem) Then
-                channelListView.Items.Remove(lvItem)
+            If channelListView.Items.ContainsKey(lvItem.Name) Then
+                channelListView.Items.RemoveByKey(lvItem.Name)
+                Me.RebuildChannelList()
             End If
         End If
 
@@ -778,12 +779,12 @@ Imports DTAcq32Lib
             relative = _voltages(channelIndex)(voltagePointer) - mean
             StandardDeviation += relative * relative
         Next I
-        ' The sum of squared deviations is divided by dataCount minus one, or returned undivided
-        ' for a single point. No square root is taken, so the value is in squared volts.
+        ' The sum of squared deviations is divided by dataCount minus one, or taken undivided for
+        ' a single point, and its square root gives the deviation in volts.
         If dataCount = 1 Then
-            Return StandardDeviation
+            Return Math.Sqrt(StandardDeviation)
         Else
-            Return StandardDeviation / (dataCount - 1)
+            Return Math.Sqrt(StandardDeviation / (dataCount - 1))
         End If
     End Function
 
@@ -1005,6 +1006,7 @@ Imports DTAcq32Lib
         ' The item's text and subitems follow the column order set by initializeChannelListView:
         ' number, name, range.
         createChannelListViewItem = New System.Windows.Forms.ListViewItem(channelNumber.ToString(Gopher.CultureInfo))
+        createChannelListViewItem.Name = createChannelListViewItem.Text
         createChannelListViewItem.SubItems.Add(channelName)
         createChannelListViewItem.SubItems.Add(inputRangeCaption)
 

@@ -49,10 +49,10 @@ Partial Public Class MixedRadixFft
     ''' <param name="newElementCount">Holds the size (number of points) of the data set.</param>
     Protected Function CalculateFactors(ByVal newElementCount As Integer) As Boolean
 
-        ' Returns False without rebuilding when the size equals the current ElementCount, so
-        ' repeated transforms of one length reuse the factors and permutation tables built on the
-        ' first call. True means everything below was recomputed.
-        If Me.ElementCount = newElementCount Then
+        ' Returns False without rebuilding when the size equals the current ElementCount and the
+        ' factors are built, so repeated transforms of one length reuse the factors and permutation
+        ' tables built on the first call. True means everything below was recomputed.
+        If Me.ElementCount = newElementCount AndAlso Me._factorsCount > 0 Then
             Return False
         End If
 
@@ -1335,6 +1335,8 @@ Partial Public Class MixedRadixFft
         ' ElementCount is set before the size-1 check, so a size of 1 updates it and then returns
         ' without building tables.
         Me.ElementCount = vlFFTsize
+        ' the double-precision factors no longer match ElementCount; CalculateFactors rebuilds them
+        Me._factorsCount = 0
         lastFftSize = vlFFTsize
 
         Dim ilRadix As Integer

@@ -306,14 +306,10 @@ Public Class CalibrationLine : Inherits BaseClass
       ' HasValidCalibrationLine False but keeps the loaded line.
       Me._hasValidCalibrationLine = readLineSucceeded AndAlso readSlopeSucceeded
 
-      ' set status and settings
-      If Me._previousCalibrationLine IsNot Nothing Then
-        Me.Restore()
-      Else
-        Me.Store()
-      End If
-
     End If
+
+    ' In either mode the lines just read become the snapshot that a refused calibration restores.
+    Me.Store()
 
   End Sub
 
@@ -338,8 +334,11 @@ Public Class CalibrationLine : Inherits BaseClass
       iniScriber.SettingName = CalibrationLine.calibratedSettingName
       iniScriber.SettingValue = Me._calibrated
 
-      ' Slope, offset, time and the calibrated flag are always saved; the six point values are
-      ' saved only in full mode, matching what ReadSettings reads back in that mode.
+      iniScriber.SettingName = CalibrationLine.durationSettingName
+      iniScriber.SettingValue = Me._duration
+
+      ' Slope, offset, time, the calibrated flag and the duration are always saved; the six point
+      ' values are saved only in full mode, matching what ReadSettings reads back in that mode.
       If Not Me._saveSlopeOffsetOnly Then
 
         iniScriber.SettingName = CalibrationLine.lowVoltageSettingName
@@ -436,8 +435,8 @@ Public Class CalibrationLine : Inherits BaseClass
   Public Function AcceptCalibrationLine() As Boolean
 
     ' Passes only when LineF.Equals judges the candidate within 0.1 of the user line. A pass
-    ' stores a new snapshot and a failure copies the last one back, so Store must have run at
-    ' least once or Restore throws ArgumentNullException from CopyFrom.
+    ' stores a new snapshot and a failure copies the last one back, so Store (or ReadSettings,
+    ' which ends with it) must have run at least once or Restore throws ArgumentNullException.
     If Me._conversionLine.Equals(Me._userCalibrationLine, 0.1) Then
       ' Accept the acquisition line as the actual conversion line.
       Me._hasValidCalibrationLine = True

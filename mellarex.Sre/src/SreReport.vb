@@ -138,6 +138,7 @@ Public Class SreReport
         ' A new report document is built on every call, and the heading fields are set on it again
         ' by prepareHeadings.
         Me.sreReportDocument = New mellarex.Drawing.Reporting.ReportDocument
+        If Me._printerName IsNot Nothing Then Me.sreReportDocument.PrinterSettings.PrinterName = Me._printerName
         Me.sreReportDocument.DefaultPageSettings.Margins = Gopher.Printer.Margins
         If Me.UsingMetadata Then
             ' The metafile is read before the data file when both flags are set, and both reads
@@ -173,9 +174,8 @@ Public Class SreReport
             Gopher.LogShowWarning(Me.StatusMessage)
             Return
         End If
-        Dim document As New Printing.PrintDocument
-        document.PrinterSettings.PrinterName = printerName
-        document.Dispose()
+        ' The name is kept for the report document that Print(preview) builds.
+        Me._printerName = printerName
         Me.Print(preview)
     End Sub
 
@@ -272,6 +272,9 @@ Public Class SreReport
     ''' cursor behaviour.
     ''' </summary>
     Private _ownerForm As Form
+
+    ''' <summary> The printer named by the printer name overloads; Nothing prints to the default printer.</summary>
+    Private _printerName As String
 
     'create a list of the test array
     Private _testReports As ArrayList

@@ -25,12 +25,13 @@ Namespace UserPreferences
         Public Sub New()
 
             ' Both constructors start here, so every instance begins with the executable path plus
-            ' ".config" as its preferences file. For example, "C:\App\App.exe" becomes
-            ' "C:\App\App.exe.config". The instance name is set to the same path.
+            ' ".preferences" as its preferences file, beside the application's own XML ".config".
+            ' For example, "C:\App\App.exe" becomes "C:\App\App.exe.preferences". The instance
+            ' name is set to the same path.
             MyBase.New()
 
             ' set the default file name
-            _filePathName = Windows.Forms.Application.ExecutablePath & ".config"
+            _filePathName = Windows.Forms.Application.ExecutablePath & ".preferences"
 
             ' set the instance name to the executable path name.
             _instanceName = _filePathName
