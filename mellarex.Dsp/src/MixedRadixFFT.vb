@@ -1295,7 +1295,7 @@ Partial Public Class MixedRadixFft
     ''' <remarks>Used to manage overloading methods</remarks>
     Public Overrides Function Forward(ByVal reals() As Single, ByVal imaginaries() As Single) As Boolean
         ' The single-precision overload runs the separate lFFTsng path and its gl/gf state, and
-        ' always returns False from it.
+        ' returns its result, True.
         Return Me.lFFTsng(reals, imaginaries)
     End Function
 
